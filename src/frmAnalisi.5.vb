@@ -1,0 +1,209 @@
+Imports System.Data.OleDb
+Partial Public Class frmAnalisi
+    Inherits System.Windows.Forms.Form
+
+    ''' <summary>
+    ''' Runs the microscopic-verification checks listed in tblTest04 (plus the SistemaExtra suffix),
+    ''' appends them to the report and updates both the form-wide and the global scores. LessOrEqual
+    ''' and GreatOrEqual loosen the p-value thresholds when the observed percentage lies below or
+    ''' above the reference. Returns True on completion, False if ErrGest declines to retry.
+    ''' </summary>
+    Function Test04(Optional ByRef LessOrEqual As Boolean = False, Optional ByRef GreatOrEqual As Boolean = False) As Boolean
+        On Error GoTo ErrTest04
+        FileOpen(8, NomeFileOut, OpenMode.Append)
+        PrintLine(8, "")
+        PrintLine(8, "ANALISI DELLA PERCENTUALE VERIFICHE MICROSCOPICHE:")
+        Dim FisTest As Single, ChecksTest As OleDbCommand
+        Dim Campione As Integer, strCommento As String, i, TestSuperati, BenchSuperati, TestPuntiAtt, TestPuntiAcc As Integer
+        Dim riga As OleDb.OleDbDataReader, AllRight, pValueOK As Boolean
+        Dim Pross As Single, NcHosG, NcHosT, NcHosTS, NcHosPCH, NcHosPH As Integer
+        Campione = 4
+        TestSuperati = 0
+        BenchSuperati = 0
+        TestPuntiAtt = 0
+        TestPuntiAcc = 0
+        ' Snapshot of the form-wide running totals, so this test's own counts are the differences
+        ' taken after the loop.
+        NcHosTS = NTest
+        NcHosPCH = NTestSup
+        NcHosPH = PuntiPoss
+
+        'crea query benchmark
+        SistemaNumDen(Format(Campione, "00"), True, False)
+        'Carica query
+
+        ChecksTest = New OleDbCommand("SELECT NCheck,Descrizione,SQLNUM,SQLDEN,MinVal,MaxVal,Punti FROM tblTest" & Format(Campione, "00") & SistemaExtra & " ORDER BY NCheck", dbCon)
+        riga = ChecksTest.ExecuteReader()
+
+        ChecksTest = New OleDbCommand("SELECT count(*) FROM tblTest" & Format(Campione, "00"), dbCon)
+        pBar.Maximum = ChecksTest.ExecuteScalar()
+        pBar.Visible = True
+        lbltsCommento.Text = chkObj(Campione).Text
+        i = Campione * 100
+
+        'leggi righe
+        Do While riga.Read
+            NTest = NTest + 1
+            PuntiPoss = PuntiPoss + riga.GetValue(6)
+            ' NCheck drives the bar, whose maximum is the row count of tblTest04, so NCheck must
+            ' not exceed that count.
+            pBar.Value = riga.GetValue(0)
+            pValueOK = False
+            ' The SQLNUM text from the table is pasted into the WHERE clause. OleDb parameters are
+            ' positional, so the two year values must be added in this order.
+            ChecksTest = New OleDbCommand("SELECT count(IDC) FROM tblDati WHERE ANN>=? " & _
+                                            " AND ANN<=? AND (" & riga.GetValue(2) & ")", db)
+            ChecksTest.Parameters.AddWithValue("?", txtAnno1.Text)
+            ChecksTest.Parameters.AddWithValue("?", txtAnno2.Text)
+            NcHosG = ChecksTest.ExecuteScalar()
+            AllRight = True
+            ChecksTest = New OleDbCommand("SELECT count(IDC) FROM tblDati WHERE ANN>=? " & _
+                                            " AND ANN<=? AND (" & riga.GetValue(3) & ")", db)
+            ChecksTest.Parameters.AddWithValue("?", txtAnno1.Text)
+            ChecksTest.Parameters.AddWithValue("?", txtAnno2.Text)
+            NcHosT = ChecksTest.ExecuteScalar()
+            AllRight = True
+            ' With a zero denominator, Pross = -1 marks the value as "n.d." and the MinVal/MaxVal
+            ' limits are not checked.
+            If NcHosT <> 0 Then
+                ' Example: 45 of 60 cases gives 75.0.
+                Pross = Math.Round(NcHosG / NcHosT * 100, 1)
+                If Not IsDBNull(riga.GetValue(4)) Then
+                    ' A null MinVal or MaxVal means no bound on that side. Each bound that is
+                    ' exceeded adds one to checkErr.
+                    If riga.GetValue(4) > Pross Then
+                        AllRight = False
+                        checkErr = checkErr + 1
+                    End If
+                End If
+                If Not IsDBNull(riga.GetValue(5)) Then
+                    If riga.GetValue(5) < Pross Then
+                        AllRight = False
+                        checkErr = checkErr + 1
+                    End If
+                End If
+            Else
+                Pross = -1
+            End If
+
+            ' 2x2 table of reference yes/no against observed yes/no. The reference arrays are
+            ' indexed by NCheck, and Denominatori must be nonzero because it is divided by below.
+            FisTest = FisherTest(Numeratori(riga.GetValue(0)), Denominatori(riga.GetValue(0)) - Numeratori(riga.GetValue(0)), _
+                                 NcHosG, NcHosT - NcHosG, True, True)
+
+            ' Full pass: p >= 0.05, or p >= 0.01 when the deviation is in the direction the caller
+            ' allows.
+            If (FisTest >= 0.05 Or (FisTest >= 0.01 And Pross < Numeratori(riga.GetValue(0)) / Denominatori(riga.GetValue(0)) * 100 And LessOrEqual) Or _
+                (FisTest >= 0.01 And Pross > Numeratori(riga.GetValue(0)) / Denominatori(riga.GetValue(0)) * 100 And GreatOrEqual) = True) Then
+                Punti = Punti + riga.GetValue(6)
+                NTestSup = NTestSup + 1
+                TestSuperati = TestSuperati + 1
+                BenchSuperati = BenchSuperati + riga.GetValue(6)
+                TestPuntiAtt = TestPuntiAtt + riga.GetValue(6)
+                TestPuntiAcc = TestPuntiAcc + riga.GetValue(6)
+                If AllRight = False Then
+                    ' A statistical pass takes back one out-of-limits error.
+                    checkErr = checkErr - 1
+                End If
+                ' Line prefixes in the report: "   " pass, " ! " partial, "!!!" fail.
+                PrintLine(8, "   " & Format(riga.GetValue(0), "000") & ") " & riga.GetValue(1) & " (" & _
+                          IIf(Pross <> -1, CStr(Pross) & "%", "n.d.") & " - " & _
+                          Math.Round(Numeratori(riga.GetValue(0)) / Denominatori(riga.GetValue(0)) * 100, 1) & "%) p-value: " & Math.Round(FisTest, 3))
+                If actChiaviL = True Then
+                    ScriviChiaviL(riga.GetValue(0), Format(Campione, "00"), "A", riga.GetValue(6), riga.GetValue(6))
+                    ScriviChiaviL(riga.GetValue(0), Format(Campione, "00"), "C", riga.GetValue(6), riga.GetValue(6))
+                End If
+            ElseIf (FisTest >= 0.01 Or (FisTest > 0.0005 And Pross < Numeratori(riga.GetValue(0)) / Denominatori(riga.GetValue(0)) * 100 And LessOrEqual) Or _
+                    (FisTest > 0.0005 And Pross > Numeratori(riga.GetValue(0)) / Denominatori(riga.GetValue(0)) * 100 And GreatOrEqual) = True) Then
+                ' Half points, truncated, minus the full points if the value is out of limits.
+                ' Example: 5 points gives 2, or 2 - 5 = -3.
+                Punti = Punti + Fix(riga.GetValue(6) / 2) - IIf(AllRight = True, 0, riga.GetValue(6))
+                NTestSup = NTestSup + 1
+                TestSuperati = TestSuperati + 1
+                BenchSuperati = BenchSuperati + Fix(riga.GetValue(6) / 2) - IIf(AllRight = True, 0, riga.GetValue(6))
+                'trattenuto
+                If (FisTest > 0.0005 And Pross < Numeratori(riga.GetValue(0)) / Denominatori(riga.GetValue(0)) * 100 And LessOrEqual) Or _
+                    (FisTest > 0.0005 And Pross > Numeratori(riga.GetValue(0)) / Denominatori(riga.GetValue(0)) * 100 And GreatOrEqual) = True Then
+                    ' A deviation in the allowed direction keeps full points in TestPuntiAtt.
+                    TestPuntiAtt = TestPuntiAtt + riga.GetValue(6)
+                    TestPuntiAcc = TestPuntiAcc + Fix(riga.GetValue(6) / 2) - IIf(AllRight = True, 0, 2 * riga.GetValue(6))
+                    If actChiaviL = True Then
+                        ScriviChiaviL(riga.GetValue(0), Format(Campione, "00"), "A", riga.GetValue(6), riga.GetValue(6))
+                        ScriviChiaviL(riga.GetValue(0), Format(Campione, "00"), "C", Fix(riga.GetValue(6) / 2) - IIf(AllRight = True, 0, 2 * riga.GetValue(6)), riga.GetValue(6))
+                    End If
+                Else
+                    TestPuntiAtt = TestPuntiAtt + Fix(riga.GetValue(6) / 2) - IIf(AllRight = True, 0, 2 * riga.GetValue(6))
+                    TestPuntiAcc = TestPuntiAcc + Fix(riga.GetValue(6) / 2) - IIf(AllRight = True, 0, 2 * riga.GetValue(6))
+                    If actChiaviL = True Then
+                        ScriviChiaviL(riga.GetValue(0), Format(Campione, "00"), "A", Fix(riga.GetValue(6) / 2) - IIf(AllRight = True, 0, 2 * riga.GetValue(6)), riga.GetValue(6))
+                        ScriviChiaviL(riga.GetValue(0), Format(Campione, "00"), "C", Fix(riga.GetValue(6) / 2) - IIf(AllRight = True, 0, 2 * riga.GetValue(6)), riga.GetValue(6))
+                    End If
+                End If
+                PrintLine(8, " ! " & Format(riga.GetValue(0), "000") & ") " & riga.GetValue(1) & " (" & _
+                             IIf(Pross <> -1, CStr(Pross) & "%", "n.d.") & " - " & _
+                             Math.Round(Numeratori(riga.GetValue(0)) / Denominatori(riga.GetValue(0)) * 100, 1) & "%) p-value: " & Math.Round(FisTest, 3) & _
+                             IIf(AllRight = True, "", " *** VALORE FUORI LIMITI *** "))
+            Else
+                ' A failed check earns nothing, and loses the full points only when it is also out
+                ' of limits.
+                Punti = Punti - IIf(AllRight = True, 0, riga.GetValue(6))
+                BenchSuperati = BenchSuperati - IIf(AllRight = True, 0, riga.GetValue(6))
+                If (Pross < Numeratori(riga.GetValue(0)) / Denominatori(riga.GetValue(0)) * 100 And LessOrEqual) Or _
+                    (Pross > Numeratori(riga.GetValue(0)) / Denominatori(riga.GetValue(0)) * 100 And GreatOrEqual) = True Then
+                    TestPuntiAtt = TestPuntiAtt + riga.GetValue(6)
+                    ' The penalty is three times the points. Example: 5 points out of limits gives
+                    ' -15.
+                    TestPuntiAcc = TestPuntiAcc - IIf(AllRight = True, 0, 3 * riga.GetValue(6))
+                    If actChiaviL = True Then
+                        ScriviChiaviL(riga.GetValue(0), Format(Campione, "00"), "A", riga.GetValue(6), riga.GetValue(6))
+                        ScriviChiaviL(riga.GetValue(0), Format(Campione, "00"), "C", -IIf(AllRight = True, 0, 3 * riga.GetValue(6)), riga.GetValue(6))
+                    End If
+                Else
+                    TestPuntiAtt = TestPuntiAtt - IIf(AllRight = True, 0, 3 * riga.GetValue(6))
+                    TestPuntiAcc = TestPuntiAcc - IIf(AllRight = True, 0, 3 * riga.GetValue(6))
+                    If actChiaviL = True Then
+                        ScriviChiaviL(riga.GetValue(0), Format(Campione, "00"), "A", -IIf(AllRight = True, 0, 3 * riga.GetValue(6)), riga.GetValue(6))
+                        ScriviChiaviL(riga.GetValue(0), Format(Campione, "00"), "C", -IIf(AllRight = True, 0, 3 * riga.GetValue(6)), riga.GetValue(6))
+                    End If
+                End If
+                PrintLine(8, "!!!" & Format(riga.GetValue(0), "000") & ") " & riga.GetValue(1) & " (" & _
+                          IIf(Pross <> -1, CStr(Pross) & "%", "n.d.") & " - " & _
+                          Math.Round(Numeratori(riga.GetValue(0)) / Denominatori(riga.GetValue(0)) * 100, 1) & "%) p-value: " & Math.Round(FisTest, 3) & _
+                          IIf(AllRight = True, "", " *** VALORE FUORI LIMITI ***"))
+            End If
+            ' Lets the progress bar repaint during the loop.
+            Application.DoEvents()
+        Loop
+        ' Passed and failed counts for this test alone, taken against the snapshot.
+        txtObj(0, Campione).Text = CStr(NTestSup - NcHosPCH)
+        txtObj(1, Campione).Text = CStr(NTest - NTestSup - (NcHosTS - NcHosPCH))
+        txtObj(0, Campione).BackColor = Color.Honeydew
+        txtObj(1, Campione).BackColor = Color.LavenderBlush
+
+        PrintLine(8, "")
+        PrintLine(8, "Test superati: " & CStr(TestSuperati) & "/" & CStr(NTest - NcHosTS) & _
+                  " (benchmark: " & CStr(BenchSuperati) & "/" & CStr(PuntiPoss - NcHosPH) & ")")
+        TestNome(Campione) = "Test " & CStr(Campione) & ". Casi con verifica microscopica"
+        ' Benchmark points missed by this test.
+        TestGap(Campione) = PuntiPoss - NcHosPH - BenchSuperati
+        pBar.Value = pBar.Maximum
+        lbltsCommento.Text = String.Empty
+        Application.DoEvents()
+        checkAtt = checkAtt + TestPuntiAcc
+        checkAttT = checkAttT + PuntiPoss - NcHosPH
+        checkAcc = checkAcc + TestPuntiAtt
+        checkAccT = checkAccT + PuntiPoss - NcHosPH
+
+        FileClose(8)
+        riga.Close()
+        Test04 = True
+        Exit Function
+ErrTest04:
+        ' If ErrGest returns True, the failing statement is executed again.
+        If ErrGest("ErrTest04") Then
+            Resume
+        End If
+        Test04 = False
+    End Function
+
+End Class
