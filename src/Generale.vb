@@ -1084,10 +1084,10 @@ ERRORE:
         End If
         intA1 = Year(appD2)
         intM1 = Month(appD2)
-        GG1 = Day(appD2)
+        GG1 = DateAndTime.Day(appD2)
         intA2 = Year(appD1)
         intM2 = Month(appD1)
-        GG2 = Day(appD1)
+        GG2 = DateAndTime.Day(appD1)
 
         eta = intA2 - intA1
         ' One year is subtracted until the month and day of strN are reached in the year of strD.

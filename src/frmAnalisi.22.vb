@@ -118,7 +118,7 @@ Partial Public Class frmAnalisi
 
         PrintLine(8, "Esclusioni: " & IIf(actEsclC = True, " *Cute baso-squamocellulari* ", "") & IIf(actEsclV = True, " *!!!Vescica non infiltranti!!!* ", "") & IIf(actEsclE = True, " *!!!Encefalo non infiltranti!!!* ", "") & IIf(actEsclM = True, " *!!!M9950+!!!* ", ""))
 
-        DataInizio = Timer
+        DataInizio = DateAndTime.Timer
 
         Select Case actCorr
             Case 0
@@ -477,7 +477,7 @@ Partial Public Class frmAnalisi
 
         Dim durata As Double
 
-        durata = Timer - DataInizio
+        durata = DateAndTime.Timer - DataInizio
 
         PrintLine(8, "")
         ' Formats the duration as minutes and seconds. For example, 135 s prints as 2'15s.

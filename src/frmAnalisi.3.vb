@@ -4,12 +4,8 @@ Imports System.Math
 Partial Public Class frmAnalisi
     Inherits System.Windows.Forms.Form
 
-    Dim Punti%, PuntiPoss%
-    Dim NTest%, NTestSup% ' variabili che contano il numero di tutti i test e il numero dei test superiori alla soglia minima
-
-    Dim Numeratori&(), TestNome$()
-    Dim TestGap&()
-    Dim Denominatori&()
+    Dim Punti%
+    Dim NTest% ' variabile che conta il numero di tutti i test
 
     Function Test02(Optional ByRef LessOrEqual As Boolean = False, Optional ByRef GreatOrEqual As Boolean = False) As Boolean
 
