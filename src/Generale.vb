@@ -353,7 +353,8 @@ L0:
         coeffP = LnFattSt(N1) + LnFattSt(N0) + LnFattSt(M1) + LnFattSt(M0) - LnFattSt(nn)
         ProbOM = Math.Exp(coeffP - LnFattSt(PosiS(1)) - LnFattSt(PosiS(2)) - LnFattSt(PosiS(3)) - LnFattSt(PosiS(4))) 'prob this table
         Dim I As Integer
-        For i = 0 To PosiST(x)
+        ' The first cell starts where the fourth (M0 - N1 + i) stops being negative.
+        For i = Math.Max(0, N1 - M0) To PosiST(x)
             Select Case x
                 Case 1
                     PosiS(1) = i
