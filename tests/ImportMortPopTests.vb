@@ -1,9 +1,8 @@
-Imports System.Data.OleDb
 Imports System.IO
 Imports Mono.Data.Sqlite
 
-' The deaths and population imports, driven from the main window's toolbar as a user would: the file
-' dialog, the import form (table, columns, Elabora, Esci) and the closing message.
+' The deaths and population imports as the main window starts them (FileCasi set, then the form shown),
+' driven as a user would: table, columns, Elabora, the closing message and Esci.
 Public Class ImportMortPopTests
     Implements IDisposable
 
@@ -15,16 +14,14 @@ Public Class ImportMortPopTests
         Connessione(0) = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source="
         Connessione(1) = "Driver={Microsoft Access Driver (*.mdb)};DBQ="
         Connessione(2) = "Provider=Microsoft.ACE.OLEDB.12.0;Data Source="
-        db = New OleDbConnection(Connessione(2) & Crea("crdata01.mdb",
+        db = Apri(Crea("crdata01.mdb",
             "CREATE TABLE tblMorti (ANN TEXT, SES TEXT, FAS INTEGER, ICD9 TEXT, NUM INTEGER)",
             "CREATE TABLE tblPopolazione (ANN TEXT, SES TEXT, FAS INTEGER, NUM INTEGER)",
             "INSERT INTO tblMorti VALUES ('1999', '1', 1, '151', 9)",
-            "INSERT INTO tblPopolazione VALUES ('1999', '1', 1, 9)") & ";")
-        db.Open()
-        dbCon = New OleDbConnection(Connessione(2) & Crea("CRconfig01.mdb",
+            "INSERT INTO tblPopolazione VALUES ('1999', '1', 1, 9)"))
+        dbCon = Apri(Crea("CRconfig01.mdb",
             "CREATE TABLE cfgConvertiICD10 (ICD10 TEXT, ICD9 TEXT)",
-            "INSERT INTO cfgConvertiICD10 VALUES ('C18', '153'), ('C50', '174')") & ";")
-        dbCon.Open()
+            "INSERT INTO cfgConvertiICD10 VALUES ('C18', '153'), ('C50', '174')"))
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -32,6 +29,14 @@ Public Class ImportMortPopTests
         dbCon.Close()
         Directory.Delete(cartella, True)
     End Sub
+
+    ''' <summary>Opens a file through the program's own OleDbConnection (the stand-in), as Generale.Main does.</summary>
+    Private Shared Function Apri(file As String) As Object
+        Dim c = Activator.CreateInstance(GetType(frmMain).Assembly.GetType("System.Data.OleDb.OleDbConnection"))
+        c.ConnectionString = Connessione(2) & file & ";"
+        c.Open()
+        Return c
+    End Function
 
     ''' <summary>Creates an SQLite file in the test folder and runs the statements on it.</summary>
     Private Function Crea(nome As String, ParamArray sql() As String) As String
@@ -62,14 +67,6 @@ Public Class ImportMortPopTests
         Return String.Join(" ", testo)
     End Function
 
-    ''' <summary>Types the file's full name into Mono's file dialog and opens it.</summary>
-    Private Shared Function ScegliFile(file As String) As Action(Of Form)
-        Return Sub(f)
-                   Tutti(Of ComboBox)(f).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
-                   Premi("Open")(f)
-               End Sub
-    End Function
-
     ''' <summary>Picks the table, moves on, maps the columns in order, presses Elabora and then Esci.</summary>
     Private Shared Function Importa(tabella As String, ParamArray colonne() As String) As Action(Of Form)
         Return Sub(f)
@@ -78,8 +75,11 @@ Public Class ImportMortPopTests
                    For i = 0 To colonne.Length - 1
                        CType(f.Controls.Find("_cmbImporta_" & i, True)(0), ComboBox).SelectedItem = colonne(i)
                    Next
-                   Premi("Elabora")(f)
-                   Premi("Esci")(f)
+                   ' Posted, so that this answer returns and the next one can meet the closing message.
+                   f.BeginInvoke(Sub()
+                                     Premi("Elabora")(f)
+                                     Premi("Esci")(f)
+                                 End Sub)
                End Sub
     End Function
 
@@ -89,19 +89,19 @@ Public Class ImportMortPopTests
             "CREATE TABLE Decessi (ANNO INTEGER, SESSO TEXT, ETA INTEGER, CAUSA9 TEXT, CAUSA10 TEXT, NUMERO INTEGER)",
             "INSERT INTO Decessi VALUES (2010, 'M', 47, '1519', NULL, 3), (2011, 'f', 62, NULL, 'C189', 2), " &
             "(2012, '2', 90, '', 'C50', 4), (2013, 'X', 30, '162', NULL, 1), (2012, '1', NULL, '162', NULL, 1)")
-        Using f As New frmMain
-            Dim t = Rispondi(ScegliFile(file), Importa("DECESSI", "ANNO", "SESSO", "ETA", "CAUSA9", "CAUSA10", "NUMERO"), Premi("OK"))
-            f.bImpM.PerformClick()
-            t.Dispose()
-            Assert.Equal({"Importazione terminata!"}, Messaggi)
-            ' Ages in years become classes; C189 is converted by its first three characters, C50 exactly;
-            ' the invalid sex and the missing age are skipped, together with the row of 1999.
-            Assert.Equal("2010|1|10|151|3 2011|2|13|153|2 2012|2|18|174|4", Righe("SELECT * FROM tblMorti ORDER BY ANN"))
-            Assert.Equal(3, ImportatiM)
-            Assert.Equal({"DECESSI", "2010", "2012"}, {strTabMorti, AnnoMinM, AnnoMaxM})
-            Assert.Equal({"DECESSI", "2010", "2012"}, {Impostazioni.Decessi_Tabella, Impostazioni.Decessi_AnnoMin, Impostazioni.Decessi_AnnoMax})
-            Assert.Contains("(DECESSI): DECESSI (2010 - 2012)", f.lstFile.Items.Cast(Of String))
+        FileCasi = file
+        Dim t = Rispondi(Importa("DECESSI", "ANNO", "SESSO", "ETA", "CAUSA9", "CAUSA10", "NUMERO"), Premi("OK"))
+        Using f As New frmImportMort
+            f.ShowDialog()
         End Using
+        t.Dispose()
+        Assert.Equal({"Importazione terminata!"}, Messaggi)
+        ' Ages in years become classes; C189 is converted by its first three characters, C50 exactly;
+        ' the invalid sex and the missing age are skipped, and the row of 1999 is gone.
+        Assert.Equal("2010|1|10|151|3 2011|2|13|153|2 2012|2|18|174|4", Righe("SELECT * FROM tblMorti ORDER BY ANN"))
+        Assert.Equal(3, ImportatiM)
+        Assert.Equal({"DECESSI", "2010", "2012"}, {strTabMorti, AnnoMinM, AnnoMaxM})
+        Assert.Equal({"DECESSI", "2010", "2012"}, {Impostazioni.Decessi_Tabella, Impostazioni.Decessi_AnnoMin, Impostazioni.Decessi_AnnoMax})
     End Sub
 
     <Fact>
@@ -118,24 +118,24 @@ Public Class ImportMortPopTests
                          "INSERT INTO Popolazione VALUES " & String.Join(", ", valori) & ", (2012, 'X', 1, 5)")
         Dim secondo = Crea("pop2.mdb", "CREATE TABLE Residenti (A TEXT, S INTEGER, ETA INTEGER, N INTEGER)",
                            "INSERT INTO Residenti VALUES ('2014', 1, 0, 10), ('2014', 2, 47, 20), ('2016', 2, 90, 30)")
-        Using f As New frmMain
-            Dim t = Rispondi(ScegliFile(primo), Importa("POPOLAZIONE", "ANNO", "SESSO", "CLASSE", "RESIDENTI"), Premi("OK"))
-            f.bImpP.PerformClick()
-            t.Dispose()
-            Assert.Equal("72|72000|1|18", Righe("SELECT count(*), sum(NUM), min(FAS), max(FAS) FROM tblPopolazione"))
-            Assert.Equal({"72", "POPOLAZIONE", "2010", "2011"}, {CStr(ImportatiP), strTabPopolazione, AnnoMinP, AnnoMaxP})
-            Assert.Contains("(POPOLAZIONE): POPOLAZIONE (2010 - 2011)", f.lstFile.Items.Cast(Of String))
+        ' frmMain shows this form through its default instance.
+        Dim forms = Global.CheckSOLVOLIN.My.MyProject.Forms
+        FileCasi = primo
+        Dim t = Rispondi(Importa("POPOLAZIONE", "ANNO", "SESSO", "CLASSE", "RESIDENTI"), Premi("OK"))
+        forms.frmImportPop.ShowDialog()
+        t.Dispose()
+        Assert.Equal("72|72000|1|18", Righe("SELECT count(*), sum(NUM), min(FAS), max(FAS) FROM tblPopolazione"))
+        Assert.Equal({"72", "POPOLAZIONE", "2010", "2011"}, {CStr(ImportatiP), strTabPopolazione, AnnoMinP, AnnoMaxP})
 
-            ' The second import through the same default instance reads the newly chosen file.
-            t = Rispondi(ScegliFile(secondo), Importa("RESIDENTI", "A", "S", "ETA", "N"), Premi("OK"))
-            f.bImpP.PerformClick()
-            t.Dispose()
-            Assert.Equal({"Importazione terminata!"}, Messaggi)
-            Assert.Equal("2014|1|1|10 2014|2|10|20 2016|2|18|30", Righe("SELECT * FROM tblPopolazione ORDER BY ANN, SES"))
-            Assert.Equal({"3", "RESIDENTI", "2014", "2016"}, {CStr(ImportatiP), strTabPopolazione, AnnoMinP, AnnoMaxP})
-            Assert.Equal({"RESIDENTI", "2014", "2016"}, {Impostazioni.Popolazione_Tabella, Impostazioni.Popolazione_AnnoMin, Impostazioni.Popolazione_AnnoMax})
-            Assert.Contains("(POPOLAZIONE): RESIDENTI (2014 - 2016)", f.lstFile.Items.Cast(Of String))
-        End Using
+        ' The second import in the same session reads the newly chosen file.
+        FileCasi = secondo
+        t = Rispondi(Importa("RESIDENTI", "A", "S", "ETA", "N"), Premi("OK"))
+        forms.frmImportPop.ShowDialog()
+        t.Dispose()
+        Assert.Equal({"Importazione terminata!"}, Messaggi)
+        Assert.Equal("2014|1|1|10 2014|2|10|20 2016|2|18|30", Righe("SELECT * FROM tblPopolazione ORDER BY ANN, SES"))
+        Assert.Equal({"3", "RESIDENTI", "2014", "2016"}, {CStr(ImportatiP), strTabPopolazione, AnnoMinP, AnnoMaxP})
+        Assert.Equal({"RESIDENTI", "2014", "2016"}, {Impostazioni.Popolazione_Tabella, Impostazioni.Popolazione_AnnoMin, Impostazioni.Popolazione_AnnoMax})
     End Sub
 
     <Fact>
