@@ -60,23 +60,23 @@ Partial Public Class frmImportMort
         Dim flgRiga As Boolean
 
         Blocca(True)
-        strTabMorti = lstTabella.SelectedItem.ToString
-        AnnoMinM = "9999"
-        AnnoMaxM = "0"
-        ImportatiM = 0
-        Saltati = 0
         lblComment.Text = "preparazione in corso..."
         pBar.Visible = True
         System.Windows.Forms.Application.DoEvents()
 
         ' The count runs first with the user filter, so a wrong filter stops the run before
-        ' tblMorti is emptied.
-        cmdToExecute = New OleDbCommand("SELECT count(*) FROM [" & strTabMorti & "]" _
+        ' tblMorti and the globals are touched.
+        cmdToExecute = New OleDbCommand("SELECT count(*) FROM [" & lstTabella.SelectedItem.ToString & "]" _
                                         & IIf(txtSQL.Text <> "", " WHERE " & txtSQL.Text, ""), dbExt2)
         pBar.Minimum = 0
-        pBar.Maximum = CInt(cmdToExecute.ExecuteScalar) + 1
+        pBar.Maximum = CInt(cmdToExecute.ExecuteScalar)
         pBar.Value = 0
 
+        strTabMorti = lstTabella.SelectedItem.ToString
+        AnnoMinM = "9999"
+        AnnoMaxM = "0"
+        ImportatiM = 0
+        Saltati = 0
         cmdToExecute = New OleDbCommand("DELETE FROM tblMorti", db)
         cmdToExecute.ExecuteNonQuery()
 
@@ -148,6 +148,7 @@ CREerr:
         If flgRiga Then Resume erroreRiga
         MsgBox("Errore: " & Err.Description, MsgBoxStyle.Critical)
         pBar.Visible = False
+        lblComment.Text = ""
         Blocca(False)
     End Sub
 
