@@ -102,6 +102,8 @@ Partial Public Class frmImportPop
             If Sesso = "M" Then Sesso = "1"
             If Sesso = "F" Then Sesso = "2"
             If Not (Sesso = "1") And Not (Sesso = "2") Then GoTo erroreRiga
+            ' As in frmImport, the age must be a whole number made of digits only.
+            If Not flgConvLng(CStr(rsExt.GetValue(2))) Then GoTo erroreRiga
             eta = CInt(rsExt.GetValue(2))
             If flgClassi = False Then
                 If eta >= 85 Then
