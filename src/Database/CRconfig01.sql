@@ -68,7 +68,7 @@ INSERT INTO tblTest11 VALUES (2, 'Polmone: percentuale di maschi', 'TO1=''C34'' 
 INSERT INTO tblTest12 VALUES (1, 'Stomaco, maschi: tassi età-specifici', 'TO1=''C16'' AND SES=''1''', 'SES=''1''', NULL, NULL, 5, 0, '0');
 INSERT INTO tblTest12 VALUES (2, 'Mammella, femmine: tassi età-specifici', 'TO1=''C50'' AND SES=''2''', 'SES=''2''', NULL, NULL, 5, 0, '0');
 
-INSERT INTO tblTest13 VALUES (1, 'Tutti i casi: stabilità annuale della verifica microscopica', 'BAS IN (''5'',''6'',''7'')', 'SES IN (''1'',''2'')', NULL, NULL, 5, 0, '0');
+INSERT INTO tblTest13 VALUES (1, 'Colon-retto: stabilità annuale della verifica microscopica', 'TO1 IN (''C18'',''C19'',''C20'') AND BAS IN (''5'',''6'',''7'')', 'TO1 IN (''C18'',''C19'',''C20'')', NULL, NULL, 5, 0, '0');
 INSERT INTO tblTest13 VALUES (2, 'Polmone: stabilità annuale della verifica microscopica', 'TO1=''C34'' AND BAS IN (''5'',''6'',''7'')', 'TO1=''C34''', NULL, NULL, 5, 0, '0');
 
 INSERT INTO tblTest14 VALUES (1, 'Tutti i tumori infantili (0-14 anni)', 'SES IN (''1'',''2'')', 'SES IN (''1'',''2'')', 5, 40, 5, 0, '0');
