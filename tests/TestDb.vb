@@ -1,0 +1,71 @@
+Imports System.IO
+Imports Mono.Data.Sqlite
+
+' Shared by the tests: the two databases built in a temp folder from src/Database/*.sql (a minimal
+' schema while the scripts are missing), opened as Generale.db and Generale.dbCon as Main opens them.
+Friend Module TestDb
+
+    Private Const SchemaDati As String =
+        "CREATE TABLE tblDati (IDC TEXT NOT NULL, SES TEXT, ANN TEXT, TO1 TEXT, TO2 TEXT, MO1 TEXT, MO2 TEXT, BAS TEXT, FAS INTEGER, SOP TEXT, FOL TEXT, GRA TEXT);" &
+        "CREATE TABLE tblMorti (ANN TEXT, SES TEXT, FAS INTEGER, ICD9 TEXT, NUM INTEGER);" &
+        "CREATE TABLE tblPopolazione (ANN TEXT, SES TEXT, FAS INTEGER, NUM INTEGER);"
+    Private Const SchemaConfig As String = "CREATE TABLE cfgConvertiICD10 (ICD10 TEXT, ICD9 TEXT);"
+
+    ''' <summary>A new temp folder, ending with "/".</summary>
+    Function NuovaCartella() As String
+        Dim cartella As String = Path.Combine(Path.GetTempPath(), "CheckSOLVOLIN-test-" & Guid.NewGuid.ToString("N")) & "/"
+        Directory.CreateDirectory(cartella)
+        Return cartella
+    End Function
+
+    ''' <summary>Runs the SQL on the SQLite file, creating it if absent.</summary>
+    Sub EseguiSql(ByVal file As String, ByVal sql As String)
+        Using cn As New SqliteConnection("Data Source=" & file)
+            cn.Open()
+            Using cmd As New SqliteCommand(sql, cn)
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
+    End Sub
+
+    ''' <summary>The first column of every row of the query.</summary>
+    Function Leggi(ByVal file As String, ByVal sql As String) As List(Of Object)
+        Dim righe As New List(Of Object)
+        Using cn As New SqliteConnection("Data Source=" & file & ";FailIfMissing=True")
+            cn.Open()
+            Using cmd As New SqliteCommand(sql, cn), rd As SqliteDataReader = cmd.ExecuteReader()
+                While rd.Read()
+                    righe.Add(rd.GetValue(0))
+                End While
+            End Using
+        End Using
+        Return righe
+    End Function
+
+    ''' <summary>
+    ''' Builds crdata01.mdb and CRconfig01.mdb in a new temp folder, sets Connessione, DirCasi and
+    ''' opens db and dbCon there. Returns the folder.
+    ''' </summary>
+    Function ApriDatabase() As String
+        Dim cartella As String = NuovaCartella()
+        Dim script As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../src/Database/")
+        For Each nome In {"crdata01", "CRconfig01"}
+            Dim sql As String = If(nome = "crdata01", SchemaDati, SchemaConfig)
+            If File.Exists(script & nome & ".sql") Then sql = File.ReadAllText(script & nome & ".sql")
+            EseguiSql(cartella & nome & ".mdb", sql)
+        Next
+        Connessione(0) = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source="
+        Connessione(1) = "Driver={Microsoft Access Driver (*.mdb)};DBQ="
+        Connessione(2) = "Provider=Microsoft.ACE.OLEDB.12.0;Data Source="
+        DirCasi = cartella
+        ' The stand-in's connection type, named through the field: the test project also sees
+        ' System.Data's type of the same name.
+        db = Activator.CreateInstance(GetType(Generale).GetField("db").FieldType)
+        db.ConnectionString = Connessione(2) & cartella & "crdata01.mdb;"
+        db.Open()
+        dbCon = Activator.CreateInstance(GetType(Generale).GetField("dbCon").FieldType)
+        dbCon.ConnectionString = Connessione(2) & cartella & "CRconfig01.mdb;"
+        dbCon.Open()
+        Return cartella
+    End Function
+End Module
