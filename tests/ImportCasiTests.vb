@@ -47,11 +47,6 @@ Public Class ImportCasiTests
         Return cartella
     End Function
 
-    ''' <summary>tblDati as "IDC SES ANN FAS SOP FOL", one string per case, by IDC.</summary>
-    Private Shared Function Dati(ByVal cartella As String) As List(Of Object)
-        Return Leggi(cartella & "crdata01.mdb", "SELECT IDC||' '||SES||' '||ANN||' '||FAS||' '||SOP||' '||FOL FROM tblDati ORDER BY IDC")
-    End Function
-
     <Fact>
     Public Sub Elabora_riempie_tblDati_e_salta_i_casi_errati()
         Dim cartella = Importa(
@@ -86,6 +81,7 @@ Public Class ImportCasiTests
             "('F4','M','1950-01-01','2010-05-02','C16','81403','7','2012-12-01',2,NULL)")
         Assert.Equal({"F1 1 2010 13 1 2013", "F2 1 2010 13 1 2012", "F3 1 2010 13 2 9999", "F4 1 2010 13 1 9999",
                       "S1 1 2010 1 0 2010", "S2 2 2010 1 0 2010", "S3 1 2010 2 0 2010", "S4 2 2010 10 0 2010",
-                      "S5 1 2010 17 0 2010", "S6 1 2010 18 0 2010", "S7 1 2010 18 0 2010"}, Dati(cartella))
+                      "S5 1 2010 17 0 2010", "S6 1 2010 18 0 2010", "S7 1 2010 18 0 2010"},
+                     Leggi(cartella & "crdata01.mdb", "SELECT IDC||' '||SES||' '||ANN||' '||FAS||' '||SOP||' '||FOL FROM tblDati ORDER BY IDC"))
     End Sub
 End Class
