@@ -1136,7 +1136,7 @@ ErrConvDat:
         'registro/ini
         actAuto = My.Settings.Automatico
         actRT = My.Settings.RT
-        actRTS = My.Settings.RT
+        actRTS = My.Settings.RTS
         actCorr = My.Settings.Correzioni
         actCorrV = My.Settings.CorrezioniValore
         actPeso = My.Settings.Peso

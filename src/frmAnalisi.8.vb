@@ -96,7 +96,7 @@ Partial Public Class frmAnalisi
 
                 Pt = Pt + 1
                 PtS = PtS + drMD.GetValue(6)
-                If esecuzione = False Then checkErrG -= 1
+                If esecuzione = False Then checkErr -= 1
 
                 PrintLine(8, "   " & Format(drMD.GetValue(0), "000") & ") " & drMD.GetValue(1) & " (" & IIf(PercCampione <> -1, PercCampione & "%", "n.d.") & " - " & Math.Round(Numeratori(drMD.GetValue(0)) / Denominatori(drMD.GetValue(0)) * 100, 1) & "%)" & " p-value: " & Math.Round(pVal, 3))
                 If Generale.actChiaviL = True Then

@@ -62,8 +62,6 @@ Public Class frmAvanzate
         ' Colon-retto. Empty means a general registry, and actAuto tells which kind.
         If actRTS <> "" Then
 
-            RadioButton1.Checked = True
-
             Select Case actRTS
 
                 Case "1"
@@ -75,6 +73,8 @@ Public Class frmAvanzate
                     cmbRTS.Text = "Colon-retto"
 
             End Select
+
+            RadioButton1.Checked = True
 
         Else
 
