@@ -168,8 +168,6 @@ Public Class frmAvanzate
 
     Private Sub cmbRTS_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbRTS.SelectedIndexChanged
 
-        actRTS = ""
-
         ' The site code is set only while the specialised registry is chosen.
         If cmbRTS.Enabled Then
 
