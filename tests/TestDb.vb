@@ -42,13 +42,18 @@ Friend Module TestDb
         Return righe
     End Function
 
+    ''' <summary>src/Database/, where the two database scripts are.</summary>
+    Function CartellaScript() As String
+        Return Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../src/Database/")
+    End Function
+
     ''' <summary>
     ''' Builds crdata01.mdb and CRconfig01.mdb in a new temp folder, sets Connessione, DirCasi and
     ''' opens db and dbCon there. Returns the folder.
     ''' </summary>
     Function ApriDatabase() As String
         Dim cartella As String = NuovaCartella()
-        Dim script As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../src/Database/")
+        Dim script As String = CartellaScript()
         For Each nome In {"crdata01", "CRconfig01"}
             Dim sql As String = If(nome = "crdata01", SchemaDati, SchemaConfig)
             If File.Exists(script & nome & ".sql") Then sql = File.ReadAllText(script & nome & ".sql")

@@ -1,0 +1,81 @@
+Imports System.IO
+
+' Start (Generale.Main from frmMain's Load) and File > Esci: the program runs in its own process, with a
+' temp HOME holding the databases, on the tests' display; xdotool clicks as a user would.
+Public Class AvvioTests
+
+    Private Shared Function Avvia(ByVal ParamArray database() As String) As Process
+        Dim home = NuovaCartella()
+        Directory.CreateDirectory(home & "CheckSOLVOLIN")
+        For Each nome In database
+            EseguiSql(home & "CheckSOLVOLIN/" & nome & ".mdb", File.ReadAllText(CartellaScript() & nome & ".sql"))
+        Next
+        Dim psi As New ProcessStartInfo("mono", """" & CartellaScript() & "../bin/Debug/net48/CheckSOLVOLIN.exe""") With {.UseShellExecute = False}
+        psi.EnvironmentVariables("HOME") = home
+        Return Process.Start(psi)
+    End Function
+
+    Private Shared Function Xdotool(ByVal argomenti As String) As String
+        Using p = Process.Start(New ProcessStartInfo("xdotool", argomenti) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Dim uscita = p.StandardOutput.ReadToEnd()
+            p.WaitForExit()
+            Return uscita
+        End Using
+    End Function
+
+    ''' <summary>The visible window titled CheckSOLVOLIN, at least as high as given: {id, width, height}.</summary>
+    Private Shared Function Finestra(ByVal altezzaMin As Integer, ByVal altezzaMax As Integer) As Integer()
+        Dim limite = Now.AddSeconds(60)
+        Do While Now < limite
+            For Each id In Xdotool("search --onlyvisible --name ^CheckSOLVOLIN$").Split({vbLf}, StringSplitOptions.RemoveEmptyEntries)
+                Dim g = Xdotool("getwindowgeometry --shell " & id).Split({vbLf}, StringSplitOptions.RemoveEmptyEntries) _
+                    .Where(Function(r) r.Contains("=")).ToDictionary(Function(r) r.Split("="c)(0), Function(r) CInt(r.Split("="c)(1)))
+                If g("HEIGHT") >= altezzaMin AndAlso g("HEIGHT") <= altezzaMax Then Return {CInt(id), g("WIDTH"), g("HEIGHT")}
+            Next
+            Threading.Thread.Sleep(300)
+        Loop
+        Throw New TimeoutException("nessuna finestra CheckSOLVOLIN")
+    End Function
+
+    Private Shared Sub Clicca(ByVal finestra() As Integer, ByVal x As Integer, ByVal y As Integer)
+        Xdotool("mousemove --window " & finestra(0) & " " & x & " " & y & " click 1")
+        Threading.Thread.Sleep(700)
+    End Sub
+
+    <Fact>
+    Public Sub Avvio_apre_i_due_database_o_termina()
+        Using p = Avvia("crdata01", "CRconfig01")
+            Try
+                Finestra(200, 2000)
+                Assert.False(p.HasExited)
+            Finally
+                p.Kill()
+            End Try
+        End Using
+        ' Without crdata01.mdb: "Impossibile connettersi al file ...", and OK ends the program.
+        Using p = Avvia("CRconfig01")
+            Try
+                Dim messaggio = Finestra(60, 150)
+                Assert.False(p.HasExited)
+                Clicca(messaggio, messaggio(1) \ 2, messaggio(2) - 22)
+                Assert.True(p.WaitForExit(15000))
+            Finally
+                If Not p.HasExited Then p.Kill()
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub File_Esci_termina_il_programma()
+        Using p = Avvia("crdata01", "CRconfig01")
+            Try
+                Dim principale = Finestra(200, 2000)
+                Clicca(principale, 30, 14)
+                Clicca(principale, 62, 61)
+                Assert.True(p.WaitForExit(15000))
+            Finally
+                If Not p.HasExited Then p.Kill()
+            End Try
+        End Using
+    End Sub
+End Class
