@@ -62,8 +62,6 @@ Public Class frmAvanzate
         ' Colon-retto. Empty means a general registry, and actAuto tells which kind.
         If actRTS <> "" Then
 
-            RadioButton1.Checked = True
-
             Select Case actRTS
 
                 Case "1"
@@ -75,6 +73,8 @@ Public Class frmAvanzate
                     cmbRTS.Text = "Colon-retto"
 
             End Select
+
+            RadioButton1.Checked = True
 
         Else
 
@@ -167,8 +167,6 @@ Public Class frmAvanzate
     End Sub
 
     Private Sub cmbRTS_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbRTS.SelectedIndexChanged
-
-        actRTS = ""
 
         ' The site code is set only while the specialised registry is chosen.
         If cmbRTS.Enabled Then
