@@ -26,7 +26,6 @@ CREATE TABLE cfgEsitiTest (NTest TEXT, CODRT INTEGER, NCheck INTEGER, Numeratore
 CREATE TABLE cfgRegistri (IDRT INTEGER, Descr TEXT, Italia INTEGER NOT NULL, Nord INTEGER NOT NULL, Centro INTEGER NOT NULL, Sud INTEGER NOT NULL, Auto INTEGER NOT NULL, Ves INTEGER NOT NULL, Enc INTEGER NOT NULL, Mie INTEGER NOT NULL, Cut INTEGER NOT NULL);
 CREATE TABLE cfgConvertiICD10 (ICD10 TEXT, ICD9 TEXT);
 
-
 -- Checks: NCheck, Descrizione, SQLNUM, SQLDEN (conditions on tblDati, or on tblMorti for SQLNUM of tests 07-09),
 -- MinVal, MaxVal (limits of the percentage or rate), Punti, Obbligato (-1 true, 0 false),
 -- Extra ('0' general, '1' breast, '2' colon-rectum registries).
