@@ -1137,7 +1137,7 @@ ErrConvDat:
         'registro/ini
         actAuto = My.Settings.Automatico
         actRT = My.Settings.RT
-        actRTS = My.Settings.RT
+        actRTS = My.Settings.RTS
         actCorr = My.Settings.Correzioni
         actCorrV = My.Settings.CorrezioniValore
         actPeso = My.Settings.Peso
