@@ -7,21 +7,10 @@ Public Class ImportMortPopTests
     Implements IDisposable
 
     Private Shared ReadOnly Impostazioni As Global.CheckSOLVOLIN.My.MySettings = Global.CheckSOLVOLIN.My.MySettings.Default
-    Private ReadOnly cartella As String = Path.Combine(Path.GetTempPath(), "impmp-" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly cartella As String = ApriDatabase()
 
     Public Sub New()
-        Directory.CreateDirectory(cartella)
-        Connessione(0) = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source="
-        Connessione(1) = "Driver={Microsoft Access Driver (*.mdb)};DBQ="
-        Connessione(2) = "Provider=Microsoft.ACE.OLEDB.12.0;Data Source="
-        db = Apri(Crea("crdata01.mdb",
-            "CREATE TABLE tblMorti (ANN TEXT, SES TEXT, FAS INTEGER, ICD9 TEXT, NUM INTEGER)",
-            "CREATE TABLE tblPopolazione (ANN TEXT, SES TEXT, FAS INTEGER, NUM INTEGER)",
-            "INSERT INTO tblMorti VALUES ('1999', '1', 1, '151', 9)",
-            "INSERT INTO tblPopolazione VALUES ('1999', '1', 1, 9)"))
-        dbCon = Apri(Crea("CRconfig01.mdb",
-            "CREATE TABLE cfgConvertiICD10 (ICD10 TEXT, ICD9 TEXT)",
-            "INSERT INTO cfgConvertiICD10 VALUES ('C18', '153'), ('C50', '174')"))
+        Crea("crdata01.mdb", "INSERT INTO tblMorti VALUES ('1999', '1', 1, '151', 9)", "INSERT INTO tblPopolazione VALUES ('1999', '1', 1, 9)")
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -30,31 +19,17 @@ Public Class ImportMortPopTests
         Directory.Delete(cartella, True)
     End Sub
 
-    ''' <summary>Opens a file through the program's own OleDbConnection (the stand-in), as Generale.Main does.</summary>
-    Private Shared Function Apri(file As String) As Object
-        Dim c = Activator.CreateInstance(GetType(frmMain).Assembly.GetType("System.Data.OleDb.OleDbConnection"))
-        c.ConnectionString = Connessione(2) & file & ";"
-        c.Open()
-        Return c
-    End Function
-
-    ''' <summary>Creates an SQLite file in the test folder and runs the statements on it.</summary>
+    ''' <summary>Runs the statements on an SQLite file of the test folder, creating it if absent.</summary>
     Private Function Crea(nome As String, ParamArray sql() As String) As String
-        Dim file = Path.Combine(cartella, nome)
-        Using c As New SqliteConnection("Data Source=" & file)
-            c.Open()
-            For Each s In sql
-                Using cmd As New SqliteCommand(s, c)
-                    cmd.ExecuteNonQuery()
-                End Using
-            Next
-        End Using
-        Return file
+        For Each s In sql
+            EseguiSql(cartella & nome, s)
+        Next
+        Return cartella & nome
     End Function
 
     Private Function Righe(sql As String) As String
         Dim testo As New List(Of String)
-        Using c As New SqliteConnection("Data Source=" & Path.Combine(cartella, "crdata01.mdb"))
+        Using c As New SqliteConnection("Data Source=" & cartella & "crdata01.mdb")
             c.Open()
             Using r = New SqliteCommand(sql, c).ExecuteReader()
                 While r.Read()
