@@ -30,7 +30,7 @@ Public Class AvvioTests
             For Each id In Xdotool("search --onlyvisible --name ^CheckSOLVOLIN$").Split({vbLf}, StringSplitOptions.RemoveEmptyEntries)
                 Dim g = Xdotool("getwindowgeometry --shell " & id).Split({vbLf}, StringSplitOptions.RemoveEmptyEntries) _
                     .Where(Function(r) r.Contains("=")).ToDictionary(Function(r) r.Split("="c)(0), Function(r) CInt(r.Split("="c)(1)))
-                If g("HEIGHT") >= altezzaMin AndAlso g("HEIGHT") <= altezzaMax Then Return {CInt(id), g("WIDTH"), g("HEIGHT")}
+                If g.ContainsKey("HEIGHT") AndAlso g("HEIGHT") >= altezzaMin AndAlso g("HEIGHT") <= altezzaMax Then Return {CInt(id), g("WIDTH"), g("HEIGHT")}
             Next
             Threading.Thread.Sleep(300)
         Loop
@@ -41,6 +41,23 @@ Public Class AvvioTests
         Xdotool("mousemove --window " & finestra(0) & " " & x & " " & y & " click 1")
         Threading.Thread.Sleep(700)
     End Sub
+
+    ''' <summary>
+    ''' Finds the window and clicks its points in turn, again while the program runs: a window may miss
+    ''' the first click.
+    ''' </summary>
+    Private Shared Function CliccaFinoAllUscita(ByVal p As Process, ByVal altezzaMin As Integer, ByVal altezzaMax As Integer,
+                                                ByVal punti As Func(Of Integer(), Integer())) As Boolean
+        For tentativo = 1 To 10
+            Dim trovata = Finestra(altezzaMin, altezzaMax)
+            Dim xy = punti(trovata)
+            For i = 0 To xy.Length - 1 Step 2
+                Clicca(trovata, xy(i), xy(i + 1))
+            Next
+            If p.WaitForExit(2000) Then Return True
+        Next
+        Return False
+    End Function
 
     <Fact>
     Public Sub Avvio_apre_i_due_database_o_termina()
@@ -55,10 +72,10 @@ Public Class AvvioTests
         ' Without crdata01.mdb: "Impossibile connettersi al file ...", and OK ends the program.
         Using p = Avvia("CRconfig01")
             Try
-                Dim messaggio = Finestra(60, 150)
+                ' The message box is lower than the splash (150).
+                Finestra(60, 120)
                 Assert.False(p.HasExited)
-                Clicca(messaggio, messaggio(1) \ 2, messaggio(2) - 22)
-                Assert.True(p.WaitForExit(15000))
+                Assert.True(CliccaFinoAllUscita(p, 60, 120, Function(f) {f(1) \ 2, f(2) - 22}))
             Finally
                 If Not p.HasExited Then p.Kill()
             End Try
@@ -69,10 +86,8 @@ Public Class AvvioTests
     Public Sub File_Esci_termina_il_programma()
         Using p = Avvia("crdata01", "CRconfig01")
             Try
-                Dim principale = Finestra(200, 2000)
-                Clicca(principale, 30, 14)
-                Clicca(principale, 62, 61)
-                Assert.True(p.WaitForExit(15000))
+                Finestra(200, 2000)
+                Assert.True(CliccaFinoAllUscita(p, 200, 2000, Function(f) {30, 14, 62, 61}))
             Finally
                 If Not p.HasExited Then p.Kill()
             End Try
