@@ -7,9 +7,7 @@ Public Class AvvioTests
     Private Shared Function Avvia(ByVal ParamArray database() As String) As Process
         Dim home = NuovaCartella()
         Directory.CreateDirectory(home & "CheckSOLVOLIN")
-        For Each nome In database
-            EseguiSql(home & "CheckSOLVOLIN/" & nome & ".mdb", File.ReadAllText(CartellaScript() & nome & ".sql"))
-        Next
+        CreaDatabase(home & "CheckSOLVOLIN/", database)
         Dim psi As New ProcessStartInfo("mono", """" & CartellaScript() & "../bin/Debug/net48/CheckSOLVOLIN.exe""") With {.UseShellExecute = False}
         psi.EnvironmentVariables("HOME") = home
         Return Process.Start(psi)

@@ -1,15 +1,9 @@
 Imports System.IO
 Imports Mono.Data.Sqlite
 
-' Shared by the tests: the two databases built in a temp folder from src/Database/*.sql (a minimal
-' schema while the scripts are missing), opened as Generale.db and Generale.dbCon as Main opens them.
+' Shared by the tests: the two databases built in a temp folder from src/Database/*.sql, opened as
+' Generale.db and Generale.dbCon as Main opens them.
 Friend Module TestDb
-
-    Private Const SchemaDati As String =
-        "CREATE TABLE tblDati (IDC TEXT NOT NULL, SES TEXT, ANN TEXT, TO1 TEXT, TO2 TEXT, MO1 TEXT, MO2 TEXT, BAS TEXT, FAS INTEGER, SOP TEXT, FOL TEXT, GRA TEXT);" &
-        "CREATE TABLE tblMorti (ANN TEXT, SES TEXT, FAS INTEGER, ICD9 TEXT, NUM INTEGER);" &
-        "CREATE TABLE tblPopolazione (ANN TEXT, SES TEXT, FAS INTEGER, NUM INTEGER);"
-    Private Const SchemaConfig As String = "CREATE TABLE cfgConvertiICD10 (ICD10 TEXT, ICD9 TEXT);"
 
     ''' <summary>A new temp folder, ending with "/".</summary>
     Function NuovaCartella() As String
@@ -47,18 +41,20 @@ Friend Module TestDb
         Return Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../src/Database/")
     End Function
 
+    ''' <summary>Creates each named database (crdata01, CRconfig01) in the folder from its script.</summary>
+    Sub CreaDatabase(ByVal cartella As String, ByVal ParamArray nomi() As String)
+        For Each nome In nomi
+            EseguiSql(cartella & nome & ".mdb", File.ReadAllText(CartellaScript() & nome & ".sql"))
+        Next
+    End Sub
+
     ''' <summary>
     ''' Builds crdata01.mdb and CRconfig01.mdb in a new temp folder, sets Connessione, DirCasi and
     ''' opens db and dbCon there. Returns the folder.
     ''' </summary>
     Function ApriDatabase() As String
         Dim cartella As String = NuovaCartella()
-        Dim script As String = CartellaScript()
-        For Each nome In {"crdata01", "CRconfig01"}
-            Dim sql As String = If(nome = "crdata01", SchemaDati, SchemaConfig)
-            If File.Exists(script & nome & ".sql") Then sql = File.ReadAllText(script & nome & ".sql")
-            EseguiSql(cartella & nome & ".mdb", sql)
-        Next
+        CreaDatabase(cartella, "crdata01", "CRconfig01")
         Connessione(0) = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source="
         Connessione(1) = "Driver={Microsoft Access Driver (*.mdb)};DBQ="
         Connessione(2) = "Provider=Microsoft.ACE.OLEDB.12.0;Data Source="
