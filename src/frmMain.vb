@@ -69,11 +69,11 @@ Friend Class frmMain
 		Dim i As Integer
 		Dim lettera As Integer
 		
-		' Scans backwards for the last backslash and keeps it, so "C:\dati\casi.mdb" gives
-		' "C:\dati\". With no backslash at position 3 or later, lettera stays 0 and the result is
-		' an empty string.
+		' Scans backwards for the last backslash or slash and keeps it, so "C:\dati\casi.mdb" gives
+		' "C:\dati\" and "/home/dati/casi.mdb" gives "/home/dati/". With no backslash or slash at
+		' position 3 or later, lettera stays 0 and the result is an empty string.
 		For i = Len(nFile) To 3 Step -1
-			If Mid(nFile, i, 1) = "\" Then
+			If Mid(nFile, i, 1) = "\" Or Mid(nFile, i, 1) = "/" Then
 				lettera = i
 				Exit For
 			End If

@@ -121,6 +121,7 @@ Public Class GeneraleTests
     Public Sub Cartella_tiene_l_ultima_barra()
         Using f As New frmMain
             Assert.Equal("C:\dati\", f.Cartella("C:\dati\casi.mdb"))
+            Assert.Equal("/home/dati/", f.Cartella("/home/dati/casi.mdb"))
             Assert.Equal("", f.Cartella("casi.mdb"))
         End Using
     End Sub
