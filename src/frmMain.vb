@@ -33,6 +33,7 @@ Friend Class frmMain
 		'-- richiama le Procedure principali
 		'---------------------------------------------------------------------------------------------------------------------
 		Main()
+		AttivaNomiFile()
 	End Sub
 	
 	Private Sub mApri_Click()

@@ -80,6 +80,33 @@ Public Class AvvioTests
         End Using
     End Sub
 
+    ''' <summary>In this process: the main window lists the tables that the settings name, with no dialog opened.</summary>
+    <Fact>
+    Public Sub Avvio_elenca_le_tabelle_importate()
+        Dim documenti = Environment.GetEnvironmentVariable("HOME") & "/CheckSOLVOLIN/"
+        If Directory.Exists(documenti) Then Directory.Delete(documenti, True)
+        Directory.CreateDirectory(documenti)
+        CreaDatabase(documenti, "crdata01", "CRconfig01")
+        Dim impostazioni = Global.CheckSOLVOLIN.My.MySettings.Default
+        impostazioni.Casi_Tabella = "CASI"
+        impostazioni.Casi_AnnoMin = "2018"
+        impostazioni.Casi_AnnoMax = "2022"
+        impostazioni.Decessi_Tabella = "MORTI"
+        impostazioni.Decessi_AnnoMin = "2020"
+        impostazioni.Decessi_AnnoMax = "2020"
+        impostazioni.Popolazione_Tabella = ""
+        Try
+            Using f As New frmMain
+                f.Show()
+                Assert.Equal({"(CASI): CASI (2018 - 2022)", "(DECESSI): MORTI (2020)"}, f.lstFile.Items.Cast(Of String))
+            End Using
+        Finally
+            impostazioni.Reload()
+            db.Close()
+            dbCon.Close()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub File_Esci_termina_il_programma()
         Using p = Avvia("crdata01", "CRconfig01")
