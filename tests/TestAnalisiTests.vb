@@ -97,9 +97,12 @@ Public Class TestAnalisiTests
     ' 02. 3% ill-defined sites passes; C26 at 10% of the digestive tumours fails (right tail) beyond MaxVal 3.
     ' 03. D.C.O. at 7.1% breaks the obligatory MaxVal 5: three times its points off; no D.C.O. among lung cases passes.
     ' 04. Microscopic verification as elsewhere passes (higher is allowed); stomach at 40% fails below MinVal 60.
+    '     Skin baso-squamous carcinomas (100%) and brain (60%) verified as elsewhere pass.
     ' 05. Stomach M8140 as elsewhere passes; small cell lung carcinomas at 40% fail beyond MaxVal 25.
+    '     M9950+ at 20% of the haematological tumours passes.
     ' 06. No M8000 at all passes; lung M8010 at 40% fails beyond MaxVal 20.
-    ' 07. Stomach deaths at 30% of the cases fail below MinVal 40 (three times the points off); lung M/I 85% passes.
+    ' 07. Stomach deaths at 30% of the cases fail below MinVal 40 (three times the points off); lung M/I 85% passes,
+    '     and so does bladder M/I 30%.
     ' 08. A flat stomach M/I passes; a lung M/I rising by 10 points a year fails.
     ' 09. A steady colon-rectum M/I passes; breast M/I jumping to 100% in 2020 fails.
     ' 10. Stomach in men at 18 per 100,000 passes; breast in women at 20 fails below MinVal 50.
@@ -125,24 +128,28 @@ Public Class TestAnalisiTests
         "!!!001) Casi D.C.O. su tutti i casi (7.1% - 1.8%) p-value: 0 *** VALORE FUORI LIMITI ***",
         "   002) Polmone: casi D.C.O. (0% - 3.3%) p-value: 1",
         "Test superati: 1/2 (benchmark: -25/15)")>
-    <InlineData(4, "50 5*BAS=2 19*TO1=C50 1*TO1=C50,BAS=1 4*TO1=C16 6*TO1=C16,BAS=2 15*TO1=C80",
-        "   001) Casi con verifica microscopica su tutti i casi (88% - 83.6%) p-value: 0.29",
+    <InlineData(4, "50 5*BAS=2 19*TO1=C50 1*TO1=C50,BAS=1 4*TO1=C16 6*TO1=C16,BAS=2 15*TO1=C80 10*TO1=C44,MO1=8090 6*TO1=C71 4*TO1=C71,BAS=2",
+        "   001) Casi con verifica microscopica su tutti i casi (86.7% - 83.6%) p-value: 0.472",
         "!!!002) Stomaco: casi con verifica microscopica (40% - 82.1%) p-value: 0.004 *** VALORE FUORI LIMITI ***",
         "   003) Mammella: casi con verifica microscopica (95% - 94.1%) p-value: 0.996",
         "   004) Colon-retto: casi con verifica microscopica (90.9% - 91.2%) p-value: 0.816",
-        "Test superati: 3/4 (benchmark: 15/25)")>
-    <InlineData(5, "4*TO1=C16 6*TO1=C16,MO1=8144 8*TO1=C34,MO1=8041 12*TO1=C34,MO1=8140",
+        "   005) Cute: carcinomi baso-squamocellulari (M8070, M8090) con verifica microscopica (100% - 97.6%) p-value: 0.993",
+        "   006) Encefalo e SNC (C70-C72): casi con verifica microscopica (60% - 61.4%) p-value: 1",
+        "Test superati: 5/6 (benchmark: 25/35)")>
+    <InlineData(5, "4*TO1=C16 6*TO1=C16,MO1=8144 8*TO1=C34,MO1=8041 12*TO1=C34,MO1=8140 3*MO1=9989 12*MO1=9823",
         "   001) Stomaco: adenocarcinomi NAS (M8140) (40% - 39.7%) p-value: 0.999",
         "!!!002) Polmone: carcinomi a piccole cellule (M8041) (40% - 12.4%) p-value: 0.002 *** VALORE FUORI LIMITI ***",
-        "Test superati: 1/2 (benchmark: 0/10)")>
+        "   003) Emolinfopoietici: neoplasie mieloproliferative e mielodisplastiche (M9950+) (20% - 18%) p-value: 0.743",
+        "Test superati: 2/3 (benchmark: 5/15)")>
     <InlineData(6, "50 8*TO1=C34,MO1=8010 12*TO1=C34",
         "   001) Tumori maligni NAS (M8000, M8001) su tutti i casi (0% - 3.5%) p-value: 0.959",
         "!!!002) Polmone: carcinomi NAS (M8010) (40% - 8.9%) p-value: 0 *** VALORE FUORI LIMITI ***",
         "Test superati: 1/2 (benchmark: 0/10)")>
-    <InlineData(7, "60*TO1=C16 M18*ICD9=151 20*TO1=C34 M17*ICD9=162",
+    <InlineData(7, "60*TO1=C16 M18*ICD9=151 20*TO1=C34 M17*ICD9=162 20*TO1=C67 M6*ICD9=188",
         "!!!001) Stomaco: rapporto mortalità/incidenza (30% - 65.5%) p-value: 0.003 *** VALORE FUORI LIMITI ***",
         "   002) Polmone: rapporto mortalità/incidenza (85% - 83.4%) p-value: 1",
-        "Test superati: 1/2 (benchmark: -20/20)")>
+        "   003) Vescica: rapporto mortalità/incidenza (30% - 30.3%) p-value: 0.997",
+        "Test superati: 2/3 (benchmark: -10/30)")>
     <InlineData(8, "10*TO1=C16,ANN=* M3*ICD9=151,ANN=* 10*TO1=C34,ANN=* M5*ICD9=162,ANN=2018 M6*ICD9=162,ANN=2019 M7*ICD9=162,ANN=2020 M8*ICD9=162,ANN=2021 M9*ICD9=162,ANN=2022",
         "   001) Stomaco: trend del rapporto M/I ( 30%  30%  30%  30%  30% )",
         "!!!002) Polmone: trend del rapporto M/I ( 50%  60%  70%  80%  90% )",
@@ -213,5 +220,19 @@ Public Class TestAnalisiTests
         Assert.Equal("   001) Stomaco, maschi: tasso standardizzato (x 100.000) (18 - 18.57)", Analisi(10)(0))
         Assert.Equal("   001) Stomaco, maschi: tasso standardizzato (x 100.000) (18 - 18.6)", Analisi(10, "REGISTRO A")(0))
         Assert.Equal("   001) Stomaco, maschi: tasso standardizzato (x 100.000) (18 - 17.62)", Analisi(10, zona:="Sud")(0))
+    End Sub
+
+    <Fact>
+    Public Sub Ogni_esclusione_toglie_solo_il_suo_controllo()
+        ' The checks that the exclusions of frmAvanzate drop (Extra C, E, V, M), in the order of the flags below.
+        Dim controlli = {"005) Cute:", "006) Encefalo", "003) Vescica:", "003) Emolinfopoietici:"}
+        ' 0 to 3 ticks one exclusion, 4 none.
+        For escluso = 0 To 4
+            actEsclC = (escluso = 0) : actEsclE = (escluso = 1) : actEsclV = (escluso = 2) : actEsclM = (escluso = 3)
+            Dim report = String.Join(vbLf, {4, 7, 5}.SelectMany(Function(n) Analisi(n)))
+            For i = 0 To 3
+                Assert.Equal(i <> escluso, report.Contains(controlli(i)))
+            Next
+        Next
     End Sub
 End Class

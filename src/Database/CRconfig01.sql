@@ -28,7 +28,8 @@ CREATE TABLE cfgConvertiICD10 (ICD10 TEXT, ICD9 TEXT);
 
 -- Checks: NCheck, Descrizione, SQLNUM, SQLDEN (conditions on tblDati, or on tblMorti for SQLNUM of tests 07-09),
 -- MinVal, MaxVal (limits of the percentage or rate), Punti, Obbligato (-1 true, 0 false),
--- Extra ('0' general, '1' breast, '2' colon-rectum registries).
+-- Extra ('0' general, '1' breast, '2' colon-rectum registries; 'C', 'E', 'V', 'M' dropped by the exclusions of
+-- skin baso-squamous carcinomas, non-infiltrating CNS tumours, non-infiltrating bladder tumours, M9950+).
 INSERT INTO tblTest01 VALUES (1, 'Stomaco: sottosede non specificata (C16.9)', 'TO1=''C16'' AND TO2=''9''', 'TO1=''C16''', 0, 40, 5, 0, '0');
 INSERT INTO tblTest01 VALUES (2, 'Colon: sottosede non specificata (C18.9)', 'TO1=''C18'' AND TO2=''9''', 'TO1=''C18''', 0, 30, 5, 0, '0');
 
@@ -42,15 +43,19 @@ INSERT INTO tblTest04 VALUES (1, 'Casi con verifica microscopica su tutti i casi
 INSERT INTO tblTest04 VALUES (2, 'Stomaco: casi con verifica microscopica', 'TO1=''C16'' AND BAS IN (''5'',''6'',''7'')', 'TO1=''C16''', 60, 100, 5, 0, '0');
 INSERT INTO tblTest04 VALUES (3, 'Mammella: casi con verifica microscopica', 'TO1=''C50'' AND BAS IN (''5'',''6'',''7'')', 'TO1=''C50''', 85, 100, 5, 0, '1');
 INSERT INTO tblTest04 VALUES (4, 'Colon-retto: casi con verifica microscopica', 'TO1 IN (''C18'',''C19'',''C20'') AND BAS IN (''5'',''6'',''7'')', 'TO1 IN (''C18'',''C19'',''C20'')', 80, 100, 5, 0, '2');
+INSERT INTO tblTest04 VALUES (5, 'Cute: carcinomi baso-squamocellulari (M8070, M8090) con verifica microscopica', 'TO1=''C44'' AND MO1 IN (''8070'',''8090'') AND BAS IN (''5'',''6'',''7'')', 'TO1=''C44'' AND MO1 IN (''8070'',''8090'')', 90, 100, 5, 0, 'C');
+INSERT INTO tblTest04 VALUES (6, 'Encefalo e SNC (C70-C72): casi con verifica microscopica', 'TO1 IN (''C70'',''C71'',''C72'') AND BAS IN (''5'',''6'',''7'')', 'TO1 IN (''C70'',''C71'',''C72'')', 40, 100, 5, 0, 'E');
 
 INSERT INTO tblTest05 VALUES (1, 'Stomaco: adenocarcinomi NAS (M8140)', 'TO1=''C16'' AND MO1=''8140''', 'TO1=''C16''', 20, 70, 5, 0, '0');
 INSERT INTO tblTest05 VALUES (2, 'Polmone: carcinomi a piccole cellule (M8041)', 'TO1=''C34'' AND MO1=''8041''', 'TO1=''C34''', 5, 25, 5, 0, '0');
+INSERT INTO tblTest05 VALUES (3, 'Emolinfopoietici: neoplasie mieloproliferative e mielodisplastiche (M9950+)', 'MO1 LIKE ''995%'' OR MO1 LIKE ''996%'' OR MO1 LIKE ''997%'' OR MO1 LIKE ''998%'' OR MO1 LIKE ''999%''', 'MO1 LIKE ''959%'' OR MO1 LIKE ''96%'' OR MO1 LIKE ''97%'' OR MO1 LIKE ''98%'' OR MO1 LIKE ''99%''', 5, 40, 5, 0, 'M');
 
 INSERT INTO tblTest06 VALUES (1, 'Tumori maligni NAS (M8000, M8001) su tutti i casi', 'MO1 IN (''8000'',''8001'')', 'SES IN (''1'',''2'')', 0, 10, 5, 0, '0');
 INSERT INTO tblTest06 VALUES (2, 'Polmone: carcinomi NAS (M8010)', 'TO1=''C34'' AND MO1=''8010''', 'TO1=''C34''', 0, 20, 5, 0, '0');
 
 INSERT INTO tblTest07 VALUES (1, 'Stomaco: rapporto mortalità/incidenza', 'ICD9=''151''', 'TO1=''C16''', 40, 100, 10, 0, '0');
 INSERT INTO tblTest07 VALUES (2, 'Polmone: rapporto mortalità/incidenza', 'ICD9=''162''', 'TO1 IN (''C33'',''C34'')', 50, 110, 10, 0, '0');
+INSERT INTO tblTest07 VALUES (3, 'Vescica: rapporto mortalità/incidenza', 'ICD9=''188''', 'TO1=''C67''', 15, 60, 10, 0, 'V');
 
 INSERT INTO tblTest08 VALUES (1, 'Stomaco: trend del rapporto M/I', 'ICD9=''151''', 'TO1=''C16''', NULL, NULL, 5, 0, '0');
 INSERT INTO tblTest08 VALUES (2, 'Polmone: trend del rapporto M/I', 'ICD9=''162''', 'TO1 IN (''C33'',''C34'')', NULL, NULL, 5, 0, '0');
@@ -107,12 +112,16 @@ INSERT INTO cfgEsitiTest VALUES ('04', 1, 1, 10200, 12000, NULL, NULL), ('04', 2
 INSERT INTO cfgEsitiTest VALUES ('04', 1, 2, 320, 380, NULL, NULL), ('04', 2, 2, 345, 420, NULL, NULL), ('04', 3, 2, 240, 300, NULL, NULL);
 INSERT INTO cfgEsitiTest VALUES ('04', 1, 3, 1850, 1950, NULL, NULL), ('04', 2, 3, 2100, 2230, NULL, NULL), ('04', 3, 3, 1380, 1480, NULL, NULL);
 INSERT INTO cfgEsitiTest VALUES ('04', 1, 4, 1200, 1300, NULL, NULL), ('04', 2, 4, 1350, 1480, NULL, NULL), ('04', 3, 4, 900, 1000, NULL, NULL);
+INSERT INTO cfgEsitiTest VALUES ('04', 1, 5, 2890, 2950, NULL, 'C'), ('04', 2, 5, 3380, 3460, NULL, 'C'), ('04', 3, 5, 2140, 2200, NULL, 'C');
+INSERT INTO cfgEsitiTest VALUES ('04', 1, 6, 180, 300, NULL, 'E'), ('04', 2, 6, 215, 340, NULL, 'E'), ('04', 3, 6, 140, 230, NULL, 'E');
 INSERT INTO cfgEsitiTest VALUES ('05', 1, 1, 150, 380, NULL, NULL), ('05', 2, 1, 160, 420, NULL, NULL), ('05', 3, 1, 125, 300, NULL, NULL);
 INSERT INTO cfgEsitiTest VALUES ('05', 1, 2, 190, 1500, NULL, NULL), ('05', 2, 2, 200, 1700, NULL, NULL), ('05', 3, 2, 140, 1100, NULL, NULL);
+INSERT INTO cfgEsitiTest VALUES ('05', 1, 3, 300, 1700, NULL, 'M'), ('05', 2, 3, 360, 1950, NULL, 'M'), ('05', 3, 3, 240, 1350, NULL, 'M');
 INSERT INTO cfgEsitiTest VALUES ('06', 1, 1, 360, 12000, NULL, NULL), ('06', 2, 1, 490, 14000, NULL, NULL), ('06', 3, 1, 360, 9000, NULL, NULL);
 INSERT INTO cfgEsitiTest VALUES ('06', 1, 2, 120, 1500, NULL, NULL), ('06', 2, 2, 150, 1700, NULL, NULL), ('06', 3, 2, 110, 1100, NULL, NULL);
 INSERT INTO cfgEsitiTest VALUES ('07', 1, 1, 250, 380, NULL, NULL), ('07', 2, 1, 270, 420, NULL, NULL), ('07', 3, 1, 200, 300, NULL, NULL);
 INSERT INTO cfgEsitiTest VALUES ('07', 1, 2, 1250, 1500, NULL, NULL), ('07', 2, 2, 1400, 1700, NULL, NULL), ('07', 3, 2, 930, 1100, NULL, NULL);
+INSERT INTO cfgEsitiTest VALUES ('07', 1, 3, 330, 1100, NULL, 'V'), ('07', 2, 3, 380, 1250, NULL, 'V'), ('07', 3, 3, 260, 850, NULL, 'V');
 INSERT INTO cfgEsitiTest VALUES ('10', 1, 1, NULL, NULL, 18.5, NULL), ('10', 2, 1, NULL, NULL, 21.0, NULL), ('10', 3, 1, NULL, NULL, 16.2, NULL);
 INSERT INTO cfgEsitiTest VALUES ('10', 1, 2, NULL, NULL, 125.0, NULL), ('10', 2, 2, NULL, NULL, 118.4, NULL), ('10', 3, 2, NULL, NULL, 110.7, NULL);
 INSERT INTO cfgEsitiTest VALUES ('11', 1, 1, 225, 380, NULL, NULL), ('11', 2, 1, 245, 420, NULL, NULL), ('11', 3, 1, 180, 300, NULL, NULL);

@@ -15,9 +15,10 @@ INSERT INTO cfgTestInterpretazioni VALUES ('01', 1, 'A', 'COD', 100, NULL, NULL,
 INSERT INTO cfgTestInterpretazioni VALUES ('02', 1, 'A', 'COD', 100, NULL, NULL, NULL), ('02', 2, 'A', 'COD', 100, NULL, NULL, NULL);
 INSERT INTO cfgTestInterpretazioni VALUES ('03', 1, 'A', 'BAS', 100, NULL, NULL, NULL), ('03', 1, 'C', 'BAS', 100, NULL, NULL, NULL), ('03', 2, 'A', 'BAS', 100, NULL, NULL, NULL), ('03', 2, 'C', 'BAS', 100, NULL, NULL, NULL);
 INSERT INTO cfgTestInterpretazioni VALUES ('04', 1, 'A', 'BAS', 100, NULL, NULL, NULL), ('04', 1, 'C', 'BAS', 100, NULL, NULL, NULL), ('04', 2, 'A', 'BAS', 100, NULL, NULL, NULL), ('04', 2, 'C', 'BAS', 100, NULL, NULL, NULL), ('04', 3, 'A', 'BAS', 100, NULL, NULL, NULL), ('04', 3, 'C', 'BAS', 100, NULL, NULL, NULL), ('04', 4, 'A', 'BAS', 100, NULL, NULL, NULL), ('04', 4, 'C', 'BAS', 100, NULL, NULL, NULL);
-INSERT INTO cfgTestInterpretazioni VALUES ('05', 1, 'A', 'COD', 100, NULL, NULL, NULL), ('05', 2, 'A', 'COD', 100, NULL, NULL, NULL);
+INSERT INTO cfgTestInterpretazioni VALUES ('04', 5, 'A', 'BAS', 100, NULL, NULL, NULL), ('04', 5, 'C', 'BAS', 100, NULL, NULL, NULL), ('04', 6, 'A', 'BAS', 100, NULL, NULL, NULL), ('04', 6, 'C', 'BAS', 100, NULL, NULL, NULL);
+INSERT INTO cfgTestInterpretazioni VALUES ('05', 1, 'A', 'COD', 100, NULL, NULL, NULL), ('05', 2, 'A', 'COD', 100, NULL, NULL, NULL), ('05', 3, 'A', 'COD', 100, NULL, NULL, NULL);
 INSERT INTO cfgTestInterpretazioni VALUES ('06', 1, 'A', 'COD', 100, NULL, NULL, NULL), ('06', 2, 'A', 'COD', 100, NULL, NULL, NULL);
-INSERT INTO cfgTestInterpretazioni VALUES ('07', 1, 'C', 'MOR', 100, NULL, NULL, NULL), ('07', 2, 'C', 'MOR', 100, NULL, NULL, NULL);
+INSERT INTO cfgTestInterpretazioni VALUES ('07', 1, 'C', 'MOR', 100, NULL, NULL, NULL), ('07', 2, 'C', 'MOR', 100, NULL, NULL, NULL), ('07', 3, 'C', 'MOR', 100, NULL, NULL, NULL);
 INSERT INTO cfgTestInterpretazioni VALUES ('08', 1, 'C', 'MOR', 100, NULL, NULL, NULL), ('08', 2, 'C', 'MOR', 100, NULL, NULL, NULL);
 INSERT INTO cfgTestInterpretazioni VALUES ('09', 1, 'C', 'MOR', 100, NULL, NULL, NULL), ('09', 2, 'C', 'MOR', 100, NULL, NULL, NULL);
 INSERT INTO cfgTestInterpretazioni VALUES ('10', 1, 'C', 'INC', 100, NULL, NULL, NULL), ('10', 2, 'C', 'INC', 100, NULL, NULL, NULL);
