@@ -107,6 +107,27 @@ Public Class AvvioTests
         End Try
     End Sub
 
+    ''' <summary>A setting still on its default keeps its value through a save, so the next start reads it.</summary>
+    <Fact>
+    Public Sub Le_impostazioni_predefinite_restano_dopo_il_salvataggio()
+        Dim impostazioni = Global.CheckSOLVOLIN.My.MySettings.Default
+        Dim cancella = Sub()
+                           For Each f In Directory.GetFiles(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "user.config", SearchOption.AllDirectories)
+                               If f.Contains("/CheckSOLVOLIN.Tests_") Then File.Delete(f)
+                           Next
+                           impostazioni.Reload()
+                       End Sub
+        cancella()
+        Try
+            Assert.Equal("0", impostazioni.Automatico)
+            impostazioni.Save()
+            impostazioni.Reload()
+            Assert.Equal("0", impostazioni.Automatico)
+        Finally
+            cancella()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub File_Esci_termina_il_programma()
         Using p = Avvia("crdata01", "CRconfig01")
