@@ -111,9 +111,10 @@ Public Class AvvioTests
     <Fact>
     Public Sub Le_impostazioni_predefinite_restano_dopo_il_salvataggio()
         Dim impostazioni = Global.CheckSOLVOLIN.My.MySettings.Default
+        Dim cartella = Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData)
         Dim cancella = Sub()
-                           Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData))
-                           For Each f In Directory.GetFiles(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "user.config", SearchOption.AllDirectories)
+                           Directory.CreateDirectory(cartella)
+                           For Each f In Directory.GetFiles(cartella, "user.config", SearchOption.AllDirectories)
                                If f.Contains("/CheckSOLVOLIN.Tests_") Then File.Delete(f)
                            Next
                            impostazioni.Reload()
