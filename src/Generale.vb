@@ -1002,11 +1002,12 @@ ERRORE:
     Public Function ConvertiICD10(ByVal ICD10 As String) As String
         Dim strICD9 As String = "XXX"
         Dim cmd As OleDbCommand
+        Dim reader As OleDbDataReader = Nothing
 
         Try
             cmd = New OleDbCommand("SELECT ICD9 FROM cfgConvertiICD10 WHERE ICD10=?", dbCon)
             cmd.Parameters.AddWithValue("@ICD10", ICD10)
-            Dim reader As OleDbDataReader = cmd.ExecuteReader()
+            reader = cmd.ExecuteReader()
             If reader.Read() Then
                 strICD9 = reader.GetString(0)
                 reader.Close()
@@ -1026,7 +1027,7 @@ ERRORE:
                 End If
             End If
         Catch ex As Exception
-
+            If Not reader Is Nothing Then reader.Close()
         End Try
         Return strICD9
     End Function

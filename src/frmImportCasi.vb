@@ -178,6 +178,16 @@ Partial Public Class frmImport
         System.Windows.Forms.Application.DoEvents()
         If pBar.Maximum = 1 Then
             MsgBox("la tabella " & lstTabella.SelectedItem.ToString & " non sembra avere record.", MsgBoxStyle.Critical)
+            bFine.Text = "Elabora"
+            For i = 0 To 9
+                cmbImporta(i).Enabled = True
+            Next i
+            Command2.Enabled = True
+            If txtSQL.Visible = True Then
+                txtSQL.Enabled = True
+            End If
+            bEsci.Enabled = True
+            bIndietro.Enabled = True
             Exit Sub
 
         End If
@@ -193,6 +203,7 @@ Partial Public Class frmImport
         Else
             MaxVal = Nothing
         End If
+        rdExt.Close()
         ' The type of the age/birth column is decided once, from its maximum over the whole table
         ' and without the user filter. A date means birth dates, so age is computed per row from
         ' the birth and diagnosis dates.
@@ -368,11 +379,11 @@ NextTime:
                     If flgConvLng(CStr(rsExt.GetValue(7))) Then
 
                         ' Whole years of follow-up are taken from the month count, truncated: 30
-                        ' months gives 2.
+                        ' months gives 2. The months left over are added as a fraction of a year.
                         i_4 = Fix(rsExt.GetValue(7) / 12)
                         Fine = CLng(AnnoRif) + i_4
                         Fine = Fine + Month(rsExt.GetValue(3)) / 12
-                        Fine = Fine + rsExt.GetValue(7) - i_4
+                        Fine = Fine + (rsExt.GetValue(7) - i_4 * 12) / 12
                         MyDate = CStr(Fix(Fine))
                     Else
                         tick = "Campo data follow-up non valido: " & rsExt.GetValue(7)
@@ -444,6 +455,7 @@ loopFinale:
             ' by a nested bFine_Click, which puts the text back to "Elabora", and this check then
             ' ends the loop. Rows already inserted stay in tblDati.
             If bFine.Text = "Elabora" Then
+                rsExt.Close()
                 pBar.Visible = False
                 lblComment.Text = ""
                 bEsci.Enabled = True
@@ -452,6 +464,7 @@ loopFinale:
             End If
 
         Loop
+        rsExt.Close()
 
         bEsci.Enabled = True
         bEsci.Focus()
@@ -472,6 +485,7 @@ CREerr:
             If MsgBox("Errore nella sintassi SQL: " & Chr(13) & Err.Description & Chr(13) & "riprovare?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                 Resume
             End If
+            If Not rsExt Is Nothing Then rsExt.Close()
             My.Settings.Casi_AnnoMin = "9999"
             My.Settings.Casi_AnnoMax = "0"
             bFine.Text = "Elabora"
@@ -495,6 +509,7 @@ CREerr:
                 Resume
             End If
         End If
+        If Not rsExt Is Nothing Then rsExt.Close()
         My.Settings.Casi_AnnoMin = "9999"
         My.Settings.Casi_AnnoMax = "0"
         bFine.Text = "Elabora"
@@ -686,6 +701,7 @@ CREerr:
                     dbExt2.ConnectionString = Connessione(1) & FileCasi & ";"
                 Else
                     MsgBox("Impossibile connettersi al file " & FileCasi, MsgBoxStyle.Critical)
+                    flgErrore = True
                     Exit Sub
                 End If
             End If

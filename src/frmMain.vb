@@ -44,6 +44,8 @@ Friend Class frmMain
 		'Opzione sulla visualizzazione dei file analizzabili
         ConFinDiaOpen.Filter = "File dei casi|*.mdb;*.accdb"
 		'visualizzo lo schermo
+		' Emptied first: a cancelled dialog keeps the name chosen in an earlier import.
+		ConFinDiaOpen.FileName = ""
 		ConFinDiaOpen.ShowDialog()
 		
 		If ConFinDiaOpen.FileName <> "" Then
@@ -91,6 +93,7 @@ Friend Class frmMain
 		'Opzione sulla visualizzazione dei file analizzabili
         ConFinDiaOpen.Filter = "File dei decessi|*.mdb;*.accdb"
 		'visualizzo lo schermo
+		ConFinDiaOpen.FileName = ""
 		ConFinDiaOpen.ShowDialog()
 		
 		If ConFinDiaOpen.FileName <> "" Then
@@ -116,8 +119,8 @@ mMort:
 	End Sub
 	
 	Public Sub mGuida_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mGuida.Click
-		' The relative name is resolved against the current working directory.
-		System.Diagnostics.Process.Start("CheckSOLVOLIN.chm")
+		' The help file is looked for in the program's folder, whatever the working directory.
+		System.Diagnostics.Process.Start(System.IO.Path.Combine(My.Application.Info.DirectoryPath, "CheckSOLVOLIN.chm"))
 	End Sub
 	
 	Public Sub mInfCheckRT_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mInfCheckRT.Click
@@ -144,6 +147,7 @@ mMort:
 		'Opzione sulla visualizzazione dei file analizzabili
         ConFinDiaOpen.Filter = "File della popolazione|*.mdb;*.accdb"
 		'visualizzo lo schermo
+		ConFinDiaOpen.FileName = ""
 		ConFinDiaOpen.ShowDialog()
 		
 		If ConFinDiaOpen.FileName <> "" Then

@@ -10,15 +10,16 @@ Public Class ImportCasiTests
 
     ''' <summary>
     ''' Writes the rows into table CASI of a new cases file, runs frmImport on it as a user would
-    ''' answering "Importazione terminata!" (Dialoghi.Messaggi). Returns the databases' folder.
+    ''' answering "Importazione terminata!" (Dialoghi.Messaggi), with the SQL filter if one is given.
+    ''' Returns the databases' folder.
     ''' </summary>
-    Private Shared Function Importa(ByVal righe As String) As String
+    Private Shared Function Importa(ByVal righe As String, Optional ByVal filtro As String = "", Optional ByVal followUp As String = "DATE") As String
         Dim cultura = Thread.CurrentThread.CurrentCulture
         Thread.CurrentThread.CurrentCulture = New CultureInfo("it-IT")
         Dim cartella = ApriDatabase()
         FileCasi = cartella & "casi.mdb"
         EseguiSql(FileCasi, "CREATE TABLE altro (X TEXT); CREATE TABLE casi (ID TEXT, SESSO TEXT, NASCITA DATE, DIAGNOSI TEXT," &
-                  " TOPOGRAFIA TEXT, MORFOLOGIA TEXT, BASE TEXT, FOLLOWUP DATE, VITA INTEGER, GRADING TEXT);" &
+                  " TOPOGRAFIA TEXT, MORFOLOGIA TEXT, BASE TEXT, FOLLOWUP " & followUp & ", VITA INTEGER, GRADING TEXT);" &
                   "INSERT INTO casi (" & Colonne & ") VALUES " & righe)
         Try
             Using frm As New frmImport
@@ -36,9 +37,16 @@ Public Class ImportCasiTests
                     combo(i).Text = nomi(i)
                 Next
                 Assert.True(frm.bFine.Enabled)
+                If filtro <> "" Then
+                    frm.Command2.PerformClick()
+                    frm.txtSQL.Text = filtro
+                End If
                 Dim t = Rispondi(Premi("OK"))
                 frm.bFine.PerformClick()
                 t.Dispose()
+                ' However the run ended, the form can be left; a run that found no rows also unlocks the columns.
+                Assert.Equal({"Elabora", "True"}, {frm.bFine.Text, CStr(frm.bEsci.Enabled)})
+                If filtro <> "" Then Assert.True(combo(0).Enabled)
                 frm.bEsci.PerformClick()
             End Using
         Finally
@@ -83,5 +91,23 @@ Public Class ImportCasiTests
                       "S1 1 2010 1 0 2010", "S2 2 2010 1 0 2010", "S3 1 2010 2 0 2010", "S4 2 2010 10 0 2010",
                       "S5 1 2010 17 0 2010", "S6 1 2010 18 0 2010", "S7 1 2010 18 0 2010"},
                      Leggi(cartella & "crdata01.mdb", "SELECT IDC||' '||SES||' '||ANN||' '||FAS||' '||SOP||' '||FOL FROM tblDati ORDER BY IDC"))
+    End Sub
+
+    <Fact>
+    Public Sub Follow_up_in_mesi_dalla_diagnosi()
+        ' 30 months from May 2010 end in November 2012, 11 months in April 2011, 0 months in May 2010.
+        Dim cartella = Importa(
+            "('M1','M','1950-01-01','2010-05-02','C16','81403','7','30',1,NULL)," &
+            "('M2','M','1950-01-01','2010-05-02','C16','81403','7','11',1,NULL)," &
+            "('M3','M','1950-01-01','2010-05-02','C16','81403','7','0',1,NULL)", followUp:="TEXT")
+        Assert.Equal({"M1 1 2012", "M2 0 2011", "M3 0 2010"},
+                     Leggi(cartella & "crdata01.mdb", "SELECT IDC||' '||SOP||' '||FOL FROM tblDati ORDER BY IDC"))
+    End Sub
+
+    <Fact>
+    Public Sub Un_filtro_senza_righe_non_importa_nulla()
+        Dim cartella = Importa(String.Join(",", From id In {"A1", "A2", "A3"} Select $"('{id}','M','1950-03-15','2010-05-02','C509','81403','7','2011-06-10',1,'2')"), "ID = 'nessuno'")
+        Assert.Equal({"la tabella CASI non sembra avere record."}, Messaggi)
+        Assert.Empty(Leggi(cartella & "crdata01.mdb", "SELECT IDC FROM tblDati"))
     End Sub
 End Class

@@ -1,4 +1,4 @@
-' The jobs of the main window that need no database: the Fisher calculator and the about box.
+' The jobs of the main window that need no database: the Fisher calculator, the about box and a cancelled file dialog.
 Public Class MainWindowTests
 
     <Fact>
@@ -36,5 +36,30 @@ Public Class MainWindowTests
             t.Dispose()
             Assert.Equal("Informazioni su CheckSOLVOLIN|Controllo della qualità dei dati di un registro tumori", aperta)
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub Un_file_annullato_non_apre_alcuna_importazione()
+        Dim cartella = ApriDatabase()
+        Try
+            Using f As New frmMain
+                For Each bottone In {f.bImpC, f.bImpM, f.bImpP}
+                    ' The name an earlier import chose stays in the dialog: a cancel must not import it again.
+                    f.ConFinDiaOpen.FileName = cartella & "crdata01.mdb"
+                    Dim aperte As New List(Of String)
+                    Dim t = Rispondi(Premi("Cancel"), Sub(frm)
+                                                          aperte.Add(frm.Text)
+                                                          frm.Close()
+                                                      End Sub)
+                    bottone.PerformClick()
+                    t.Dispose()
+                    Assert.Empty(aperte)
+                Next
+            End Using
+        Finally
+            db.Close()
+            dbCon.Close()
+            IO.Directory.Delete(cartella, True)
+        End Try
     End Sub
 End Class
