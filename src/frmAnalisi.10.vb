@@ -192,6 +192,8 @@ Partial Public Class frmAnalisi
 
 errTest09:
         If ErrGest("errTest09") Then Resume
+        FileClose(8)
+        If Not dbRead Is Nothing Then dbRead.Close()
 
         Test09 = False
     End Function

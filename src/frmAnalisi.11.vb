@@ -260,6 +260,8 @@ errTest08:
             ' Resume reruns the statement that failed.
             Resume
         End If
+        FileClose(8)
+        If Not RRT08Rd Is Nothing Then RRT08Rd.Close()
         Test08 = False
     End Function
 

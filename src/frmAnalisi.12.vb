@@ -115,8 +115,8 @@ Partial Public Class frmAnalisi
             For i = 1 To 18
                 TassoStd = ErroreStd(i) + TassoStd
                 ' Variance term, cases·w²/pop², scaled by 10^10, so the square root at 131 is the
-                ' standard error per 100000.
-                TassoStdPerc(i) = TassoStdPerc(i) * PopStd(i) ^ 2 / PopolazioneSOAS(i) * 100000
+                ' standard error per 100000. A band without population adds nothing.
+                If PopolazioneSOAS(i) Then TassoStdPerc(i) = TassoStdPerc(i) * PopStd(i) ^ 2 / PopolazioneSOAS(i) * 100000
                 Tasso1 = Tasso1 + TassoStdPerc(i)
             Next i
             ' Direct standardisation: total expected cases over total standard weight, per 100000.
@@ -172,7 +172,7 @@ Partial Public Class frmAnalisi
                     ScriviChiaviL(rss.GetValue(0), Format(j, "00"), "C", rss.GetValue(6), rss.GetValue(6))
                 End If
             ElseIf TassiStd(CInt(rss.GetValue(0))) - 2.58 * ErroriStd(CInt(rss.GetValue(0))) <= DataF _
-                And TassiStd(CInt(rss.GetValue(0))) - 2.58 * ErroriStd(CInt(rss.GetValue(0))) >= DataI Then
+                And TassiStd(CInt(rss.GetValue(0))) + 2.58 * ErroriStd(CInt(rss.GetValue(0))) >= DataI Then
                 ' Sufficiente
                 Punti = Punti + Fix(rss.GetValue(6) / 2) - IIf(errStd, 0, rss.GetValue(6))
                 NTestSup = NTestSup + 1
@@ -218,6 +218,8 @@ GestErrore:
         ' ErrGest decides whether to retry the failing statement; otherwise the check reports
         ' False.
         If ErrGest("errTest10") Then Resume
+        FileClose(8)
+        If Not rss Is Nothing Then rss.Close()
         Test10 = False
     End Function
 End Class

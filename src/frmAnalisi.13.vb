@@ -166,6 +166,8 @@ errTest11:
             ' Resume retries the statement that failed.
             Resume
         End If
+        FileClose(8)
+        If Not dbReadLocal Is Nothing Then dbReadLocal.Close()
         Test11 = False
     End Function
 

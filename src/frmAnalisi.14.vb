@@ -270,6 +270,8 @@ errTest12:
         If ErrGest("errTest12") Then
             Resume
         Else
+            FileClose(8)
+            If Not readSQLIns Is Nothing Then readSQLIns.Close()
             Test12 = False
         End If
 
@@ -463,6 +465,8 @@ errTest13:
         If ErrGest("errTest13") Then
             Resume
         Else
+            FileClose(8)
+            If Not readSQLIns Is Nothing Then readSQLIns.Close()
             Test13 = False
         End If
 

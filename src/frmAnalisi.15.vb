@@ -165,8 +165,9 @@ Partial Public Class frmAnalisi
             Next
             For Fase = 1 To 18
                 ' This divides the pooled cases of a band by the pooled population of that band,
-                ' giving a reference rate per band.
-                RRTot(Fase) = RRTot(Fase) / NOsservMIO(Fase)
+                ' giving a reference rate per band. A band with no population in any year is skipped:
+                ' its expected count stays zero.
+                If NOsservMIO(Fase) <> 0 Then RRTot(Fase) = RRTot(Fase) / NOsservMIO(Fase)
             Next
 
 
@@ -295,6 +296,8 @@ Partial Public Class frmAnalisi
 errTest16bis:
         ' When ErrGest returns True the failing statement is run again.
         If ErrGest("errTest16bis") Then Resume
+        FileClose(8)
+        If Not rs Is Nothing Then rs.Close()
         Test16bis = False
 
     End Function

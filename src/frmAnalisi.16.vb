@@ -133,8 +133,8 @@ Partial Public Class frmAnalisi
                 TestOk = TestVal(i) + TestOk
                 ' Each band's variance term is w² times cases over exposed², scaled by 10^10. The
                 ' square root over PopStd(0)² then gives the standard error per 100000, matching
-                ' TestOk.
-                TestVar(i) = (TestVar(i) * (PopStd(i) ^ 2)) / TestCor(i) * 100000
+                ' TestOk. A band without exposed population adds nothing.
+                If TestCor(i) <> 0 Then TestVar(i) = (TestVar(i) * (PopStd(i) ^ 2)) / TestCor(i) * 100000
                 TestErr = TestErr + TestVar(i)
             Next i
             ' For example, weights 30000, 35000 and 35000 sum to 100000, so the weighted
@@ -250,6 +250,8 @@ Partial Public Class frmAnalisi
 errTest14:
         ' When ErrGest returns True, the failing statement is retried.
         If ErrGest("errTest14") = True Then Resume
+        FileClose(8)
+        If Not cDR Is Nothing Then cDR.Close()
         Test14 = False
     End Function
 

@@ -253,6 +253,8 @@ errTest17:
             ' error, and otherwise the function returns False.
             Resume
         End If
+        FileClose(8)
+        If Not rdrNumDen Is Nothing Then rdrNumDen.Close()
         Test17 = False
     End Function
 #End Region

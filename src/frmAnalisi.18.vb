@@ -153,6 +153,8 @@ errTest15:
             ' Resume re-executes the statement that raised the error.
             Resume
         End If
+        FileClose(8)
+        If Not dbRead Is Nothing Then dbRead.Close()
         Return False
     End Function
 

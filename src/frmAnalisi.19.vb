@@ -152,6 +152,8 @@ Partial Public Class frmAnalisi
 errTest19:
         ' When ErrGest returns True, Resume runs the failing statement again.
         If ErrGest("errTest19") Then Resume
+        FileClose(8)
+        If Not Rec Is Nothing Then Rec.Close()
         Test19 = False
 
     End Function

@@ -54,6 +54,7 @@ Partial Public Class frmAnalisi
         Nl2 = 0
         Nt = NTest
         Nt2 = NTestSup
+        NI = PuntiPoss
 
         ValoreDec = 1
 
@@ -191,6 +192,8 @@ ErrTest01:
         If ErrGest(StrErr) Then
             Resume
         Else
+            FileClose(8)
+            If Not rdrTo Is Nothing Then rdrTo.Close()
             Exit Function
         End If
 

@@ -111,14 +111,14 @@ Partial Public Class frmAnalisi
                 Punti = Punti + rsChk.GetValue(6) - IIf(SQLNum, 0, rsChk.GetValue(6))
                 NTestSup = NTestSup + 1
                 tsp = tsp + 1
-                tspPos = tspPos + rsChk.GetValue(6)
+                tspPos = tspPos + rsChk.GetValue(6) - IIf(SQLNum, 0, rsChk.GetValue(6))
                 If SQLNum = False Then
                     ' A check that passes the test is not left counted in checkErr.
                     checkErr = checkErr - 1
                 End If
                 PrintLine(8, "   " & Format(rsChk.GetValue(0), "000") & ") " & rsChk.GetValue(1) & " (" & IIf(mPvalue <> -1, mPvalue & "%", "n.d.") & " - " & Math.Round((Numeratori(rsChk.GetValue(0)) / Denominatori(rsChk.GetValue(0))) * 100, 1) & "%)" & " p-value: " & Math.Round(mPvalueAtteso, 3) & IIf(SQLNum, "", " *** VALORE FUORI LIMITI ***"))
                 If actChiaviL Then
-                    Call ScriviChiaviL(CLng(rsChk.GetValue(0)), Format(iTest, "00"), "A", rsChk.GetValue(6), rsChk.GetValue(6))
+                    Call ScriviChiaviL(CLng(rsChk.GetValue(0)), Format(iTest, "00"), "A", rsChk.GetValue(6) - IIf(SQLNum, 0, rsChk.GetValue(6)), rsChk.GetValue(6))
                 End If
             ElseIf (mPvalueAtteso >= 0.01) _
             Or (mPvalue < Math.Round((Numeratori(rsChk.GetValue(0)) / Denominatori(rsChk.GetValue(0))) * 100, 1) And LessOrEqual = True) _
@@ -188,6 +188,8 @@ errTest18:
         If ErrGest("errTest18") Then
             Resume
         End If
+        FileClose(8)
+        If Not rsChk Is Nothing Then rsChk.Close()
         Test18 = False
     End Function
 

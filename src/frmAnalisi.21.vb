@@ -13,12 +13,13 @@ Partial Public Class frmAnalisi
         On Error GoTo ErrorHandler
 
         ' Every check runs even after one fails, so each failure shows its own message, and any
-        ' failure leaves the result False.
+        ' failure leaves the result False. Years that are not numbers end the checks at once.
         CheckTrend = True
 
         If Not flgConvLng(txtTrend1.Text) Or Not flgConvLng(txtTrend2.Text) Then
             MsgBox("Impossibile calcolare il trend: formato non valido", MsgBoxStyle.Critical)
             CheckTrend = False
+            Exit Function
         End If
         ' Difference of 2 to 4 means 3 to 5 years counting both ends, e.g. 2010 to 2014 gives 4, a
         ' five-year period.

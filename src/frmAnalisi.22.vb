@@ -52,8 +52,8 @@ Partial Public Class frmAnalisi
 
             TestNome(objIndex) = ""
             TestGap(objIndex) = 0
+            If chkObj(objIndex).CheckState = CheckState.Checked Then camporeset = True
         Next
-        camporeset = True
 
         txtSiTot.Text = ""
         txtNoTot.Text = ""
@@ -78,9 +78,10 @@ Partial Public Class frmAnalisi
         My.Forms.frmMain.ConFinDiaSave.Title = "Selezionare la destinazione del file di output"
         My.Forms.frmMain.ConFinDiaSave.Filter = "File output (*.txt)|*.txt"
 
-        My.Forms.frmMain.ConFinDiaSave.FileName = VB.Left(strTabCasi, 3) & "_" & cmbZona.Text & " .txt"
+        My.Forms.frmMain.ConFinDiaSave.FileName = VB.Left(strTabCasi, 3) & "_" & cmbZona.Text & ".txt"
 
-        My.Forms.frmMain.ConFinDiaSave.ShowDialog()
+        ' Cancel keeps the suggested name in the dialog, so it is told apart by the dialog's result.
+        If My.Forms.frmMain.ConFinDiaSave.ShowDialog() = System.Windows.Forms.DialogResult.Cancel Then Exit Sub
 
         If My.Forms.frmMain.ConFinDiaSave.FileName <> "" Then
             NomeFileOut = My.Forms.frmMain.ConFinDiaSave.FileName
@@ -321,16 +322,18 @@ Partial Public Class frmAnalisi
 
         ' nuovo obbiettivo 12.11.2014
         ' presuppone picTot correttamente risettata
-        If Punti / PuntiPoss < 0.825 Then 'cambiata soglia 21.01.2015
-            picTot.Image = imgList.Images(2)
-            ErroriSopra = True
-        ElseIf Punti / PuntiPoss < 0.875 Then 'cambiata soglia 21.01.2015
-            picTot.Image = imgList.Images(1)
-        Else
-            picTot.Image = imgList.Images(0)
-        End If
+        If PuntiPoss > 0 Then
+            If Punti / PuntiPoss < 0.825 Then 'cambiata soglia 21.01.2015
+                picTot.Image = imgList.Images(2)
+                ErroriSopra = True
+            ElseIf Punti / PuntiPoss < 0.875 Then 'cambiata soglia 21.01.2015
+                picTot.Image = imgList.Images(1)
+            Else
+                picTot.Image = imgList.Images(0)
+            End If
 
-        desTot = Math.Round(100 * (Punti / PuntiPoss), 1) & "%"
+            desTot = Math.Round(100 * (Punti / PuntiPoss), 1) & "%"
+        End If
 
         ' modificato il 06/05/2012: default errori: 0 -> verde, > 0 -> giallo 
         If checkErr + checkErrG > 30 Then
@@ -373,9 +376,9 @@ Partial Public Class frmAnalisi
         PrintLine(8, "BENCHMARK TOTALE: " & Math.Round(100 * (Punti / PuntiPoss), 2) & "% (" & Punti & "/" & PuntiPoss & ")")
         lblTot.Text = desTot
         ' The report rounds to two decimals, while the labels use one.
-        PrintLine(8, "ACCURATEZZA: " & Math.Round(100 * (checkAcc / checkAccT), 2) & "%")
+        PrintLine(8, "ACCURATEZZA: " & IIf(checkAccT > 0, Math.Round(100 * (checkAcc / checkAccT), 2) & "%", desAtt))
         lblAcc.Text = desAtt
-        PrintLine(8, "COMPLETEZZA: " & Math.Round(100 * (checkAtt / checkAttT), 2) & "%")
+        PrintLine(8, "COMPLETEZZA: " & IIf(checkAttT > 0, Math.Round(100 * (checkAtt / checkAttT), 2) & "%", desErr))
         lblCom.Text = desErr
         PrintLine(8, "VALORI FUORI LIMITI:  " & (checkErr + checkErrG))
         PrintLine(8, "VALORI FUORI LIMITI GRAVI:  " & checkErrG)
@@ -426,6 +429,7 @@ Partial Public Class frmAnalisi
                 UpQry.Parameters.AddWithValue("@cod", Letto.GetValue(0))
                 idInt = UpQry.ExecuteNonQuery
             End While
+            Letto.Close()
             Qry = New OleDbCommand("SELECT Sum(ValoreAtteso)  FROM cfgInterpretazioni", db)
             ' If no row has a value, the sum is Null and cannot convert to Integer. The resulting
             ' error goes to errGestione.
@@ -436,11 +440,14 @@ Partial Public Class frmAnalisi
             Letto = Qry.ExecuteReader
             While Letto.Read
                 ' Relative weight is per mille of the expected value. For example, Puntuale 100
-                ' and Atteso 200 give 500.
-                UpQry = New OleDbCommand("UPDATE cfgInterpretazioni SET ValoreRelativo=" & Fix(Letto.GetValue(1) / Letto.GetValue(2) * 1000) & " WHERE strCodInterpretazione=?", db)
-                UpQry.Parameters.AddWithValue("@cod", Letto.GetValue(0))
-                idInt = UpQry.ExecuteNonQuery
+                ' and Atteso 200 give 500. An expected value of zero leaves it null.
+                If Letto.GetValue(2) <> 0 Then
+                    UpQry = New OleDbCommand("UPDATE cfgInterpretazioni SET ValoreRelativo=" & Fix(Letto.GetValue(1) / Letto.GetValue(2) * 1000) & " WHERE strCodInterpretazione=?", db)
+                    UpQry.Parameters.AddWithValue("@cod", Letto.GetValue(0))
+                    idInt = UpQry.ExecuteNonQuery
+                End If
             End While
+            Letto.Close()
 
             ' stampa classifica di gravita'
 
@@ -451,10 +458,11 @@ Partial Public Class frmAnalisi
             idInt = 0
             While Letto.Read
                 ' Absolute weight is per mille of the total P. For example, 100 out of 400 gives
-                ' 250.
-                PrintLine(8, " (" & Fix(Letto.GetValue(1) / P * 1000) & ") " & Letto.GetValue(0))
+                ' 250. A total of zero gives 0.
+                PrintLine(8, " (" & IIf(P <> 0, Fix(Letto.GetValue(1) / P * 1000), 0) & ") " & Letto.GetValue(0))
                 ' non serve il ciclo sul timer
             End While
+            Letto.Close()
             PrintLine(8, "")
             PrintLine(8, "CHIAVI DI LETTURA (PESI RELATIVI):")
             Qry = New OleDbCommand("SELECT strDescrizione, ValoreRelativo  FROM cfgInterpretazioni WHERE ValoreRelativo is not null ORDER BY ValoreRelativo DESC", db)
@@ -464,6 +472,7 @@ Partial Public Class frmAnalisi
                 PrintLine(8, " (" & Letto.GetValue(1) & ") " & Letto.GetValue(0))
                 ' non serve il ciclo sul timer
             End While
+            Letto.Close()
 
         End If      ' chiave di lettura
 

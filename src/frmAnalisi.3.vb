@@ -165,6 +165,8 @@ errTest02:
         ' If ErrGest returns True, the failing statement is retried. Otherwise the function
         ' returns False.
         If ErrGest("errTest02") Then Resume
+        FileClose(8)
+        If Not di1 Is Nothing Then di1.Close()
         Test02 = False
     End Function
 

@@ -149,7 +149,7 @@ Partial Public Class frmAnalisi
                 If TestOkG = False Then
                     checkErrG = checkErrG - 1
                 End If
-                If Aderenza = False Then
+                If TestOkG = False Then
                     checkErrDco = checkErrDco - 1
                 End If
 
@@ -255,6 +255,8 @@ errTest03:
         ' When ErrGest returns True the failing statement is retried with Resume. Otherwise the
         ' function returns False.
         If ErrGest("errTest03") = True Then Resume
+        FileClose(8)
+        If Not rstCheck Is Nothing Then rstCheck.Close()
         Test03 = False
     End Function
 

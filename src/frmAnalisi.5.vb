@@ -203,6 +203,8 @@ ErrTest04:
         If ErrGest("ErrTest04") Then
             Resume
         End If
+        FileClose(8)
+        If Not riga Is Nothing Then riga.Close()
         Test04 = False
     End Function
 

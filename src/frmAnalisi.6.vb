@@ -70,10 +70,10 @@ Partial Public Class frmAnalisi
             ElseIf (pValue >= 0.01) Or ((Proportion < (Numeratori(dbRead.GetValue(0)) / Denominatori(dbRead.GetValue(0))) * 100) And LessOrEqual) _
             Or ((Proportion > (Numeratori(dbRead.GetValue(0)) / Denominatori(dbRead.GetValue(0))) * 100) And GreatOrEqual) Then
                 ' Half points are truncated, so a check worth 5 adds 2; if it is also out of
-                ' limits, Punti changes by 2 - 5 = -3 while Somma still gains 2.
-                Punti = Punti + Fix(dbRead.GetValue(6) / 2) - IIf(Res, 0, dbRead.GetValue(6)) : NTestSup += 1 : Punti0 += 1 : Somma += Fix(dbRead.GetValue(6) / 2)
+                ' limits, Punti and Somma change by 2 - 5 = -3.
+                Punti = Punti + Fix(dbRead.GetValue(6) / 2) - IIf(Res, 0, dbRead.GetValue(6)) : NTestSup += 1 : Punti0 += 1 : Somma += Fix(dbRead.GetValue(6) / 2) - IIf(Res, 0, dbRead.GetValue(6))
                 PrintLine(8, " ! " & Format(dbRead.GetValue(0), "000") & ") " & dbRead.GetValue(1) & " (" & IIf(Proportion <> -1, Proportion & "%", "n.d.") & " - " & Math.Round((Numeratori(dbRead.GetValue(0)) / Denominatori(dbRead.GetValue(0))) * 100, 1) & "%)" & " p-value: " & Math.Round(pValue, 3) & IIf(Res, "", " *** VALORE FUORI LIMITI ***"))
-                If actChiaviL Then Call ScriviChiaviL(dbRead.GetValue(0), Format(cSesso, "00"), "A", +Fix(dbRead.GetValue(6) / 2), dbRead.GetValue(6))
+                If actChiaviL Then Call ScriviChiaviL(dbRead.GetValue(0), Format(cSesso, "00"), "A", Fix(dbRead.GetValue(6) / 2) - IIf(Res, 0, dbRead.GetValue(6)), dbRead.GetValue(6))
             Else
                 ' A failed check costs points only when the proportion is also outside
                 ' MinVal/MaxVal; otherwise it scores zero.
@@ -98,6 +98,8 @@ ErrTest05:
         ' ErrGest decides whether the failing statement is retried; otherwise the function returns
         ' False.
         If ErrGest("ErrTest05") Then Resume
+        FileClose(8)
+        If Not dbRead Is Nothing Then dbRead.Close()
         Test05 = False
     End Function
 #End Region

@@ -132,6 +132,8 @@ Partial Public Class frmAnalisi
 ErrTr:
         ' Resume retries the failing statement when ErrGest asks for it.
         If ErrGest("errTest06") Then Resume
+        FileClose(8)
+        If Not rsT06 Is Nothing Then rsT06.Close()
         Test06 = False
     End Function
 End Class

@@ -153,6 +153,8 @@ Partial Public Class frmAnalisi
         Exit Function
 errTest07:
         If ErrGest("errTest07") Then Resume
+        FileClose(8)
+        If Not drMD Is Nothing Then drMD.Close()
         Test07 = False
     End Function
 

@@ -136,6 +136,8 @@ Partial Public Class frmAnalisi
 
 errTest07:
         If ErrGest("errTest07") Then Resume
+        FileClose(8)
+        If Not rs Is Nothing Then rs.Close()
         Return False
     End Function
     'FINE TEST NR. 7

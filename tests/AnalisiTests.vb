@@ -55,6 +55,8 @@ Public Class AnalisiTests
         Using f = Apri(Dati, "2010", "2012")
             Assert.Equal({"2010", "2012", "2010", "2012"}, {f.txtAnno1.Text, f.txtAnno2.Text, f.txtTrend1.Text, f.txtTrend2.Text})
             actChiaviL = True
+            ' A key weighing 1% expects Fix(20 / 100) = 0 points: it gets no relative weight.
+            EseguiSql(Cartella & "crdata01.mdb", "UPDATE cfgTestInterpretazioni SET Peso=1 WHERE Valore='FUP'")
             f.bSelAll.PerformClick()
             Dim report = Esegui(f)
             Assert.Equal({"Elaborazione finita!"}, Messaggi)
@@ -63,6 +65,7 @@ Public Class AnalisiTests
                 Assert.Contains(riga, report)
             Next
             Assert.Equal(19, Regex.Matches(report, "Test superati: ").Count)
+            Assert.DoesNotContain("follow-up", report.Substring(report.IndexOf("(PESI RELATIVI)")))
             Dim si = Enumerable.Range(1, 19).Sum(Function(i) CInt(CallByName(f, "_txtSi_" & i, CallType.Get).Text))
             Dim no = Enumerable.Range(1, 19).Sum(Function(i) CInt(CallByName(f, If(i < 18, "_txtNO_", "_txtNo_") & i, CallType.Get).Text))
             Assert.Contains("VERIFICHE SUPERATE: " & si & "/" & si + no, report)
@@ -88,6 +91,21 @@ Public Class AnalisiTests
             Dim report = Esegui(f)
             Assert.Contains("   001) Stomaco (20% - 20%) p-value: 1", report)
             Assert.Contains("VALORI FUORI LIMITI:  0" & vbCrLf & "VALORI FUORI LIMITI GRAVI:  0" & vbCrLf, report)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Annullare_il_salvataggio_non_esegue_l_analisi()
+        Using f = Apri(Dati, "2010", "2012")
+            f._chkTest_1.Checked = True
+            Dim suggerito = Left(strTabCasi, 3) & "_" & f.cmbZona.Text & ".txt"
+            Dim t = Rispondi(Premi("Cancel"), Premi("OK"), Premi("No"))
+            f.btsOk.PerformClick()
+            t.Dispose()
+            Dim scritto = File.Exists(suggerito)
+            If scritto Then File.Delete(suggerito)
+            Assert.Empty(Messaggi)
+            Assert.False(scritto Or f.btsVisualizzaReport.Enabled)
         End Using
     End Sub
 

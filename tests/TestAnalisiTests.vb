@@ -75,7 +75,7 @@ Public Class TestAnalisiTests
     ''' Runs one test function as btsOk_Click does (registry and zone from the combos, the Extra filter, the
     ''' same arguments) and returns its report section without the title.
     ''' </summary>
-    Private Function Analisi(numero As Integer, Optional registro As String = "(nessuno)", Optional zona As String = "Italia") As String()
+    Private Function Analisi(numero As Integer, Optional registro As String = "(nessuno)", Optional zona As String = "Italia", Optional riuscita As Boolean = True) As String()
         f.cmbRT.Text = registro
         f.cmbZona.Text = zona
         Campo("NomeFileOut").SetValue(f, report)
@@ -87,7 +87,7 @@ Public Class TestAnalisiTests
         Dim argomenti = {{2, 3, 6, 17, 18, 19}.Contains(numero), numero = 4}.Take(metodo.GetParameters().Length).Cast(Of Object).ToArray()
         ' An error would ask "RIPROVARE?" (ErrGest): answer No, so the function returns False.
         Using Rispondi(Premi("No"))
-            Assert.True(CBool(metodo.Invoke(f, argomenti)), String.Join(" / ", Messaggi))
+            Assert.True(riuscita = CBool(metodo.Invoke(f, argomenti)), String.Join(" / ", Messaggi))
         End Using
         Return File.ReadAllLines(report).Skip(2).Where(Function(r) r <> "").ToArray()
     End Function
@@ -141,6 +141,11 @@ Public Class TestAnalisiTests
         "!!!002) Polmone: carcinomi a piccole cellule (M8041) (40% - 12.4%) p-value: 0.002 *** VALORE FUORI LIMITI ***",
         "   003) Emolinfopoietici: neoplasie mieloproliferative e mielodisplastiche (M9950+) (20% - 18%) p-value: 0.743",
         "Test superati: 2/3 (benchmark: 5/15)")>
+    <InlineData(5, "5*TO1=C34,MO1=8041 10*TO1=C34",
+        "   001) Stomaco: adenocarcinomi NAS (M8140) (n.d. - 39.7%) p-value: 1",
+        " ! 002) Polmone: carcinomi a piccole cellule (M8041) (33.3% - 12.4%) p-value: 0.03 *** VALORE FUORI LIMITI ***",
+        "   003) Emolinfopoietici: neoplasie mieloproliferative e mielodisplastiche (M9950+) (n.d. - 18%) p-value: 1",
+        "Test superati: 3/3 (benchmark: 7/15)")>
     <InlineData(6, "50 8*TO1=C34,MO1=8010 12*TO1=C34",
         "   001) Tumori maligni NAS (M8000, M8001) su tutti i casi (0% - 3.5%) p-value: 0.959",
         "!!!002) Polmone: carcinomi NAS (M8010) (40% - 8.9%) p-value: 0 *** VALORE FUORI LIMITI ***",
@@ -162,6 +167,10 @@ Public Class TestAnalisiTests
         "   001) Stomaco, maschi: tasso standardizzato (x 100.000) (18 - 18.57)",
         "!!!002) Mammella, femmine: tasso standardizzato (x 100.000) (20 - 118.03)",
         "Test superati: 1/2 (benchmark: 0/20)")>
+    <InlineData(10, "70*TO1=C16,FAS=16 50*TO1=C50,SES=2,FAS=16",
+        " ! 001) Stomaco, maschi: tasso standardizzato (x 100.000) (28 - 18.57)",
+        "!!!002) Mammella, femmine: tasso standardizzato (x 100.000) (20 - 118.03)",
+        "Test superati: 1/2 (benchmark: -5/20)")>
     <InlineData(11, "6*TO1=C16 4*TO1=C16,SES=2 3*TO1=C34 17*TO1=C34,SES=2",
         "   001) Stomaco: percentuale di maschi (60% - 59.2%) p-value: 1",
         "!!!002) Polmone: percentuale di maschi (15% - 70%) p-value: 0 *** VALORE FUORI LIMITI ***",
@@ -194,6 +203,10 @@ Public Class TestAnalisiTests
         "   001) Stomaco: grading non noto (30% - 31.5%) p-value: 0.656",
         "!!!002) Colon-retto: grading non noto (80% - 21.3%) p-value: 0 *** VALORE FUORI LIMITI ***",
         "Test superati: 1/2 (benchmark: 0/10)")>
+    <InlineData(18, "1*TO1=C16 2*TO1=C16,GRA=9",
+        "   001) Stomaco: grading non noto (66.7% - 31.5%) p-value: 0.236 *** VALORE FUORI LIMITI ***",
+        "   002) Colon-retto: grading non noto (n.d. - 21.3%) p-value: 1",
+        "Test superati: 2/2 (benchmark: 5/10)")>
     <InlineData(19, "12 1*SOP=0 12*FOL=2024",
         " ! 001) Casi con stato in vita non noto (4%) ",
         "!!!002) Casi non deceduti con follow-up non aggiornato (48%)  *** VALORE FUORI LIMITI ***",
@@ -233,6 +246,35 @@ Public Class TestAnalisiTests
             For i = 0 To 3
                 Assert.Equal(i <> escluso, report.Contains(controlli(i)))
             Next
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub Test03_un_controllo_non_obbligatorio_non_toglie_errori_DCO()
+        ' D.C.O. at 7.5% breaks the obligatory limit; lung D.C.O. at 20% breaks its own but passes the test.
+        Dati("120 9*BAS=0 4*TO1=C34 1*TO1=C34,BAS=0")
+        checkErrDco = 0
+        Analisi(3)
+        Assert.Equal(1, checkErrDco)
+    End Sub
+
+    <Fact>
+    Public Sub Una_fascia_di_eta_senza_popolazione_non_conta()
+        ' No residents aged 85 and over (test 10) or 10-14 (test 14): the rates come from the other classes.
+        EseguiSql(cartella & "crdata01.mdb", "UPDATE tblPopolazione SET NUM=0 WHERE FAS IN (3, 18)")
+        Dati("45*TO1=C16,FAS=16 3*FAS=1 2*FAS=2")
+        Assert.StartsWith("   001) Stomaco, maschi: tasso standardizzato (x 100.000) (18 - 18.57)", Analisi(10)(0))
+        Assert.StartsWith("   001) Tutti i tumori infantili (0-14 anni) (", Analisi(14)(0))
+    End Sub
+
+    <Fact>
+    Public Sub Dopo_un_errore_il_report_si_puo_riaprire()
+        ' Without tblDati every test stops on its first query, the error answered No: each still writes its
+        ' title and closes the report, so the next test (and test 1 again after test 19) can open it.
+        EseguiSql(cartella & "crdata01.mdb", "ALTER TABLE tblDati RENAME TO tblAltro")
+        For Each numero In Enumerable.Range(1, 19).Concat({1})
+            Analisi(numero, riuscita:=False)
+            Assert.Matches(numero & " [A-Z].*:$", numero & " " & File.ReadAllText(report).Trim())
         Next
     End Sub
 End Class
