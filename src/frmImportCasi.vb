@@ -178,17 +178,8 @@ Partial Public Class frmImport
         System.Windows.Forms.Application.DoEvents()
         If pBar.Maximum = 1 Then
             MsgBox("la tabella " & lstTabella.SelectedItem.ToString & " non sembra avere record.", MsgBoxStyle.Critical)
-            bFine.Text = "Elabora"
-            For i = 0 To 9
-                cmbImporta(i).Enabled = True
-            Next i
-            Command2.Enabled = True
-            If txtSQL.Visible = True Then
-                txtSQL.Enabled = True
-            End If
-            bEsci.Enabled = True
-            bIndietro.Enabled = True
-            Exit Sub
+            ' The controls are unlocked as when a run ends in an error.
+            GoTo Sblocca
 
         End If
         cmdToExecute = New OleDbCommand("SELECT max([" & cmbImporta(2).Text & "]) " _
@@ -509,6 +500,7 @@ CREerr:
                 Resume
             End If
         End If
+Sblocca:
         If Not rsExt Is Nothing Then rsExt.Close()
         My.Settings.Casi_AnnoMin = "9999"
         My.Settings.Casi_AnnoMax = "0"
