@@ -373,7 +373,7 @@ Partial Public Class frmAnalisi
         PrintLine(8, "ESITO TEST")
         PrintLine(8, "----------")
         PrintLine(8, "VERIFICHE SUPERATE: " & NTestSup & "/" & NTest)
-        PrintLine(8, "BENCHMARK TOTALE: " & Math.Round(100 * (Punti / PuntiPoss), 2) & "% (" & Punti & "/" & PuntiPoss & ")")
+        PrintLine(8, "BENCHMARK TOTALE: " & IIf(PuntiPoss > 0, Math.Round(100 * (Punti / PuntiPoss), 2) & "%", desTot) & " (" & Punti & "/" & PuntiPoss & ")")
         lblTot.Text = desTot
         ' The report rounds to two decimals, while the labels use one.
         PrintLine(8, "ACCURATEZZA: " & IIf(checkAccT > 0, Math.Round(100 * (checkAcc / checkAccT), 2) & "%", desAtt))
