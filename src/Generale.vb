@@ -1161,17 +1161,16 @@ ErrConvDat:
         My.Settings.CorrezioniValore = actCorrV
     End Sub
     ''' <summary>
-    ''' cnstring is the SQL text. Fill opens a closed connection and closes it again, but leaves an
-    ''' open one open.
+    ''' Fill opens a closed connection and closes it again, but leaves an open one open.
     ''' </summary>
-    Public Function GetDataOledb(ByVal cnstring As String, ByVal dataconn As OleDbConnection) As DataTable
-        Dim mycmdstr As OleDbCommand = New OleDbCommand(cnstring, dataconn)
+    Public Function GetDataOledb(ByVal strSQL As String, ByVal dataconn As OleDbConnection) As DataTable
+        Dim cmd As OleDbCommand = New OleDbCommand(strSQL, dataconn)
         Dim Adp As OleDbDataAdapter = New OleDbDataAdapter
-        Adp.SelectCommand = mycmdstr
-        Dim ds As DataTable = New DataTable
-        ds.Locale = CultureInfo.InvariantCulture
-        Adp.Fill(ds)
-        Return ds
+        Adp.SelectCommand = cmd
+        Dim dt As DataTable = New DataTable
+        dt.Locale = CultureInfo.InvariantCulture
+        Adp.Fill(dt)
+        Return dt
     End Function
     Public Sub ApriApplicazione(ByVal myApplication As String, ByVal myFile As String)
         Process.Start(myApplication, myFile)
