@@ -885,21 +885,21 @@ ERRORE:
             Else
                 PMin = pL
             End If
-            P = X / n
-            PLo = P / 2
-            PHi = 0
-            ' P is the upper bound and PHi the lower bound of the search, starting from x/n and 0.
+            PHi = X / n
+            P = PHi / 2
+            PLo = 0
+            ' PHi is the upper bound and PLo the lower bound of the search, starting from x/n and 0.
             ' The search stops once they are within 0.0001.
-            While P - PHi > 0.0001
-                If BinomP(n, PLo, X, vN) > PMin Then
-                    P = PLo
-                    PLo = (PHi + PLo) / 2
+            While PHi - PLo > 0.0001
+                If BinomP(n, P, X, vN) > PMin Then
+                    PHi = P
+                    P = (PLo + P) / 2
                 Else
-                    PHi = PLo
-                    PLo = (PLo + P) / 2
+                    PLo = P
+                    P = (P + PHi) / 2
                 End If
             End While
-            BinomLow = sc * PLo
+            BinomLow = sc * P
         End If
     End Function
     ''' <summary>
