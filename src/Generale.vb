@@ -1078,18 +1078,18 @@ ERRORE:
         Dim eta As Integer
         On Error GoTo ErrConvDat
 
-        If Not System.DateTime.TryParse(strN, appD2) Then
+        If Not System.DateTime.TryParse(strN, appD1) Then
             GoTo ErrConvDat
         End If
-        If Not System.DateTime.TryParse(strD, appD1) Then
+        If Not System.DateTime.TryParse(strD, appD2) Then
             GoTo ErrConvDat
         End If
-        intA1 = Year(appD2)
-        intM1 = Month(appD2)
-        GG1 = DateAndTime.Day(appD2)
-        intA2 = Year(appD1)
-        intM2 = Month(appD1)
-        GG2 = DateAndTime.Day(appD1)
+        intA1 = Year(appD1)
+        intM1 = Month(appD1)
+        GG1 = DateAndTime.Day(appD1)
+        intA2 = Year(appD2)
+        intM2 = Month(appD2)
+        GG2 = DateAndTime.Day(appD2)
 
         eta = intA2 - intA1
         ' One year is subtracted until the month and day of strN are reached in the year of strD.
