@@ -138,7 +138,6 @@ Module Generale
         FormAvvio.ProgressBar1.Value = 30
         FormAvvio.Opacity = 0.9
         Application.DoEvents()
-        strDB = ""
 
 
         db = New OleDbConnection()
@@ -661,10 +660,6 @@ ERRORE:
     Function DiffProp(ByRef N0 As Integer, ByRef K0 As Integer, ByRef N1 As Integer, ByRef K1 As Integer, ByRef Signif As Single) As Boolean
         DiffProp = True
         If N1 <> 0 Then
-            Dim E0 As Single
-            Dim E1 As Single
-            E0 = K0 / N0
-            E1 = K1 / N1
             Dim IC00 As Single
             Dim IC11 As Single
             Dim IC01 As Single
@@ -729,9 +724,7 @@ ERRORE:
         DiffPropHR = True
         If N1 <> 0 Then
             Dim E0 As Single
-            Dim E1 As Single
             E0 = K0 / N0
-            E1 = K1 / N1
             Dim IC00 As Single
             Dim IC11 As Single
             Dim IC01 As Single
@@ -755,9 +748,7 @@ ERRORE:
         DiffPropLR = True
         If N1 <> 0 Then
             Dim E0 As Single
-            Dim E1 As Single
             E0 = K0 / N0
-            E1 = K1 / N1
             Dim IC00 As Single
             Dim IC11 As Single
             Dim IC01 As Single
@@ -970,11 +961,9 @@ ERRORE:
             PLo = P
             PHi = 1
             P = (1 + P) / 2
-            Dim XX As Integer
             ' Bisection between x/n and 1, stopping when the bounds are within 0.0001.
             While PHi - PLo > 0.0001
-                XX = 0
-                If BinomP(n, P, XX, X) < PMin Then
+                If BinomP(n, P, 0, X) < PMin Then
                     PHi = P
                     P = (PLo + P) / 2
                 Else
