@@ -1036,15 +1036,6 @@ ERRORE:
 
 
     Public Function lngConvLng(ByRef strN As String) As Integer
-        Dim i As Integer
-        Dim flgNum As Boolean
-        flgNum = True
-        For i = 1 To Len(strN)
-            If (Mid(strN, i, 1) < "0") Or (Mid(strN, i, 1) > "9") Then
-                flgNum = False
-                Exit For
-            End If
-        Next
         lngConvLng = CInt(strN)
     End Function
 
