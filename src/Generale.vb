@@ -67,7 +67,7 @@ Module Generale
         Dim strDir As String
         Dim strDB As String
 
-        On Error GoTo L0
+        On Error GoTo ErrMain
         Dim FormAvvio = New frmSplash
         FormAvvio.Show()
 
@@ -205,7 +205,7 @@ Module Generale
         Return
 
 ' Yes resumes the statement that failed, so the failing step is retried. No ends the application.
-L0:
+ErrMain:
         If (ErrGest("Errore, file di configurazione mancanti o non disponibili." & vbCr & _
         "L'applicazione verrà terminata")) Then
             Resume
