@@ -70,18 +70,18 @@ Friend Class frmMain
 		'-- DEFINISCE la cartella dove
 		'-------------------------------------------------------------------------------
 		Dim i As Integer
-		Dim lettera As Integer
+		Dim posizione As Integer
 		
 		' Scans backwards for the last backslash or slash and keeps it, so "C:\dati\casi.mdb" gives
 		' "C:\dati\" and "/home/dati/casi.mdb" gives "/home/dati/". With no backslash or slash at
-		' position 3 or later, lettera stays 0 and the result is an empty string.
+		' position 3 or later, posizione stays 0 and the result is an empty string.
 		For i = Len(nFile) To 3 Step -1
 			If Mid(nFile, i, 1) = "\" Or Mid(nFile, i, 1) = "/" Then
-				lettera = i
+				posizione = i
 				Exit For
 			End If
 		Next 
-		Cartella = Mid(nFile, 1, lettera)
+		Cartella = Mid(nFile, 1, posizione)
 	End Function
 	
 	Private Sub mMorti_Click()
@@ -99,8 +99,8 @@ Friend Class frmMain
 		If ConFinDiaOpen.FileName <> "" Then
 			FileCasi = ConFinDiaOpen.FileName
 			DirCasi = Cartella(ConFinDiaOpen.FileName)
-			Dim uu As New frmImportMort
-			uu.ShowDialog()
+			Dim FormDecessi As New frmImportMort
+			FormDecessi.ShowDialog()
 		End If
         AttivaNomiFile()
         Exit Sub
