@@ -61,7 +61,6 @@ Partial Public Class frmImport
                 Exit For
             End If
         Next B
-        A = True
     End Sub
 
     Private Sub bEsci_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles bEsci.Click
@@ -75,7 +74,6 @@ Partial Public Class frmImport
 
         On Error GoTo CREerr
         Dim i As Integer
-        Dim A As Integer
         Dim SQL As String 'istruzione sql
         Dim cmdToExecute As OleDbCommand
         Dim rdExt As OleDbDataReader
@@ -154,7 +152,7 @@ Partial Public Class frmImport
         ' including a partial one if it was stopped.
         SQL = "DELETE * FROM tblDati"
         cmdToExecute = New OleDbCommand(SQL, db)
-        A = cmdToExecute.ExecuteNonQuery
+        cmdToExecute.ExecuteNonQuery()
         pBar.Value = 5
         System.Windows.Forms.Application.DoEvents()
 
@@ -427,7 +425,7 @@ NextTime:
             cmdToExecute.Parameters.AddWithValue("SOP", FineInVita)
             cmdToExecute.Parameters.AddWithValue("FOL", MyDate)
             cmdToExecute.Parameters.AddWithValue("GRA", Grading)
-            A = cmdToExecute.ExecuteNonQuery
+            cmdToExecute.ExecuteNonQuery()
             Importati += 1
 
             GoTo loopFinale
