@@ -343,7 +343,6 @@ Partial Public Class frmImport
             End If
 
 
-NextTime:
             FineInVita = "0"
 
             MyDate = AnnoRif
