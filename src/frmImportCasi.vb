@@ -83,7 +83,7 @@ Partial Public Class frmImport
         Dim esito As String
 
         Dim Ticks As Integer
-        Dim lngMax As Integer
+        Dim Saltati As Integer
         Dim tick As String
         Dim strIdCaso As String
         Dim eta As Integer
@@ -141,7 +141,7 @@ Partial Public Class frmImport
             End If
         End If
 
-        lngMax = 0
+        Saltati = 0
         Importati = 0
         lblComment.Text = "preparazione in corso..."
         pBar.Visible = True
@@ -233,7 +233,7 @@ Partial Public Class frmImport
             strIdCaso = ""
             nTicks = nTicks + 1
             pBar.Value = nTicks + CInt(Ticks / 10)
-            lblComment.Text = CStr(Importati) & " casi importati / " & CStr(lngMax) & " casi saltati"
+            lblComment.Text = CStr(Importati) & " casi importati / " & CStr(Saltati) & " casi saltati"
             System.Windows.Forms.Application.DoEvents()
 
             For i = 0 To 9
@@ -429,10 +429,10 @@ Partial Public Class frmImport
 
             GoTo loopFinale
 erroreCaso:
-            lngMax = lngMax + 1
+            Saltati = Saltati + 1
             ' The first rejected case truncates CasiSaltati.txt and opens it as file 8. Later
             ' rejections write to the same handle, which bEsci_Click closes.
-            If lngMax = 1 Then
+            If Saltati = 1 Then
                 FileClose(8)
                 FileOpen(8, DirCasi & "CasiSaltati.txt", OpenMode.Output)
             End If
