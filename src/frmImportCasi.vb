@@ -84,7 +84,7 @@ Partial Public Class frmImport
 
         Dim Ticks As Integer
         Dim Saltati As Integer
-        Dim tick As String
+        Dim Motivo As String
         Dim strIdCaso As String
         Dim eta As Integer
         Dim AnnoRif As String
@@ -242,28 +242,28 @@ Partial Public Class frmImport
                 If IsDBNull(rsExt.Item(i)) And i <= 6 Then
                     Select Case i
                         Case 0
-                            tick = "ID caso"
+                            Motivo = "ID caso"
                         Case 1
-                            tick = "sesso"
+                            Motivo = "sesso"
                         Case 2
-                            tick = "età/nascita"
+                            Motivo = "età/nascita"
                         Case 3
-                            tick = "data diagnosi"
+                            Motivo = "data diagnosi"
                         Case 4
-                            tick = "topografia"
+                            Motivo = "topografia"
                         Case 5
-                            tick = "morfologia"
+                            Motivo = "morfologia"
                         Case 6
-                            tick = "base di diagnosi"
+                            Motivo = "base di diagnosi"
                         Case Else
-                            tick = "Ignoto"
+                            Motivo = "Ignoto"
                     End Select
-                    tick = "campo " & tick & " nullo"
+                    Motivo = "campo " & Motivo & " nullo"
 
                     GoTo erroreCaso
                 End If
             Next i
-            tick = "ignoto"
+            Motivo = "ignoto"
             strIdCaso = rsExt.GetValue(0).ToString.Trim
             Sesso = rsExt.GetValue(1).ToString.Trim
             ' Sex is accepted as M or F in either case, or as 1 or 2; anything else rejects the
@@ -271,7 +271,7 @@ Partial Public Class frmImport
             If UCase(Sesso) = "M" Then Sesso = "1"
             If UCase(Sesso) = "F" Then Sesso = "2"
             If Not (Sesso = "1") And Not (Sesso = "2") Then
-                tick = "Campo sesso non valido: " & Sesso
+                Motivo = "Campo sesso non valido: " & Sesso
                 GoTo erroreCaso
             End If
 
@@ -290,7 +290,7 @@ Partial Public Class frmImport
                     My.Settings.Casi_AnnoMax = AnnoRif
                 End If
             Else
-                tick = "Campo data diagnosi non valido: " & rsExt.GetValue(3)
+                Motivo = "Campo data diagnosi non valido: " & rsExt.GetValue(3)
                 GoTo erroreCaso
             End If
 
@@ -322,7 +322,7 @@ Partial Public Class frmImport
 
                     rits = CStr(eta)
                 Else
-                    tick = "impossibile determinare l'età"
+                    Motivo = "impossibile determinare l'età"
                     GoTo erroreCaso
                 End If
             Else
@@ -337,7 +337,7 @@ Partial Public Class frmImport
                     End If
                     rits = CStr(eta)
                 Else
-                    tick = "impossibile determinare l'età"
+                    Motivo = "impossibile determinare l'età"
                     GoTo erroreCaso
                 End If
             End If
@@ -374,7 +374,7 @@ Partial Public Class frmImport
                         Fine = Fine + (rsExt.GetValue(7) - i_4 * 12) / 12
                         MyDate = CStr(Fix(Fine))
                     Else
-                        tick = "Campo data follow-up non valido: " & rsExt.GetValue(7)
+                        Motivo = "Campo data follow-up non valido: " & rsExt.GetValue(7)
 
                         GoTo erroreCaso
                     End If
@@ -436,8 +436,8 @@ erroreCaso:
                 FileClose(8)
                 FileOpen(8, DirCasi & "CasiSaltati.txt", OpenMode.Output)
             End If
-            PrintLine(8, strIdCaso & " motivo: " & tick)
-            tick = ""
+            PrintLine(8, strIdCaso & " motivo: " & Motivo)
+            Motivo = ""
 loopFinale:
             ' While the run is going, bFine reads "Stop". A click on it is handled during DoEvents
             ' by a nested bFine_Click, which puts the text back to "Elabora", and this check then
@@ -464,7 +464,7 @@ loopFinale:
 
         Exit Sub
 CREerr:
-        tick = CStr(Err.Number) & " " & Err.Description
+        Motivo = CStr(Err.Number) & " " & Err.Description
         ' Error numbers starting with -214 are treated as SQL errors. The user may retry the
         ' failing statement; otherwise the settings year range is reset and the controls are
         ' unlocked. Adding 50 makes any later error go straight to the retry prompt.
