@@ -185,7 +185,7 @@ Partial Public Class frmImport
 
 
         flgNascita = False
-        Dim flgFollow As Boolean = False
+        Dim flgClassi As Boolean = False
         rdExt = cmdToExecute.ExecuteReader
         If rdExt.Read = True Then
             MaxVal = rdExt.GetValue(0)
@@ -203,10 +203,10 @@ Partial Public Class frmImport
             ' so its values are copied without regrouping. Larger values are treated as ages in
             ' years.
             If MaxVal <= 18 Then
-                flgFollow = True
+                flgClassi = True
 
             Else
-                flgFollow = False
+                flgClassi = False
             End If
 
         End If
@@ -328,7 +328,7 @@ Partial Public Class frmImport
             Else
                 If flgConvLng(CStr(rsExt.GetValue(2))) = True Then
                     eta = CInt(rsExt.GetValue(2).ToString.Trim)
-                    If flgFollow = False Then
+                    If flgClassi = False Then
                         If eta >= 85 Then
                             eta = 18
                         Else
