@@ -92,7 +92,7 @@ Partial Public Class frmImport
         ' anywhere in this method.
         Dim flgNascita As Boolean
         Dim nTicks As Integer
-        Dim rits As String
+        Dim Fascia As String
         Dim Sesso As String
         Dim topo1 As String
         Dim topo2 As String
@@ -320,7 +320,7 @@ Partial Public Class frmImport
                         eta = Fix(eta / 5) + 1
                     End If
 
-                    rits = CStr(eta)
+                    Fascia = CStr(eta)
                 Else
                     Motivo = "impossibile determinare l'età"
                     GoTo erroreCaso
@@ -335,7 +335,7 @@ Partial Public Class frmImport
                             eta = Fix(eta / 5) + 1
                         End If
                     End If
-                    rits = CStr(eta)
+                    Fascia = CStr(eta)
                 Else
                     Motivo = "impossibile determinare l'età"
                     GoTo erroreCaso
@@ -420,7 +420,7 @@ Partial Public Class frmImport
             cmdToExecute.Parameters.AddWithValue("BAS", BasDia)
             ' This holds the age class 1–18, or the raw value of column 2 when that column was
             ' judged to contain classes already.
-            cmdToExecute.Parameters.AddWithValue("FAS", CInt(rits))
+            cmdToExecute.Parameters.AddWithValue("FAS", CInt(Fascia))
             cmdToExecute.Parameters.AddWithValue("SOP", FineInVita)
             cmdToExecute.Parameters.AddWithValue("FOL", MyDate)
             cmdToExecute.Parameters.AddWithValue("GRA", Grading)
