@@ -100,7 +100,7 @@ Partial Public Class frmImport
         Dim morfo2 As String
         Dim BasDia As String
         Dim Grading As String
-        Dim i_4 As Integer
+        Dim nAnni As Integer
         Dim Fine As Single
         Dim FineInVita As String
 
@@ -346,7 +346,7 @@ Partial Public Class frmImport
             FineInVita = "0"
 
             MyDate = AnnoRif
-            i_4 = 0
+            nAnni = 0
             esito = "3"
             Fine = 0
             ' With no follow-up value the case keeps FineInVita "0", status "3", and the diagnosis
@@ -362,16 +362,16 @@ Partial Public Class frmImport
                     Else
                         MyDate = CStr(Year(rsExt.GetValue(7)))
                     End If
-                    i_4 = ConvDat(CStr(rsExt.GetValue(3)), CStr(rsExt.GetValue(7)))
+                    nAnni = ConvDat(CStr(rsExt.GetValue(3)), CStr(rsExt.GetValue(7)))
                 Else
                     If flgConvLng(CStr(rsExt.GetValue(7))) Then
 
                         ' Whole years of follow-up are taken from the month count, truncated: 30
                         ' months gives 2. The months left over are added as a fraction of a year.
-                        i_4 = Fix(rsExt.GetValue(7) / 12)
-                        Fine = CLng(AnnoRif) + i_4
+                        nAnni = Fix(rsExt.GetValue(7) / 12)
+                        Fine = CLng(AnnoRif) + nAnni
                         Fine = Fine + Month(rsExt.GetValue(3)) / 12
-                        Fine = Fine + (rsExt.GetValue(7) - i_4 * 12) / 12
+                        Fine = Fine + (rsExt.GetValue(7) - nAnni * 12) / 12
                         MyDate = CStr(Fix(Fine))
                     Else
                         Motivo = "Campo data follow-up non valido: " & rsExt.GetValue(7)
@@ -386,9 +386,9 @@ Partial Public Class frmImport
                     esito = rsExt.GetValue(8).ToString.Trim
                 End If
 
-                ' i_4 is tested before the status, so a positive i_4 gives "1" even when the
+                ' nAnni is tested before the status, so a positive nAnni gives "1" even when the
                 ' status is "2".
-                If i_4 > 0 Then
+                If nAnni > 0 Then
                     FineInVita = "1"
 
                 Else
