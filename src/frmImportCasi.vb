@@ -79,7 +79,7 @@ Partial Public Class frmImport
         Dim rdExt As OleDbDataReader
         Dim rsExt As OleDbDataReader
         Dim MaxVal As Object
-        Dim MyDate As String
+        Dim AnnoFollow As String
         Dim esito As String
 
         Dim Ticks As Integer
@@ -345,7 +345,7 @@ Partial Public Class frmImport
 
             FineInVita = "0"
 
-            MyDate = AnnoRif
+            AnnoFollow = AnnoRif
             nAnni = 0
             esito = "3"
             Fine = 0
@@ -358,9 +358,9 @@ Partial Public Class frmImport
                     ' A follow-up date in December counts as the following year, so a date in
                     ' December 2010 gives "2011".
                     If Month(rsExt.GetValue(7)) = 12 Then
-                        MyDate = CStr(Year(rsExt.GetValue(7)) + 1)
+                        AnnoFollow = CStr(Year(rsExt.GetValue(7)) + 1)
                     Else
-                        MyDate = CStr(Year(rsExt.GetValue(7)))
+                        AnnoFollow = CStr(Year(rsExt.GetValue(7)))
                     End If
                     nAnni = ConvDat(CStr(rsExt.GetValue(3)), CStr(rsExt.GetValue(7)))
                 Else
@@ -372,7 +372,7 @@ Partial Public Class frmImport
                         Fine = CLng(AnnoRif) + nAnni
                         Fine = Fine + Month(rsExt.GetValue(3)) / 12
                         Fine = Fine + (rsExt.GetValue(7) - nAnni * 12) / 12
-                        MyDate = CStr(Fix(Fine))
+                        AnnoFollow = CStr(Fix(Fine))
                     Else
                         Motivo = "Campo data follow-up non valido: " & rsExt.GetValue(7)
 
@@ -404,7 +404,7 @@ Partial Public Class frmImport
             ' Status "2" always replaces the follow-up year with "9999", whichever way FineInVita
             ' was set.
             If esito = "2" Then
-                MyDate = "9999"
+                AnnoFollow = "9999"
             End If
             ' OLE DB binds ? placeholders by position, not by name, so the AddWithValue calls must
             ' stay in the column order of this list.
@@ -422,7 +422,7 @@ Partial Public Class frmImport
             ' judged to contain classes already.
             cmdToExecute.Parameters.AddWithValue("FAS", CInt(Fascia))
             cmdToExecute.Parameters.AddWithValue("SOP", FineInVita)
-            cmdToExecute.Parameters.AddWithValue("FOL", MyDate)
+            cmdToExecute.Parameters.AddWithValue("FOL", AnnoFollow)
             cmdToExecute.Parameters.AddWithValue("GRA", Grading)
             cmdToExecute.ExecuteNonQuery()
             Importati += 1
