@@ -105,7 +105,7 @@ Partial Public Class frmImport
         Dim FineInVita As String
 
 
-        Dim Total As Integer
+        Dim nErrori As Integer
 
         Me.bEsci.Enabled = False
         Me.bAvanti.Enabled = False
@@ -469,7 +469,7 @@ CREerr:
         ' failing statement; otherwise the settings year range is reset and the controls are
         ' unlocked. Adding 50 makes any later error go straight to the retry prompt.
         If Strings.Left(CStr(Err.Number), 4) = "-214" Then
-            Total = Total + 50
+            nErrori = nErrori + 50
             If MsgBox("Errore nella sintassi SQL: " & Chr(13) & Err.Description & Chr(13) & "riprovare?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                 Resume
             End If
@@ -487,10 +487,10 @@ CREerr:
             bEsci.Enabled = True
             Exit Sub
         End If
-        Total = Total + 1
+        nErrori = nErrori + 1
         ' The first 49 other errors count the current row as skipped and log the error number and
         ' text as the reason. The count covers the whole run.
-        If Total < 50 Then 'tenta diverse volte prima di uscire
+        If nErrori < 50 Then 'tenta diverse volte prima di uscire
             Resume erroreCaso
         Else
             If MsgBox("Errore: " & Err.Description & Chr(13) & "riprovare?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
