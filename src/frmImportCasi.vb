@@ -22,7 +22,7 @@ Partial Public Class frmImport
     ''' months, 8 vital status, 9 grading. The SELECT in bFine_Click and every GetValue(i) depend on
     ''' it.
     ''' </summary>
-    Private cmbImporta(9) As System.Windows.Forms.ComboBox
+    Private cmbImporta(NCAMPI) As System.Windows.Forms.ComboBox
     Private Sub bAnnulla_Click()
 
         FineForm = True
@@ -48,7 +48,7 @@ Partial Public Class frmImport
                 Select Case B
                     Case 0
                         A = True
-                        For C = 0 To 9
+                        For C = 0 To NCAMPI
                             If cmbImporta(C).Text = "" Then
                                 A = False
 
@@ -115,7 +115,7 @@ Partial Public Class frmImport
         ' returns, and the running loop notices the caption change after its current row.
         If Not (bFine.Text = "Elabora") Then
             bFine.Text = "Elabora"
-            For i = 0 To 9
+            For i = 0 To NCAMPI
                 cmbImporta(i).Enabled = True
             Next i
             Command2.Enabled = True
@@ -132,7 +132,7 @@ Partial Public Class frmImport
             AnnoMin = "9999"
             AnnoMax = "0"
             bFine.Text = "Stop"
-            For i = 0 To 9
+            For i = 0 To NCAMPI
                 cmbImporta(i).Enabled = False
             Next i
             Command2.Enabled = False
@@ -236,7 +236,7 @@ Partial Public Class frmImport
             lblComment.Text = CStr(Importati) & " casi importati / " & CStr(Saltati) & " casi saltati"
             System.Windows.Forms.Application.DoEvents()
 
-            For i = 0 To 9
+            For i = 0 To NCAMPI
                 ' Only the first seven fields (0 to 6) are required; a null in follow-up, status
                 ' or grading is allowed.
                 If IsDBNull(rsExt.Item(i)) And i <= 6 Then
@@ -477,7 +477,7 @@ CREerr:
             My.Settings.Casi_AnnoMin = "9999"
             My.Settings.Casi_AnnoMax = "0"
             bFine.Text = "Elabora"
-            For i = 0 To 9
+            For i = 0 To NCAMPI
                 cmbImporta(i).Enabled = True
             Next i
             Command2.Enabled = True
@@ -502,7 +502,7 @@ Sblocca:
         My.Settings.Casi_AnnoMin = "9999"
         My.Settings.Casi_AnnoMax = "0"
         bFine.Text = "Elabora"
-        For i = 0 To 9
+        For i = 0 To NCAMPI
             cmbImporta(i).Enabled = True
         Next i
         Command2.Enabled = True
@@ -556,14 +556,14 @@ Sblocca:
         ' The mapping is saved, uppercase, only once all ten columns are chosen, so a partial
         ' choice never overwrites the stored mapping. Elabora stays disabled until then.
         B = True
-        For A = 0 To 9
+        For A = 0 To NCAMPI
             If cmbImporta(A).Text = "" Then
                 B = False
 
             End If
         Next
         If B = True Then
-            For A = 0 To 9
+            For A = 0 To NCAMPI
                 Select Case A
                     Case 0
                         My.Settings.c0 = UCase(cmbImporta(A).Text)
@@ -602,14 +602,14 @@ Sblocca:
 
         bFine.Enabled = False
         B = True
-        For A = 0 To 9
+        For A = 0 To NCAMPI
             If cmbImporta(A).Text = "" Then
                 B = False
 
             End If
         Next
         If B = True Then
-            For A = 0 To 9
+            For A = 0 To NCAMPI
                 Select Case A
                     Case 0
                         My.Settings.c0 = UCase(cmbImporta(A).Text)
@@ -745,7 +745,7 @@ errXX:
         If lstTabella.SelectedItem.ToString = "" Then Exit Sub
         bAvanti.Enabled = True
 
-        For A = 0 To 9
+        For A = 0 To NCAMPI
             cmbImporta(A).Items.Clear()
         Next
         ' The restriction array follows the OLE DB Columns order (catalog, schema, table, column),
@@ -753,7 +753,7 @@ errXX:
         ' and a list is preselected when its saved name matches, ignoring case.
         rsTab = dbExt2.GetOleDbSchemaTable(OleDbSchemaGuid.Columns, New Object() {Nothing, Nothing, lstTabella.SelectedItem.ToString, Nothing})
         For Each CRE In rsTab.Rows
-            For A = 0 To 9
+            For A = 0 To NCAMPI
                 'CRE identifica la colonna di importazione nella tabella dei casi
                 cmbImporta(A).Items.Add(UCase(CRE.Item("column_name")))
                 Select Case A
