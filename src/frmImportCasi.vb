@@ -675,7 +675,7 @@ Sblocca:
         Dim CRE As System.Data.DataRow
 
 
-        On Error GoTo errXX
+        On Error GoTo errCaricamento
         flgErrore = False
         dbExt2 = New OleDbConnection
         ' Connection strings are tried in the order 2, 0, 1, and the first one that
@@ -724,7 +724,7 @@ Sblocca:
         flgSesso = False
 
         Exit Sub
-errXX:
+errCaricamento:
         ' When ErrGest returns True the failing statement is retried; otherwise flgErrore makes
         ' Activated close the form.
         If ErrGest("errCaricamento") Then
@@ -740,7 +740,7 @@ errXX:
         Dim A As Integer
         Dim CRE As DataRow
 
-        On Error GoTo errXX
+        On Error GoTo errTabella
 
         If lstTabella.SelectedItem.ToString = "" Then Exit Sub
         bAvanti.Enabled = True
@@ -814,7 +814,7 @@ errXX:
         'anteprima delle prime righe
         DataGrid1.DataSource = GetDataOledb("SELECT top " & CStr(CInt(Val(Text1.Text))) & " * FROM [" & lstTabella.SelectedItem.ToString & "]", dbExt2)
         Exit Sub
-errXX:
+errTabella:
         If ErrGest("errlstTabella") Then
             Resume
         End If

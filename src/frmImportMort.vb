@@ -189,7 +189,7 @@ CREerr:
 
         Dim CRE As System.Data.DataRow
 
-        On Error GoTo errXX
+        On Error GoTo errCaricamento
         flgErrore = False
         cmbImporta(0) = _cmbImporta_0
         cmbImporta(1) = _cmbImporta_1
@@ -222,7 +222,7 @@ CREerr:
             End If
         Next
         Exit Sub
-errXX:
+errCaricamento:
         ' When ErrGest returns True the failing statement is retried; otherwise flgErrore makes
         ' Activated close the form.
         If ErrGest("errCaricamento") Then
@@ -236,7 +236,7 @@ errXX:
         Dim A As Integer
         Dim CRE As DataRow
 
-        On Error GoTo errXX
+        On Error GoTo errTabella
         bAvanti.Enabled = True
         For A = 0 To NCAMPIM
             cmbImporta(A).Items.Clear()
@@ -249,7 +249,7 @@ errXX:
             Next A
         Next
         Exit Sub
-errXX:
+errTabella:
         If ErrGest("errlstTabella") Then
             Resume
         End If
