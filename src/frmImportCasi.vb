@@ -72,7 +72,7 @@ Partial Public Class frmImport
 
     Private Sub bFine_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles bFine.Click
 
-        On Error GoTo CREerr
+        On Error GoTo errElabora
         Dim i As Integer
         Dim SQL As String 'istruzione sql
         Dim cmdToExecute As OleDbCommand
@@ -463,7 +463,7 @@ loopFinale:
         MsgBox("Importazione terminata!", MsgBoxStyle.Information)
 
         Exit Sub
-CREerr:
+errElabora:
         Motivo = CStr(Err.Number) & " " & Err.Description
         ' Error numbers starting with -214 are treated as SQL errors. The user may retry the
         ' failing statement; otherwise the settings year range is reset and the controls are

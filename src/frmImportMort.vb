@@ -47,7 +47,7 @@ Partial Public Class frmImportMort
 
     Private Sub bFine_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles bFine.Click
 
-        On Error GoTo CREerr
+        On Error GoTo errElabora
         Dim cmdToExecute As OleDbCommand
         Dim rsExt As OleDbDataReader
         Dim MaxVal As Object
@@ -97,7 +97,7 @@ Partial Public Class frmImportMort
         lblComment.Text = "importazione dei decessi in corso..."
         rsExt = cmdToExecute.ExecuteReader
         Do While rsExt.Read
-            ' Any error while a row is read or written skips that row (see CREerr).
+            ' Any error while a row is read or written skips that row (see errElabora).
             flgRiga = True
             Anno = CStr(CInt(rsExt.GetValue(0)))
             Sesso = UCase(rsExt.GetValue(1).ToString.Trim)
@@ -146,7 +146,7 @@ loopFinale:
         Blocca(False)
         MsgBox("Importazione terminata!", MsgBoxStyle.Information)
         Exit Sub
-CREerr:
+errElabora:
         If flgRiga Then Resume erroreRiga
         MsgBox("Errore: " & Err.Description, MsgBoxStyle.Critical)
         pBar.Visible = False

@@ -48,7 +48,7 @@ Partial Public Class frmImportPop
 
     Private Sub bFine_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles bFine.Click
 
-        On Error GoTo CREerr
+        On Error GoTo errElabora
         Dim cmdToExecute As OleDbCommand
         Dim rsExt As OleDbDataReader
         Dim MaxVal As Object
@@ -95,7 +95,7 @@ Partial Public Class frmImportPop
         lblComment.Text = "importazione della popolazione in corso..."
         rsExt = cmdToExecute.ExecuteReader
         Do While rsExt.Read
-            ' Any error while a row is read or written skips that row (see CREerr).
+            ' Any error while a row is read or written skips that row (see errElabora).
             flgRiga = True
             Anno = CStr(CInt(rsExt.GetValue(0)))
             Sesso = UCase(rsExt.GetValue(1).ToString.Trim)
@@ -139,7 +139,7 @@ loopFinale:
         Blocca(False)
         MsgBox("Importazione terminata!", MsgBoxStyle.Information)
         Exit Sub
-CREerr:
+errElabora:
         If flgRiga Then Resume erroreRiga
         MsgBox("Errore: " & Err.Description, MsgBoxStyle.Critical)
         pBar.Visible = False
