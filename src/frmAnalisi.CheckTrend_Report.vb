@@ -6,9 +6,6 @@ Imports System.IO
 Partial Public Class frmAnalisi
     Inherits System.Windows.Forms.Form
 
-#Region "Dichiarazione variabili"
-#End Region
-
     Private Function CheckTrend() As Boolean
         On Error GoTo ErrorHandler
 

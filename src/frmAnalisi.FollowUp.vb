@@ -1,20 +1,6 @@
 Partial Public Class frmAnalisi
     Inherits System.Windows.Forms.Form
 
-#Region " Codice generato da Progettazione Windows Form "
-
-#End Region
-
-#Region " Variabili "
-
-#End Region
-
-#Region " Caselle "
-
-#End Region
-
-#Region " Test XX "
-
 #Region " Test 19 "
 
     Public Function Test19(Optional ByRef LessOrEqual As Boolean = False, Optional ByRef GreatOrEqual As Boolean = False) As Boolean
@@ -157,8 +143,6 @@ errTest19:
         Test19 = False
 
     End Function
-
-#End Region
 
 #End Region
 
