@@ -11,7 +11,6 @@ Partial Public Class frmAnalisi
         Dim i As Integer, j As Integer
         Dim ValoreX As Long
         Dim ValoreY As String
-        Dim ErroriSopra As Boolean
         Dim desErr As String, desAtt As String, desTot As String
         ' 07.03.2013
         Dim K As Integer, P As Integer
@@ -96,8 +95,6 @@ Partial Public Class frmAnalisi
         NTestSup = 0
 
         Dim DataInizio As Double
-
-        Dim idInt As Integer
 
         ' Releases file number 8 in case an earlier run stopped in the error handler with it still
         ' open, since opening a number that is already in use raises an error.
@@ -282,8 +279,6 @@ Partial Public Class frmAnalisi
         txtSiTot.BackColor = Color.Honeydew
         txtNoTot.BackColor = Color.LavenderBlush
 
-        ErroriSopra = False
-
         desAtt = "n.d."
         ' Accuracy below 75% shows image 2 and below 85% shows image 1. For example, 80 of 100
         ' gives 0.80, which shows image 1.
@@ -291,7 +286,6 @@ Partial Public Class frmAnalisi
             ' modificato 06/05/2012
             If checkAcc / checkAccT < 0.75 Then
                 picAcc.Image = imgList.Images(2)
-                ErroriSopra = True
             ElseIf checkAcc / checkAccT < 0.85 Then
                 picAcc.Image = imgList.Images(1)
             Else
@@ -307,7 +301,6 @@ Partial Public Class frmAnalisi
         ' percentage for lblCom.
         If checkAttT > 0 Then
             If checkAtt / checkAttT < 0.8 Then
-                ErroriSopra = True
                 picCom.Image = imgList.Images(2)
             ElseIf checkAtt / checkAttT < 0.9 Then
                 picCom.Image = imgList.Images(1)
@@ -325,7 +318,6 @@ Partial Public Class frmAnalisi
         If PuntiPoss > 0 Then
             If Punti / PuntiPoss < 0.825 Then 'cambiata soglia 21.01.2015
                 picTot.Image = imgList.Images(2)
-                ErroriSopra = True
             ElseIf Punti / PuntiPoss < 0.875 Then 'cambiata soglia 21.01.2015
                 picTot.Image = imgList.Images(1)
             Else
@@ -337,18 +329,11 @@ Partial Public Class frmAnalisi
 
         ' modificato il 06/05/2012: default errori: 0 -> verde, > 0 -> giallo 
         If checkErr + checkErrG > 30 Then
-            ErroriSopra = True
             picErr.Image = imgList.Images(2)
         ElseIf checkErr + checkErrG > 0 Then
             picErr.Image = imgList.Images(1)
         Else
             picErr.Image = imgList.Images(0)
-        End If
-
-        ' modificato 06/09/2011
-        ' direttive 10.11.2011
-        If checkErrG > 0 Then
-            ErroriSopra = True
         End If
 
         ' ordinamento dei test per gap decrescente
@@ -427,7 +412,7 @@ Partial Public Class frmAnalisi
                 ' the numbers integral, so no decimal separator enters the SQL text.
                 UpQry = New OleDbCommand("UPDATE cfgInterpretazioni SET ValorePuntuale=" & Fix(Letto.GetValue(3) * Letto.GetValue(1) / 100) & ", " & "ValoreAtteso=" & Fix(Letto.GetValue(2) * Letto.GetValue(1) / 100) & " " & "WHERE strCodInterpretazione=?", db)
                 UpQry.Parameters.AddWithValue("@cod", Letto.GetValue(0))
-                idInt = UpQry.ExecuteNonQuery
+                UpQry.ExecuteNonQuery()
             End While
             Letto.Close()
             Qry = New OleDbCommand("SELECT Sum(ValoreAtteso)  FROM cfgInterpretazioni", db)
@@ -444,7 +429,7 @@ Partial Public Class frmAnalisi
                 If Letto.GetValue(2) <> 0 Then
                     UpQry = New OleDbCommand("UPDATE cfgInterpretazioni SET ValoreRelativo=" & Fix(Letto.GetValue(1) / Letto.GetValue(2) * 1000) & " WHERE strCodInterpretazione=?", db)
                     UpQry.Parameters.AddWithValue("@cod", Letto.GetValue(0))
-                    idInt = UpQry.ExecuteNonQuery
+                    UpQry.ExecuteNonQuery()
                 End If
             End While
             Letto.Close()
@@ -455,7 +440,6 @@ Partial Public Class frmAnalisi
             PrintLine(8, "CHIAVI DI LETTURA (PESI ASSOLUTI):")
             Qry = New OleDbCommand("SELECT strDescrizione, ValorePuntuale  FROM cfgInterpretazioni WHERE ValorePuntuale is not null ORDER BY ValorePuntuale DESC", db)
             Letto = Qry.ExecuteReader
-            idInt = 0
             While Letto.Read
                 ' Absolute weight is per mille of the total P. For example, 100 out of 400 gives
                 ' 250. A total of zero gives 0.
@@ -467,7 +451,6 @@ Partial Public Class frmAnalisi
             PrintLine(8, "CHIAVI DI LETTURA (PESI RELATIVI):")
             Qry = New OleDbCommand("SELECT strDescrizione, ValoreRelativo  FROM cfgInterpretazioni WHERE ValoreRelativo is not null ORDER BY ValoreRelativo DESC", db)
             Letto = Qry.ExecuteReader
-            idInt = 0
             While Letto.Read
                 PrintLine(8, " (" & Letto.GetValue(1) & ") " & Letto.GetValue(0))
                 ' non serve il ciclo sul timer

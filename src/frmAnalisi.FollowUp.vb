@@ -7,7 +7,6 @@ Partial Public Class frmAnalisi
         Dim Rec As OleDb.OleDbDataReader
         Dim Cmd As OleDb.OleDbCommand
         Dim NomeTest As Integer
-        Dim KeyTest As Integer
         Dim Esito As Boolean                    'Indica esito test
         Dim varEsitoPerc As Single
         Dim CalcRes1, CalcRes2 As Integer
@@ -35,13 +34,11 @@ Partial Public Class frmAnalisi
 
         pBar.Visible = True
         lbltsCommento.Text = chkObj(NomeTest).Text
-        KeyTest = NomeTest * 100
 
         Do While Rec.Read
 
             NTest += 1 : PuntiPoss += Rec.GetValue(6)
             pBar.Value = Rec.GetValue(0)
-            CalcRes1 = False
             ' Only check number 2 is further restricted to follow-up up to actFoll.
             Cmd = New OleDb.OleDbCommand("SELECT count(IDC) FROM tblDati WHERE ANN>=? " & _
                     " AND ANN<=? AND (" & Rec.GetValue(2) & ") " & IIf(Rec.GetValue(0) = 2, "AND FOL<='" & actFoll & "'" & "", ""), db)
@@ -56,7 +53,6 @@ Partial Public Class frmAnalisi
             Cmd.Parameters.AddWithValue("ANN2", txtAnno2.Text)
             CalcRes2 = Cmd.ExecuteScalar
 
-            Esito = True
             If CalcRes2 <> 0 Then
                 ' Example: 12 of 400 records gives 3.
                 varEsitoPerc = Math.Round((CalcRes1 / CalcRes2) * 100, 2)

@@ -7,7 +7,6 @@ Partial Public Class frmAnalisi
         Dim SQL As OleDb.OleDbCommand
         Dim SQLNum As Boolean
         Dim mPvalue As Single, mPvalueAtteso As Single
-        Dim Valido As Boolean
         Dim tsp As Integer
         Dim tspPos As Integer
         Dim mNTest As Integer
@@ -16,7 +15,6 @@ Partial Public Class frmAnalisi
         Dim PNum As Integer
         Dim PDen As Integer
         Dim rsChk As OleDb.OleDbDataReader
-        Dim FuoriMin As Boolean
 
         On Error GoTo errTest18
 
@@ -49,15 +47,12 @@ Partial Public Class frmAnalisi
 
         lbltsCommento.Text = chkObj(iTest).Text
 
-        Dim iChk As Integer = (iTest * 100)
-
         Do While rsChk.Read()
             NTest = NTest + 1
             PuntiPoss = PuntiPoss + rsChk.GetValue(6)
             ' The bar is driven by NCheck rather than by row position. An NCheck above the row
             ' count makes setting Value raise an error.
             pBar.Value = CInt(rsChk.GetValue(0))
-            FuoriMin = False
             ' SQLNUM is pasted inside parentheses after the year filter, so it must be a boolean
             ' expression over tblDati columns.
             SQL = New OleDb.OleDbCommand("SELECT count(IDC) FROM tblDati" & " WHERE ANN>=? " & " AND ANN<=? AND (" & rsChk.GetValue(2) & ")", db)
@@ -72,7 +67,6 @@ Partial Public Class frmAnalisi
             SQL.Parameters.AddWithValue("@AnnoDa", txtAnno1.Text)
             SQL.Parameters.AddWithValue("@AnnoA", txtAnno2.Text)
             PDen = CInt(SQL.ExecuteScalar())
-            SQLNum = True
 
             ' With no denominator rows the value is -1: the limits are skipped and the report
             ' prints "n.d.". Example: 37/250 gives 14.8.
@@ -198,7 +192,6 @@ errTest18:
         Dim dbCmd As OleDb.OleDbCommand
         Dim dbReader As OleDb.OleDbDataReader
         Dim iTest As Long
-        Dim iRegCounter As Long
         Dim i As Long
 
         On Error GoTo errfrmAnalisi_Load

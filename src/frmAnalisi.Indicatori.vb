@@ -418,7 +418,6 @@ errSistemaTassiEta:
 
 
     Private Sub ScriviChiaviL(ByVal strCheck As Int64, ByVal strTest As String, ByVal strTipo As String, ByVal intOsservato As Integer, ByVal intAtteso As Integer)
-        Dim Risposta As Int32
         Dim cmdQuery As OleDb.OleDbCommand
         ' The numbers are concatenated into the SQL, and only the text values are passed as
         ' parameters. Gap is expected minus observed: for example, 12 expected and 9 observed
@@ -426,17 +425,16 @@ errSistemaTassiEta:
         cmdQuery = New OleDb.OleDbCommand("UPDATE cfgTestInterpretazioni SET Atteso=" & CStr(intAtteso) & ", Osservato=" & CStr(intOsservato) & ", Gap=" & CStr(intAtteso - intOsservato) & " WHERE NTest=? and NCheck=" & CStr(strCheck) & " and Tipo=?", db)
         cmdQuery.Parameters.AddWithValue("@NTest", If(strTest, ""))
         cmdQuery.Parameters.AddWithValue("@Tipo", If(strTipo, ""))
-        Risposta = cmdQuery.ExecuteNonQuery()
+        cmdQuery.ExecuteNonQuery()
     End Sub
 
     Private Sub InizializzaChiaviL()
-        Dim Risposta As Int32
         Dim cmdQuery As OleDb.OleDbCommand
         ' There is no WHERE clause, so every row of both tables is cleared.
         cmdQuery = New OleDb.OleDbCommand("UPDATE cfgTestInterpretazioni SET Atteso=null, Osservato=null, Gap=null", db)
-        Risposta = cmdQuery.ExecuteNonQuery()
+        cmdQuery.ExecuteNonQuery()
         cmdQuery = New OleDb.OleDbCommand("UPDATE cfgInterpretazioni SET ValorePuntuale=null, ValoreRelativo=null", db)
-        Risposta = cmdQuery.ExecuteNonQuery()
+        cmdQuery.ExecuteNonQuery()
     End Sub
 
     Private Sub bSelAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bSelAll.Click
