@@ -234,7 +234,7 @@ errTest18:
         txtTrend1.Text = AnnoMin
         txtTrend2.Text = AnnoMax
 
-        btsVisualizzaReport.Enabled = (False)
+        btsVisualizzaReport.Enabled = False
 
         ' Only rows 1–10 for registry IDs 1–100 are cleared. The loop below then fills rows 0–8,
         ' indexed by IDRT.

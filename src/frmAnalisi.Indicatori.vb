@@ -25,7 +25,7 @@ Partial Public Class frmAnalisi
 
         ' Excluding the current registry (actRT) means the results compare it only against the
         ' other registries.
-        cmdQuery = (New OleDb.OleDbCommand("SELECT codrt,ncheck,numeratore,denominatore,pesi FROM cfgEsitiTest WHERE NTest=?  AND CODRT<>?", dbCon))
+        cmdQuery = New OleDb.OleDbCommand("SELECT codrt,ncheck,numeratore,denominatore,pesi FROM cfgEsitiTest WHERE NTest=?  AND CODRT<>?", dbCon)
         ' OleDb binds "?" markers by position, not by name, so the order of AddWithValue calls
         ' must match the order of the markers in the SQL.
         cmdQuery.Parameters.AddWithValue("@NTest", If(NumeroTest, ""))
@@ -119,7 +119,7 @@ errSistemaNumDen:
         'ricevono punteggio 0 (zero)
 
         'determina i valori per attribuire la percentuale di errore
-        cmdQuery = (New OleDb.OleDbCommand("SELECT codrt,ncheck,valore,pesi FROM cfgEsitiTest WHERE NTest=?  AND CODRT<>?", dbCon))
+        cmdQuery = New OleDb.OleDbCommand("SELECT codrt,ncheck,valore,pesi FROM cfgEsitiTest WHERE NTest=?  AND CODRT<>?", dbCon)
         cmdQuery.Parameters.AddWithValue("@NTest", If(NumeroTest, ""))
         cmdQuery.Parameters.AddWithValue("@CODRT", If(actRT, ""))
         rsQuery = cmdQuery.ExecuteReader()
@@ -249,7 +249,7 @@ errSistemaTassi:
 
             MaxCheck = 0
             ' determina i valori per attribuire la percentuale di errore
-            cmdQuery = (New OleDb.OleDbCommand("SELECT codrt,ncheck,valore,pesi FROM cfgEsitiTest WHERE NTest=?  AND CODRT<>? AND Numeratore=" & CStr(J), dbCon))
+            cmdQuery = New OleDb.OleDbCommand("SELECT codrt,ncheck,valore,pesi FROM cfgEsitiTest WHERE NTest=?  AND CODRT<>? AND Numeratore=" & CStr(J), dbCon)
             cmdQuery.Parameters.AddWithValue("@NTest", If(NumeroTest, ""))
             cmdQuery.Parameters.AddWithValue("@CODRT", If(actRT, ""))
             rsQuery = cmdQuery.ExecuteReader()
