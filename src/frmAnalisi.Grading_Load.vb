@@ -5,8 +5,8 @@ Partial Public Class frmAnalisi
     Public Function Test18(Optional ByRef LessOrEqual As Boolean = False, Optional ByRef GreatOrEqual As Boolean = False) As Boolean
 
         Dim SQL As OleDb.OleDbCommand
-        Dim SQLNum As Boolean
-        Dim mPvalue As Single, mPvalueAtteso As Single
+        Dim EntroLimiti As Boolean
+        Dim mPerc As Single, mPvalueAtteso As Single
         Dim tsp As Integer
         Dim tspPos As Integer
         Dim mNTest As Integer
@@ -59,9 +59,8 @@ Partial Public Class frmAnalisi
             SQL.Parameters.AddWithValue("@AnnoDa", txtAnno1.Text)
             SQL.Parameters.AddWithValue("@AnnoA", txtAnno2.Text)
             PNum = CInt(SQL.ExecuteScalar())
-            ' SQLNum means "within MinVal/MaxVal". It is reset to True for every check before the
-            ' limits are tested.
-            SQLNum = True
+            ' EntroLimiti is reset to True for every check before the limits are tested.
+            EntroLimiti = True
 
             SQL = New OleDb.OleDbCommand("SELECT count(IDC) FROM tblDati" & " WHERE ANN>=? " & " AND ANN<=? AND (" & rsChk.GetValue(3) & ")", db)
             SQL.Parameters.AddWithValue("@AnnoDa", txtAnno1.Text)
@@ -71,24 +70,24 @@ Partial Public Class frmAnalisi
             ' With no denominator rows the value is -1: the limits are skipped and the report
             ' prints "n.d.". Example: 37/250 gives 14.8.
             If PDen <> 0 Then
-                mPvalue = CSng(Math.Round((PNum / PDen) * 100, 1))
+                mPerc = CSng(Math.Round((PNum / PDen) * 100, 1))
                 If Not rsChk.IsDBNull(4) Then
                     ' MinVal and MaxVal are each optional, and a NULL skips that bound. Each
                     ' breach adds one to checkErr.
-                    If CSng(rsChk.GetValue(4)) > mPvalue Then
-                        SQLNum = False
+                    If CSng(rsChk.GetValue(4)) > mPerc Then
+                        EntroLimiti = False
                         checkErr = checkErr + 1
                     End If
                 End If
                 If Not rsChk.IsDBNull(5) Then
-                    If CSng(rsChk.GetValue(5)) < mPvalue Then
-                        SQLNum = False
+                    If CSng(rsChk.GetValue(5)) < mPerc Then
+                        EntroLimiti = False
                         checkErr = checkErr + 1
                     End If
                 End If
             Else
                 'Denominatore = 0
-                mPvalue = -1
+                mPerc = -1
             End If
 
             ' Numeratori and Denominatori are indexed by NCheck and passed as the benchmark row.
@@ -98,43 +97,43 @@ Partial Public Class frmAnalisi
             ' Full score when p >= 0.05. When LessOrEqual or GreatOrEqual is set, a significant
             ' deviation in the allowed direction also scores full, but only if p is not negative.
             If (mPvalueAtteso >= 0.05) _
-            Or (mPvalueAtteso >= 0 And mPvalue < (Numeratori(rsChk.GetValue(0)) / Denominatori(rsChk.GetValue(0))) * 100 And LessOrEqual = True) _
-            Or (mPvalueAtteso >= 0 And mPvalue > (Numeratori(rsChk.GetValue(0)) / Denominatori(rsChk.GetValue(0))) * 100 And GreatOrEqual = True) Then
+            Or (mPvalueAtteso >= 0 And mPerc < (Numeratori(rsChk.GetValue(0)) / Denominatori(rsChk.GetValue(0))) * 100 And LessOrEqual = True) _
+            Or (mPvalueAtteso >= 0 And mPerc > (Numeratori(rsChk.GetValue(0)) / Denominatori(rsChk.GetValue(0))) * 100 And GreatOrEqual = True) Then
                 ' Full points, minus full points again when out of limits, so an out-of-limits
                 ' check nets 0 here.
-                Punti = Punti + rsChk.GetValue(6) - IIf(SQLNum, 0, rsChk.GetValue(6))
+                Punti = Punti + rsChk.GetValue(6) - IIf(EntroLimiti, 0, rsChk.GetValue(6))
                 NTestSup = NTestSup + 1
                 tsp = tsp + 1
-                tspPos = tspPos + rsChk.GetValue(6) - IIf(SQLNum, 0, rsChk.GetValue(6))
-                If SQLNum = False Then
+                tspPos = tspPos + rsChk.GetValue(6) - IIf(EntroLimiti, 0, rsChk.GetValue(6))
+                If EntroLimiti = False Then
                     ' A check that passes the test is not left counted in checkErr.
                     checkErr = checkErr - 1
                 End If
-                PrintLine(8, "   " & Format(rsChk.GetValue(0), "000") & ") " & rsChk.GetValue(1) & " (" & IIf(mPvalue <> -1, mPvalue & "%", "n.d.") & " - " & Math.Round((Numeratori(rsChk.GetValue(0)) / Denominatori(rsChk.GetValue(0))) * 100, 1) & "%)" & " p-value: " & Math.Round(mPvalueAtteso, 3) & IIf(SQLNum, "", " *** VALORE FUORI LIMITI ***"))
+                PrintLine(8, "   " & Format(rsChk.GetValue(0), "000") & ") " & rsChk.GetValue(1) & " (" & IIf(mPerc <> -1, mPerc & "%", "n.d.") & " - " & Math.Round((Numeratori(rsChk.GetValue(0)) / Denominatori(rsChk.GetValue(0))) * 100, 1) & "%)" & " p-value: " & Math.Round(mPvalueAtteso, 3) & IIf(EntroLimiti, "", " *** VALORE FUORI LIMITI ***"))
                 If actChiaviL Then
-                    Call ScriviChiaviL(CLng(rsChk.GetValue(0)), Format(iTest, "00"), "A", rsChk.GetValue(6) - IIf(SQLNum, 0, rsChk.GetValue(6)), rsChk.GetValue(6))
+                    Call ScriviChiaviL(CLng(rsChk.GetValue(0)), Format(iTest, "00"), "A", rsChk.GetValue(6) - IIf(EntroLimiti, 0, rsChk.GetValue(6)), rsChk.GetValue(6))
                 End If
             ElseIf (mPvalueAtteso >= 0.01) _
-            Or (mPvalue < Math.Round((Numeratori(rsChk.GetValue(0)) / Denominatori(rsChk.GetValue(0))) * 100, 1) And LessOrEqual = True) _
-            Or (mPvalue > Math.Round((Numeratori(rsChk.GetValue(0)) / Denominatori(rsChk.GetValue(0))) * 100, 1) And GreatOrEqual = True) Then
+            Or (mPerc < Math.Round((Numeratori(rsChk.GetValue(0)) / Denominatori(rsChk.GetValue(0))) * 100, 1) And LessOrEqual = True) _
+            Or (mPerc > Math.Round((Numeratori(rsChk.GetValue(0)) / Denominatori(rsChk.GetValue(0))) * 100, 1) And GreatOrEqual = True) Then
                 ' Half points, truncated. Example: Punti 5 gives 2, or 2 - 5 = -3 when out of
                 ' limits.
-                Punti = Punti + Fix(rsChk.GetValue(6) / 2) - IIf(SQLNum, 0, rsChk.GetValue(6))
+                Punti = Punti + Fix(rsChk.GetValue(6) / 2) - IIf(EntroLimiti, 0, rsChk.GetValue(6))
                 NTestSup = NTestSup + 1
                 tsp = tsp + 1
-                tspPos = tspPos + Fix(rsChk.GetValue(6) / 2) - IIf(SQLNum, 0, rsChk.GetValue(6))
-                PrintLine(8, " ! " & Format(rsChk.GetValue(0), "000") & ") " & rsChk.GetValue(1) & " (" & IIf(mPvalue <> -1, mPvalue & "%", "n.d.") & " - " & Math.Round((Numeratori(rsChk.GetValue(0)) / Denominatori(rsChk.GetValue(0))) * 100, 1) & "%)" & " p-value: " & Math.Round(mPvalueAtteso, 3) & IIf(SQLNum, "", " *** VALORE FUORI LIMITI ***"))
+                tspPos = tspPos + Fix(rsChk.GetValue(6) / 2) - IIf(EntroLimiti, 0, rsChk.GetValue(6))
+                PrintLine(8, " ! " & Format(rsChk.GetValue(0), "000") & ") " & rsChk.GetValue(1) & " (" & IIf(mPerc <> -1, mPerc & "%", "n.d.") & " - " & Math.Round((Numeratori(rsChk.GetValue(0)) / Denominatori(rsChk.GetValue(0))) * 100, 1) & "%)" & " p-value: " & Math.Round(mPvalueAtteso, 3) & IIf(EntroLimiti, "", " *** VALORE FUORI LIMITI ***"))
                 If actChiaviL Then
-                    Call ScriviChiaviL(CLng(rsChk.GetValue(0)), Format(iTest, "00"), "A", Fix(rsChk.GetValue(6) / 2) - IIf(SQLNum, 0, rsChk.GetValue(6)), rsChk.GetValue(6))
+                    Call ScriviChiaviL(CLng(rsChk.GetValue(0)), Format(iTest, "00"), "A", Fix(rsChk.GetValue(6) / 2) - IIf(EntroLimiti, 0, rsChk.GetValue(6)), rsChk.GetValue(6))
                 End If
             Else
                 ' A failed check earns nothing. If it is also out of limits, it loses its full
                 ' points.
-                Punti = Punti - IIf(SQLNum, 0, rsChk.GetValue(6))
-                tspPos = tspPos - IIf(SQLNum, 0, rsChk.GetValue(6))
-                PrintLine(8, "!!!" & Format(rsChk.GetValue(0), "000") & ") " & rsChk.GetValue(1) & " (" & IIf(mPvalue <> -1, mPvalue & "%", "n.d.") & " - " & Math.Round((Numeratori(rsChk.GetValue(0)) / Denominatori(rsChk.GetValue(0))) * 100, 1) & "%)" & " p-value: " & Math.Round(mPvalueAtteso, 3) & IIf(SQLNum, "", " *** VALORE FUORI LIMITI ***"))
+                Punti = Punti - IIf(EntroLimiti, 0, rsChk.GetValue(6))
+                tspPos = tspPos - IIf(EntroLimiti, 0, rsChk.GetValue(6))
+                PrintLine(8, "!!!" & Format(rsChk.GetValue(0), "000") & ") " & rsChk.GetValue(1) & " (" & IIf(mPerc <> -1, mPerc & "%", "n.d.") & " - " & Math.Round((Numeratori(rsChk.GetValue(0)) / Denominatori(rsChk.GetValue(0))) * 100, 1) & "%)" & " p-value: " & Math.Round(mPvalueAtteso, 3) & IIf(EntroLimiti, "", " *** VALORE FUORI LIMITI ***"))
                 If actChiaviL Then
-                    Call ScriviChiaviL(CLng(rsChk.GetValue(0)), Format(iTest, "00"), "A", -IIf(SQLNum, 0, rsChk.GetValue(6)), rsChk.GetValue(6))
+                    Call ScriviChiaviL(CLng(rsChk.GetValue(0)), Format(iTest, "00"), "A", -IIf(EntroLimiti, 0, rsChk.GetValue(6)), rsChk.GetValue(6))
                 End If
             End If
 
