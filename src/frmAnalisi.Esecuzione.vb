@@ -11,7 +11,7 @@ Partial Public Class frmAnalisi
         Dim i As Integer, j As Integer
         Dim ValoreX As Long
         Dim ValoreY As String
-        Dim desErr As String, desAtt As String, desTot As String
+        Dim desCom As String, desAcc As String, desTot As String
         ' 07.03.2013
         Dim K As Integer, P As Integer
 
@@ -279,7 +279,7 @@ Partial Public Class frmAnalisi
         txtSiTot.BackColor = Color.Honeydew
         txtNoTot.BackColor = Color.LavenderBlush
 
-        desAtt = "n.d."
+        desAcc = "n.d."
         ' Accuracy below 75% shows image 2 and below 85% shows image 1. For example, 80 of 100
         ' gives 0.80, which shows image 1.
         If checkAccT > 0 Then
@@ -292,12 +292,12 @@ Partial Public Class frmAnalisi
                 picAcc.Image = imgList.Images(0)
             End If
 
-            ' desAtt holds the accuracy percentage, which is shown in lblAcc.
-            desAtt = Math.Round(100 * (checkAcc / checkAccT), 1) & "%"
+            ' desAcc holds the accuracy percentage, which is shown in lblAcc.
+            desAcc = Math.Round(100 * (checkAcc / checkAccT), 1) & "%"
         End If
 
-        desErr = "n.d."
-        ' Completeness below 80% shows image 2 and below 90% shows image 1. desErr holds this
+        desCom = "n.d."
+        ' Completeness below 80% shows image 2 and below 90% shows image 1. desCom holds this
         ' percentage for lblCom.
         If checkAttT > 0 Then
             If checkAtt / checkAttT < 0.8 Then
@@ -308,7 +308,7 @@ Partial Public Class frmAnalisi
                 picCom.Image = imgList.Images(0)
             End If
 
-            desErr = Math.Round(100 * (checkAtt / checkAttT), 1) & "%"
+            desCom = Math.Round(100 * (checkAtt / checkAttT), 1) & "%"
         End If
 
         desTot = "n.d."
@@ -361,10 +361,10 @@ Partial Public Class frmAnalisi
         PrintLine(8, "BENCHMARK TOTALE: " & IIf(PuntiPoss > 0, Math.Round(100 * (Punti / PuntiPoss), 2) & "%", desTot) & " (" & Punti & "/" & PuntiPoss & ")")
         lblTot.Text = desTot
         ' The report rounds to two decimals, while the labels use one.
-        PrintLine(8, "ACCURATEZZA: " & IIf(checkAccT > 0, Math.Round(100 * (checkAcc / checkAccT), 2) & "%", desAtt))
-        lblAcc.Text = desAtt
-        PrintLine(8, "COMPLETEZZA: " & IIf(checkAttT > 0, Math.Round(100 * (checkAtt / checkAttT), 2) & "%", desErr))
-        lblCom.Text = desErr
+        PrintLine(8, "ACCURATEZZA: " & IIf(checkAccT > 0, Math.Round(100 * (checkAcc / checkAccT), 2) & "%", desAcc))
+        lblAcc.Text = desAcc
+        PrintLine(8, "COMPLETEZZA: " & IIf(checkAttT > 0, Math.Round(100 * (checkAtt / checkAttT), 2) & "%", desCom))
+        lblCom.Text = desCom
         PrintLine(8, "VALORI FUORI LIMITI:  " & (checkErr + checkErrG))
         PrintLine(8, "VALORI FUORI LIMITI GRAVI:  " & checkErrG)
         lblErr.Text = checkErr + checkErrG
