@@ -15,13 +15,13 @@ Partial Public Class frmAnalisi
         ' 07.03.2013
         Dim K As Integer, P As Integer
 
-        Dim camporeset As Boolean
+        Dim TestSelezionato As Boolean
 
         FrameRis.Visible = False
 
         SistemaExtra = SistemaExtraSQL()
 
-        camporeset = False   'verificare che almeno un test sia stato selezionato
+        TestSelezionato = False   'verificare che almeno un test sia stato selezionato
 
         ' Refreshes actRT and actPeso from the current registry and zone selections at the start
         ' of every run.
@@ -51,7 +51,7 @@ Partial Public Class frmAnalisi
 
             TestNome(objIndex) = ""
             TestGap(objIndex) = 0
-            If chkObj(objIndex).CheckState = CheckState.Checked Then camporeset = True
+            If chkObj(objIndex).CheckState = CheckState.Checked Then TestSelezionato = True
         Next
 
         txtSiTot.Text = ""
@@ -62,7 +62,7 @@ Partial Public Class frmAnalisi
         ' modificato 19.09.2012
         Application.DoEvents()
 
-        If Not camporeset Then
+        If Not TestSelezionato Then
             MsgBox("Indicare almeno un test da eseguire", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly)
             Exit Sub
         End If
@@ -140,133 +140,114 @@ Partial Public Class frmAnalisi
         ' Selected tests run in fixed order 1 to 19. Any test returning False ends the run before
         ' scoring, so the indicators and the report button stay unset.
         If chkObj(1).CheckState = CheckState.Checked Then
-            camporeset = True
             If Not Test01() Then
                 Exit Sub
             End If
         End If
 
         If chkObj(2).CheckState = CheckState.Checked Then
-            camporeset = True
             If Not Test02(True, False) Then
                 Exit Sub
             End If
         End If
 
         If chkObj(3).CheckState = CheckState.Checked Then
-            camporeset = True
             If Not Test03(True, False) Then
                 Exit Sub
             End If
         End If
 
         If chkObj(4).CheckState = CheckState.Checked Then
-            camporeset = True
             If Not Test04(False, True) Then
                 Exit Sub
             End If
         End If
 
         If chkObj(5).CheckState = CheckState.Checked Then
-            camporeset = True
             If Not Test05(False, False) Then
                 Exit Sub
             End If
         End If
 
         If chkObj(6).CheckState = CheckState.Checked Then
-            camporeset = True
             If Not Test06(True, False) Then
                 Exit Sub
             End If
         End If
 
         If chkObj(7).CheckState = CheckState.Checked Then
-            camporeset = True
             If Not Test07(False, False) Then
                 Exit Sub
             End If
         End If
 
         If chkObj(8).CheckState = CheckState.Checked Then
-            camporeset = True
             If Not Test08() Then
                 Exit Sub
             End If
         End If
 
         If chkObj(9).CheckState = CheckState.Checked Then
-            camporeset = True
             If Not Test09() Then
                 Exit Sub
             End If
         End If
 
         If chkObj(10).CheckState = CheckState.Checked Then
-            camporeset = True
             If Not Test10() Then
                 Exit Sub
             End If
         End If
 
         If chkObj(11).CheckState = CheckState.Checked Then
-            camporeset = True
             If Not Test11(False, False) Then
                 Exit Sub
             End If
         End If
 
         If chkObj(12).CheckState = CheckState.Checked Then
-            camporeset = True
             If Not Test12() Then
                 Exit Sub
             End If
         End If
 
         If chkObj(13).CheckState = CheckState.Checked Then
-            camporeset = True
             If Not Test13() Then
                 Exit Sub
             End If
         End If
 
         If chkObj(14).CheckState = CheckState.Checked Then
-            camporeset = True
             If Not Test14() Then
                 Exit Sub
             End If
         End If
 
         If chkObj(15).CheckState = CheckState.Checked Then
-            camporeset = True
             If Not Test15(False, False) Then
                 Exit Sub
             End If
         End If
 
         If chkObj(16).CheckState = CheckState.Checked Then
-            camporeset = True
             If Not Test16bis() Then
                 Exit Sub
             End If
         End If
 
         If chkObj(17).CheckState = CheckState.Checked Then
-            camporeset = True
             If Not Test17(True, False) Then
                 Exit Sub
             End If
         End If
 
         If chkObj(18).CheckState = CheckState.Checked Then
-            camporeset = True
             If Not Test18(True, False) Then
                 Exit Sub
             End If
         End If
 
         If chkObj(19).CheckState = CheckState.Checked Then
-            camporeset = True
             If Not Test19(True, False) Then
                 Exit Sub
             End If
