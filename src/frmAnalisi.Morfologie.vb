@@ -1,7 +1,6 @@
 Imports System.Data.OleDb
 Partial Public Class frmAnalisi
     Inherits System.Windows.Forms.Form
-#Region "Test"
     Function Test05(Optional ByRef LessOrEqual As Boolean = False, Optional ByRef GreatOrEqual As Boolean = False) As Boolean
         On Error GoTo ErrTest05
         Dim Cnt As OleDbCommand, dbRead As OleDbDataReader, Proportion As Single
@@ -102,5 +101,4 @@ ErrTest05:
         If Not dbRead Is Nothing Then dbRead.Close()
         Test05 = False
     End Function
-#End Region
 End Class

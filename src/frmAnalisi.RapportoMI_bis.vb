@@ -3,13 +3,6 @@ Option Explicit On
 Partial Public Class frmAnalisi
 	Inherits System.Windows.Forms.Form
 	
-	'**** VARIABILI Test04 ****
-	'**** FINE DEFINIZIONI PER Test04  ****
-	
-	'Matrice Tipi Sogg (row) * Codici Esito (col)
-
-#Region "Designer Defined (DO NOT EDIT)"
-#End Region
     'INIZIO TEST NR. 7
     Public Function Test07bis(Optional ByRef LessOrEqual As Boolean = False, Optional ByRef GreatOrEqual As Boolean = False) As Boolean
         On Error GoTo errTest07

@@ -198,10 +198,4 @@ errTest09:
         Test09 = False
     End Function
 
-
-#Region " Codice generato da Progettazione Windows Form "
-
-#End Region
-
-
 End Class

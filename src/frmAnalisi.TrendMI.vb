@@ -1,13 +1,6 @@
 Partial Public Class frmAnalisi
     Inherits System.Windows.Forms.Form
 
-#Region " Codice generato da Progettazione Windows Form "
-
-#End Region
-
-
-#Region "Test"
-
     Public Function Test08() As Boolean
         Dim i, i2 As Integer
         Dim RRTCom As OleDb.OleDbCommand
@@ -264,10 +257,5 @@ errTest08:
         If Not RRT08Rd Is Nothing Then RRT08Rd.Close()
         Test08 = False
     End Function
-
-
-
-
-#End Region
 
 End Class
