@@ -24,7 +24,6 @@ Partial Public Class frmAnalisi
 
         Dim Temp As Single
         Dim Aderenza As Boolean
-        Dim TestOk3 As Boolean 'Vale falso se non ho risposto a nessuno dei test OBB del primo punto
         Dim TestOkG As Boolean 'Vale falso se non ho risposto a nessuno dei test OBB del gruppo (01,02,03)
 
         PrintLine(8, "")
@@ -66,7 +65,6 @@ Partial Public Class frmAnalisi
             ' The bar's value is the test number, so NCheck must not exceed the Maximum counted
             ' above. Otherwise the error handler is reached.
             pBar.Value = rstCheck.GetValue(0)
-            TestOk3 = False
 
             'faccio la query d ettagliata
             cmd1 = New OleDbCommand("SELECT count(IDC) FROM tblDati WHERE ANN>=? " & " AND ANN<=? AND (" & rstCheck.GetValue(2) & ")", db)

@@ -9,7 +9,7 @@ Partial Public Class frmAnalisi
         PrintLine(8, "")
         PrintLine(8, "ANALISI DISTRIBUZIONE DELLE MORFOLOGIE PER SEDE:")
         cSesso = 5
-        Dim Cc, Punti0, NumPz, DenPz, Somma As Integer
+        Dim Punti0, NumPz, DenPz, Somma As Integer
         Punti0 = 0 : Somma = 0
         ' Snapshot of the running totals; the group's own results are taken as differences from
         ' these values at the end.
@@ -21,7 +21,6 @@ Partial Public Class frmAnalisi
         Cnt = New OleDbCommand("SELECT count(*) FROM tblTest" & Format(cSesso, "00"), dbCon)
         pBar.Maximum = Cnt.ExecuteScalar
         pBar.Visible = True : lbltsCommento.Text = chkObj(cSesso).Text
-        Cc = cSesso * 100
         Do While dbRead.Read
             ' NCheck drives the progress bar, so it must not exceed the row count of the test
             ' table.

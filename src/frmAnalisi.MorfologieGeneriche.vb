@@ -17,8 +17,6 @@ Partial Public Class frmAnalisi
         Dim Num6 As Integer
         Dim Den6 As Integer
         Dim Good As Boolean
-        Dim Test06Lk As Boolean
-        Dim IdxFis As Integer
         Dim CheckOut As Single
         Dim Kappa As Single
         Dim N1 As Integer
@@ -44,12 +42,10 @@ Partial Public Class frmAnalisi
         pBar.Maximum = CmdT06.ExecuteScalar
         pBar.Visible = True
         Me.lbltsCommento.Text = Me.chkObj(TestSis).Text
-        IdxFis = TestSis * 100
         While rsT06.Read
             NTest = NTest + 1
             PuntiPoss = PuntiPoss + rsT06.GetValue(6)
             pBar.Value = rsT06.GetValue(0)
-            Test06Lk = False
 
             ' SQLNUM and SQLDEN are WHERE fragments inserted as they stand; only the year bounds
             ' are parameters.

@@ -20,10 +20,9 @@ Partial Public Class frmAnalisi
         Dim cNum, cDen, PuntiT As Integer
         Dim obj As Object
         Dim drMD As OleDbDataReader
-        Dim presenza, esecuzione As Boolean
+        Dim esecuzione As Boolean
         Dim Nt, NtS, Pt, PtS As Integer
         Dim PercCampione As Single
-        Dim DebugVar7 As Integer
 
         chkNum = 7
         Pt = 0
@@ -44,7 +43,6 @@ Partial Public Class frmAnalisi
         pBar.Maximum = Cmd.ExecuteScalar
         pBar.Visible = True
         lbltsCommento.Text = chkObj(chkNum).Text
-        DebugVar7 = chkNum * 100
 
         Do While drMD.Read
             NTest = NTest + 1
@@ -54,7 +52,6 @@ Partial Public Class frmAnalisi
             pBar.Value = drMD.GetValue(0)
 
             'CHECK 07 VALORE DEL RAPPORTO M/I
-            presenza = False
             Cmd = New OleDbCommand("SELECT SUM(NUM) FROM tblMorti WHERE ANN>=?" & " AND ANN<=? AND (" & drMD.GetValue(2) & ")", db)
             Cmd.Parameters.AddWithValue("@Anno1", txtAnno1.Text)
             Cmd.Parameters.AddWithValue("@Anno2", txtAnno2.Text)

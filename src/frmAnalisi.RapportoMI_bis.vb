@@ -15,9 +15,9 @@ Partial Public Class frmAnalisi
 
         Dim risPVal As Single
 
-        Dim TestNr, indPunti, risPuntiMax, TestExNVMax, TestNotExNV, IndTestOkNV, risDen, PuntiDB, cNum, cDen As Integer
-        Dim VAmin, VAmax, pErr, IndPerc As Single
-        Dim ValErr, swErr As Boolean
+        Dim TestNr, indPunti, risPuntiMax, TestExNVMax, TestNotExNV, IndTestOkNV, cNum, cDen As Integer
+        Dim IndPerc As Single
+        Dim ValErr As Boolean
 
         TestNr = 7
         IndTestOkNV = 0
@@ -34,16 +34,12 @@ Partial Public Class frmAnalisi
         pBar.Visible = True
         lbltsCommento.Text = chkObj(TestNr).Text
 
-        Dim OFFSET As Integer
-        OFFSET = TestNr * 100 'X CHIAVI LOCALI
-
         While rs.Read
 
             NTest = NTest + 1
             PuntiPoss = PuntiPoss + rs.GetValue(6)
             pBar.Value = rs.GetValue(0)
 
-            swErr = False
             cmd = New OleDb.OleDbCommand("SELECT SUM(NUM) FROM tblMorti WHERE ANN>=? " & " AND ANN<=? AND (" & rs.GetValue(2) & ")", db)
             cmd.Parameters.AddWithValue("@Anno1", txtAnno1.Text)
             cmd.Parameters.AddWithValue("@Anno2", txtAnno2.Text)

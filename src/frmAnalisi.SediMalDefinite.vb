@@ -23,8 +23,7 @@ Partial Public Class frmAnalisi
         Dim comNum1 As OleDbCommand
         Dim di1 As OleDbDataReader
         Dim CompPers!
-        Dim CompCalc As Boolean
-        Dim chiaveCH As Integer, editChiave As Boolean
+        Dim editChiave As Boolean
         Dim nNum%, nDen%
 
         Dim nCheck% = 2
@@ -42,8 +41,6 @@ Partial Public Class frmAnalisi
         pBar.Visible = True
         lbltsCommento.Text = chkObj(nCheck).Text
 
-        chiaveCH = nCheck * 100
-
         Do While di1.Read
             NTest += 1
             PuntiPoss += di1.GetValue(6)
@@ -54,7 +51,6 @@ Partial Public Class frmAnalisi
             ' count.
             pBar.Value = di1.GetValue(0)
 
-            CompCalc = False
             ' OleDb binds ? parameters by position, so the start year must be added before the end
             ' year.
             comNum1 = New OleDb.OleDbCommand("SELECT count(IDC) FROM tblDati WHERE ANN>=? AND ANN<=? AND (" & di1.GetValue(2) & ")", db)

@@ -7,7 +7,7 @@ Partial Public Class frmAnalisi
 
 
     Public Function Test09() As Boolean
-        Dim cmd As OleDbCommand, dbRead As OleDbDataReader, ann As Integer, Anno As Integer, pct As Integer, ObjN As Integer
+        Dim cmd As OleDbCommand, dbRead As OleDbDataReader, ann As Integer, Anno As Integer, ObjN As Integer
         Dim n1 As Single, n2 As Single, d1 As Single, d2 As Single
         Dim aUnique As Boolean, aUpper As Boolean, aLower As Boolean, aLastUpper As Boolean, ditn As String
         Dim cntMorti As Object
@@ -38,8 +38,6 @@ Partial Public Class frmAnalisi
         pBar.Visible = True
         lbltsCommento.Text = chkObj(ObjN).Text
 
-        'init
-        pct = ObjN * 100
         'ciclo su tutti i check
         While dbRead.Read
             NTest += 1

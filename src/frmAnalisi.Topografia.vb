@@ -28,14 +28,11 @@ Partial Public Class frmAnalisi
         Dim NumDen As Integer
         Dim HSDValue As Single
 
-        Dim DB2codice As Integer
-
         Dim cmd As OleDbCommand
         Dim rdrTo As OleDbDataReader
 
         Dim ValoreDec As Single
 
-        Dim ValInfInc As Boolean
         Dim ScriviChiave As Boolean
 
         Dim Ni2 As Integer
@@ -67,7 +64,6 @@ Partial Public Class frmAnalisi
         pBar.Maximum = cmd.ExecuteScalar
         pBar.Visible = True
         lbltsCommento.Text = chkObj(NumDen).Text
-        DB2codice = NumDen * 100
 
         Do While rdrTo.Read
             NTest = NTest + 1
@@ -77,7 +73,6 @@ Partial Public Class frmAnalisi
             PuntiPoss = PuntiPoss + rdrTo.GetValue(6)
             ' NCheck drives the progress bar, so it must stay within the row count set as Maximum.
             pBar.Value = rdrTo.GetValue(0)
-            ValInfInc = False
             ' SQLNUM and SQLDEN are pasted into the WHERE clause as text. OleDb binds the ?
             ' markers by position, so Anno1 must be added before Anno2.
             cmd = New OleDbCommand("SELECT count(IDC) FROM tblDati WHERE ANN>=? " & " AND ANN<=? AND (" & rdrTo.GetValue(2) & ")", db)

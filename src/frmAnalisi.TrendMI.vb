@@ -5,7 +5,6 @@ Partial Public Class frmAnalisi
         Dim i, i2 As Integer
         Dim RRTCom As OleDb.OleDbCommand
         Dim RRT08Rd As OleDb.OleDbDataReader
-        Dim CheckID As Integer
         Dim CheckDesc As String
         Dim AnnoNOr As Object
         Dim t, t2 As Boolean
@@ -13,8 +12,6 @@ Partial Public Class frmAnalisi
         Dim ANNum As Integer
         Dim ANNum1 As Integer
         Dim Trend As Boolean
-        Dim valuesRuot(3) As Single
-        Dim valuesErre(3) As Single
         Dim PesM, PesI As Integer
         Dim NTestEsistenti, NTest_Sup, Punti_Poss As Integer
         Dim i3, i4, i5 As Single
@@ -24,7 +21,7 @@ Partial Public Class frmAnalisi
         Dim ValSup, ValInf As Single
         Dim ValSup1, ValInf1 As Single
         Dim Y(5), Num(5) As Single
-        Dim XPrev(5), Dn(5) As Integer
+        Dim XPrev(5) As Integer
         Dim XY_(5), DfScart(5) As Single
 
         On Error GoTo errTest08
@@ -45,14 +42,6 @@ Partial Public Class frmAnalisi
         NTestEsistenti = NTest
         NTest_Sup = NTestSup
 
-        valuesRuot(1) = 12.706
-        valuesRuot(2) = 4.303
-        valuesRuot(3) = 3.182
-
-        valuesErre(1) = 63.657
-        valuesErre(2) = 9.925
-        valuesErre(3) = 5.841
-
         Punti_Poss = PuntiPoss
 
         RRTCom = New OleDb.OleDbCommand("SELECT NCheck,Descrizione,SQLNUM,SQLDEN,Punti FROM tblTest" & Format(i, "00") & SistemaExtra & " ORDER BY NCheck", dbCon)
@@ -63,7 +52,6 @@ Partial Public Class frmAnalisi
         pBar.Visible = True
         lbltsCommento.Text = chkObj(i).Text
 
-        CheckID = i * 100
         Do While RRT08Rd.Read
             NTest = NTest + 1
             PuntiPoss = PuntiPoss + RRT08Rd.GetValue(4)
@@ -108,7 +96,6 @@ Partial Public Class frmAnalisi
 
                     XPrev(i2 - CInt(txtTrend1.Text) + 1) = i2 - CInt(txtTrend1.Text) + 1
                     Num(i2 - CInt(txtTrend1.Text) + 1) = XPrev(i2 - CInt(txtTrend1.Text) + 1) * Y(i2 - CInt(txtTrend1.Text) + 1)
-                    Dn(i2 - CInt(txtTrend1.Text) + 1) = Dn(i2 - CInt(txtTrend1.Text) + 1) ^ 2
 
 
                     ' i4 sums x, i3 sums x squared, ValSup sums the ratios and ValInf sums x times

@@ -14,8 +14,8 @@ Partial Public Class frmAnalisi
         PrintLine(8, "")
         PrintLine(8, "ANALISI DELLA PERCENTUALE VERIFICHE MICROSCOPICHE:")
         Dim FisTest As Single, ChecksTest As OleDbCommand
-        Dim Campione As Integer, strCommento As String, i, TestSuperati, BenchSuperati, TestPuntiAtt, TestPuntiAcc As Integer
-        Dim riga As OleDb.OleDbDataReader, AllRight, pValueOK As Boolean
+        Dim Campione As Integer, TestSuperati, BenchSuperati, TestPuntiAtt, TestPuntiAcc As Integer
+        Dim riga As OleDb.OleDbDataReader, AllRight As Boolean
         Dim Pross As Single, NcHosG, NcHosT, NcHosTS, NcHosPCH, NcHosPH As Integer
         Campione = 4
         TestSuperati = 0
@@ -39,7 +39,6 @@ Partial Public Class frmAnalisi
         pBar.Maximum = ChecksTest.ExecuteScalar()
         pBar.Visible = True
         lbltsCommento.Text = chkObj(Campione).Text
-        i = Campione * 100
 
         'leggi righe
         Do While riga.Read
@@ -48,7 +47,6 @@ Partial Public Class frmAnalisi
             ' NCheck drives the bar, whose maximum is the row count of tblTest04, so NCheck must
             ' not exceed that count.
             pBar.Value = riga.GetValue(0)
-            pValueOK = False
             ' The SQLNUM text from the table is pasted into the WHERE clause. OleDb parameters are
             ' positional, so the two year values must be added in this order.
             ChecksTest = New OleDbCommand("SELECT count(IDC) FROM tblDati WHERE ANN>=? " & _
