@@ -14,12 +14,12 @@ Partial Public Class frmAnalisi
         Dim Trend As Boolean
         Dim PesM, PesI As Integer
         Dim NTestEsistenti, NTest_Sup, Punti_Poss As Integer
-        Dim i3, i4, i5 As Single
+        Dim SommaX2, SommaX, NAnni As Single
         Dim XY As Single
         Dim Scart2 As Single
         Dim Rel, RelErr As Single
-        Dim ValSup, ValInf As Single
-        Dim ValSup1, ValInf1 As Single
+        Dim SommaY, SommaXY As Single
+        Dim MediaX, MediaY As Single
         Dim Y(5), Num(5) As Single
         Dim XPrev(5) As Integer
         Dim XY_(5), DfScart(5) As Single
@@ -56,10 +56,10 @@ Partial Public Class frmAnalisi
             NTest = NTest + 1
             PuntiPoss = PuntiPoss + RRT08Rd.GetValue(4)
 
-            ValSup = 0
-            ValInf = 0
-            i4 = 0
-            i3 = 0
+            SommaY = 0
+            SommaXY = 0
+            SommaX = 0
+            SommaX2 = 0
             CheckDesc = ""
             ' NCheck drives the bar, so it must stay within 0..Maximum (the row count of
             ' tblTest08), or setting Value raises an error.
@@ -68,7 +68,7 @@ Partial Public Class frmAnalisi
 
             ' Number of years, inclusive: 2010 to 2014 gives 5. Y, XPrev and Num hold indices
             ' 1..5, so a range longer than 5 years raises an index error.
-            i5 = CInt(txtTrend2.Text) - CInt(txtTrend1.Text) + 1
+            NAnni = CInt(txtTrend2.Text) - CInt(txtTrend1.Text) + 1
 
             For i2 = CInt(txtTrend1.Text) To CInt(txtTrend2.Text)
                 ' The configured SQL fragment is wrapped in parentheses so an OR inside it cannot
@@ -98,12 +98,10 @@ Partial Public Class frmAnalisi
                     Num(i2 - CInt(txtTrend1.Text) + 1) = XPrev(i2 - CInt(txtTrend1.Text) + 1) * Y(i2 - CInt(txtTrend1.Text) + 1)
 
 
-                    ' i4 sums x, i3 sums x squared, ValSup sums the ratios and ValInf sums x times
-                    ' ratio.
-                    i4 = i4 + XPrev(i2 - CInt(txtTrend1.Text) + 1)
-                    i3 = i3 + XPrev(i2 - CInt(txtTrend1.Text) + 1) ^ 2
-                    ValSup = ValSup + Y(i2 - CInt(txtTrend1.Text) + 1)
-                    ValInf = ValInf + Num(i2 - CInt(txtTrend1.Text) + 1)
+                    SommaX = SommaX + XPrev(i2 - CInt(txtTrend1.Text) + 1)
+                    SommaX2 = SommaX2 + XPrev(i2 - CInt(txtTrend1.Text) + 1) ^ 2
+                    SommaY = SommaY + Y(i2 - CInt(txtTrend1.Text) + 1)
+                    SommaXY = SommaXY + Num(i2 - CInt(txtTrend1.Text) + 1)
 
                     CheckDesc = CheckDesc & " " & CStr(Math.Round(ANNum1 / ANNum * 100, 1)) & "% "
                 End If
@@ -112,8 +110,8 @@ Partial Public Class frmAnalisi
 
             If Trend Then
                 'Calcoli
-                ValSup1 = i4 / i5
-                ValInf1 = ValSup / i5
+                MediaX = SommaX / NAnni
+                MediaY = SommaY / NAnni
 
                 t = True
                 t2 = True
@@ -123,23 +121,23 @@ Partial Public Class frmAnalisi
 
                 For i2 = 1 To (CInt(txtTrend2.Text) - CInt(txtTrend1.Text) + 1)
 
-                    XY_(i2) = (XPrev(i2) - ValSup1) ^ 2
+                    XY_(i2) = (XPrev(i2) - MediaX) ^ 2
                     XY = XY + XY_(i2)
 
-                    DfScart(i2) = (Y(i2) - ValInf1) ^ 2
+                    DfScart(i2) = (Y(i2) - MediaY) ^ 2
                     Scart2 = Scart2 + DfScart(i2)
                 Next
 
 
                 ' Least-squares slope of ratio over year. For x = 1..5 the denominator is 55 -
                 ' 225/5 = 10.
-                Rel = (ValInf - i4 * ValSup / i5) / (i3 - (i4 ^ 2) / i5)
+                Rel = (SommaXY - SommaX * SommaY / NAnni) / (SommaX2 - (SommaX ^ 2) / NAnni)
 
 
                 ' Squared standard error of the slope, which needs more than two years. When it is
                 ' not positive, a fixed 0.05 is used so the intervals keep some width.
-                If ((Scart2 - (Rel ^ 2) * XY) * (1 / (i5 - 2)) / XY) > 0 Then
-                    RelErr = Math.Sqrt(((Scart2 - (Rel ^ 2) * XY) * (1 / (i5 - 2)) / XY))
+                If ((Scart2 - (Rel ^ 2) * XY) * (1 / (NAnni - 2)) / XY) > 0 Then
+                    RelErr = Math.Sqrt(((Scart2 - (Rel ^ 2) * XY) * (1 / (NAnni - 2)) / XY))
                 Else
                     RelErr = 0.05
                 End If
