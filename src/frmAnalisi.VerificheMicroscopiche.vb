@@ -14,14 +14,14 @@ Partial Public Class frmAnalisi
         PrintLine(8, "")
         PrintLine(8, "ANALISI DELLA PERCENTUALE VERIFICHE MICROSCOPICHE:")
         Dim FisTest As Single, ChecksTest As OleDbCommand
-        Dim Campione As Integer, TestSuperati, BenchSuperati, TestPuntiAtt, TestPuntiAcc As Integer
+        Dim Campione As Integer, TestSuperati, BenchSuperati, TestPuntiAcc, TestPuntiAtt As Integer
         Dim riga As OleDb.OleDbDataReader, AllRight As Boolean
         Dim Pross As Single, NcHosG, NcHosT, NcHosTS, NcHosPCH, NcHosPH As Integer
         Campione = 4
         TestSuperati = 0
         BenchSuperati = 0
-        TestPuntiAtt = 0
         TestPuntiAcc = 0
+        TestPuntiAtt = 0
         ' Snapshot of the form-wide running totals, so this test's own counts are the differences
         ' taken after the loop.
         NcHosTS = NTest
@@ -97,8 +97,8 @@ Partial Public Class frmAnalisi
                 NTestSup = NTestSup + 1
                 TestSuperati = TestSuperati + 1
                 BenchSuperati = BenchSuperati + riga.GetValue(6)
-                TestPuntiAtt = TestPuntiAtt + riga.GetValue(6)
                 TestPuntiAcc = TestPuntiAcc + riga.GetValue(6)
+                TestPuntiAtt = TestPuntiAtt + riga.GetValue(6)
                 If AllRight = False Then
                     ' A statistical pass takes back one out-of-limits error.
                     checkErr = checkErr - 1
@@ -122,16 +122,16 @@ Partial Public Class frmAnalisi
                 'trattenuto
                 If (FisTest > 0.0005 And Pross < Numeratori(riga.GetValue(0)) / Denominatori(riga.GetValue(0)) * 100 And LessOrEqual) Or _
                     (FisTest > 0.0005 And Pross > Numeratori(riga.GetValue(0)) / Denominatori(riga.GetValue(0)) * 100 And GreatOrEqual) = True Then
-                    ' A deviation in the allowed direction keeps full points in TestPuntiAtt.
-                    TestPuntiAtt = TestPuntiAtt + riga.GetValue(6)
-                    TestPuntiAcc = TestPuntiAcc + Fix(riga.GetValue(6) / 2) - IIf(AllRight = True, 0, 2 * riga.GetValue(6))
+                    ' A deviation in the allowed direction keeps full points in TestPuntiAcc.
+                    TestPuntiAcc = TestPuntiAcc + riga.GetValue(6)
+                    TestPuntiAtt = TestPuntiAtt + Fix(riga.GetValue(6) / 2) - IIf(AllRight = True, 0, 2 * riga.GetValue(6))
                     If actChiaviL = True Then
                         ScriviChiaviL(riga.GetValue(0), Format(Campione, "00"), "A", riga.GetValue(6), riga.GetValue(6))
                         ScriviChiaviL(riga.GetValue(0), Format(Campione, "00"), "C", Fix(riga.GetValue(6) / 2) - IIf(AllRight = True, 0, 2 * riga.GetValue(6)), riga.GetValue(6))
                     End If
                 Else
-                    TestPuntiAtt = TestPuntiAtt + Fix(riga.GetValue(6) / 2) - IIf(AllRight = True, 0, 2 * riga.GetValue(6))
                     TestPuntiAcc = TestPuntiAcc + Fix(riga.GetValue(6) / 2) - IIf(AllRight = True, 0, 2 * riga.GetValue(6))
+                    TestPuntiAtt = TestPuntiAtt + Fix(riga.GetValue(6) / 2) - IIf(AllRight = True, 0, 2 * riga.GetValue(6))
                     If actChiaviL = True Then
                         ScriviChiaviL(riga.GetValue(0), Format(Campione, "00"), "A", Fix(riga.GetValue(6) / 2) - IIf(AllRight = True, 0, 2 * riga.GetValue(6)), riga.GetValue(6))
                         ScriviChiaviL(riga.GetValue(0), Format(Campione, "00"), "C", Fix(riga.GetValue(6) / 2) - IIf(AllRight = True, 0, 2 * riga.GetValue(6)), riga.GetValue(6))
@@ -148,17 +148,17 @@ Partial Public Class frmAnalisi
                 BenchSuperati = BenchSuperati - IIf(AllRight = True, 0, riga.GetValue(6))
                 If (Pross < Numeratori(riga.GetValue(0)) / Denominatori(riga.GetValue(0)) * 100 And LessOrEqual) Or _
                     (Pross > Numeratori(riga.GetValue(0)) / Denominatori(riga.GetValue(0)) * 100 And GreatOrEqual) = True Then
-                    TestPuntiAtt = TestPuntiAtt + riga.GetValue(6)
+                    TestPuntiAcc = TestPuntiAcc + riga.GetValue(6)
                     ' The penalty is three times the points. Example: 5 points out of limits gives
                     ' -15.
-                    TestPuntiAcc = TestPuntiAcc - IIf(AllRight = True, 0, 3 * riga.GetValue(6))
+                    TestPuntiAtt = TestPuntiAtt - IIf(AllRight = True, 0, 3 * riga.GetValue(6))
                     If actChiaviL = True Then
                         ScriviChiaviL(riga.GetValue(0), Format(Campione, "00"), "A", riga.GetValue(6), riga.GetValue(6))
                         ScriviChiaviL(riga.GetValue(0), Format(Campione, "00"), "C", -IIf(AllRight = True, 0, 3 * riga.GetValue(6)), riga.GetValue(6))
                     End If
                 Else
-                    TestPuntiAtt = TestPuntiAtt - IIf(AllRight = True, 0, 3 * riga.GetValue(6))
                     TestPuntiAcc = TestPuntiAcc - IIf(AllRight = True, 0, 3 * riga.GetValue(6))
+                    TestPuntiAtt = TestPuntiAtt - IIf(AllRight = True, 0, 3 * riga.GetValue(6))
                     If actChiaviL = True Then
                         ScriviChiaviL(riga.GetValue(0), Format(Campione, "00"), "A", -IIf(AllRight = True, 0, 3 * riga.GetValue(6)), riga.GetValue(6))
                         ScriviChiaviL(riga.GetValue(0), Format(Campione, "00"), "C", -IIf(AllRight = True, 0, 3 * riga.GetValue(6)), riga.GetValue(6))
@@ -187,9 +187,9 @@ Partial Public Class frmAnalisi
         pBar.Value = pBar.Maximum
         lbltsCommento.Text = String.Empty
         Application.DoEvents()
-        checkAtt = checkAtt + TestPuntiAcc
+        checkAtt = checkAtt + TestPuntiAtt
         checkAttT = checkAttT + PuntiPoss - NcHosPH
-        checkAcc = checkAcc + TestPuntiAtt
+        checkAcc = checkAcc + TestPuntiAcc
         checkAccT = checkAccT + PuntiPoss - NcHosPH
 
         FileClose(8)
