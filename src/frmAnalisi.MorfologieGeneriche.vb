@@ -18,7 +18,7 @@ Partial Public Class frmAnalisi
         Dim Den6 As Integer
         Dim Good As Boolean
         Dim CheckOut As Single
-        Dim Kappa As Single
+        Dim pValue As Single
         Dim N1 As Integer
         Dim N2 As Integer
         Dim Nsup As Integer
@@ -79,30 +79,30 @@ Partial Public Class frmAnalisi
             End If
             ' Fisher test on the 2x2 table of benchmark hits/misses against observed hits/misses
             ' for the same NCheck.
-            Kappa = FisherTest(Numeratori(rsT06.GetValue(0)), Denominatori(rsT06.GetValue(0)) - Numeratori(rsT06.GetValue(0)), Num6, Den6 - Num6, False, True)
+            pValue = FisherTest(Numeratori(rsT06.GetValue(0)), Denominatori(rsT06.GetValue(0)) - Numeratori(rsT06.GetValue(0)), Num6, Den6 - Num6, False, True)
             ' Full pass at p >= 0.05, or at any non-negative p when the allowed direction flag
             ' matches the deviation.
-            If Kappa >= 0.05 Or (Kappa >= 0 And CheckOut < (Numeratori(rsT06.GetValue(0)) / Denominatori(rsT06.GetValue(0))) * 100 And LessOrEqual = True) Or (Kappa >= 0 And CheckOut > (Numeratori(rsT06.GetValue(0)) / Denominatori(rsT06.GetValue(0))) * 100 And GreatOrEqual = True) Then 'test superato
+            If pValue >= 0.05 Or (pValue >= 0 And CheckOut < (Numeratori(rsT06.GetValue(0)) / Denominatori(rsT06.GetValue(0))) * 100 And LessOrEqual = True) Or (pValue >= 0 And CheckOut > (Numeratori(rsT06.GetValue(0)) / Denominatori(rsT06.GetValue(0))) * 100 And GreatOrEqual = True) Then 'test superato
                 Punti = Punti + rsT06.GetValue(6)
                 NTestSup = NTestSup + 1 : Nsup = Nsup + 1
                 PuntiExt = PuntiExt + rsT06.GetValue(6)
                 ' A passed statistical test withdraws the out-of-limits error counted above.
                 If Not Good Then checkErr = checkErr - 1
-                PrintLine(8, "   " & Format(rsT06.GetValue(0), "000") & ") " & rsT06.GetValue(1) & " (" & IIf(Not CheckOut = -1, CheckOut & "%", "n.d.") & " - " & Math.Round(Numeratori(rsT06.GetValue(0)) / Denominatori(rsT06.GetValue(0)) * 100, 1) & "%)" & " p-value: " & Math.Round(Kappa, 3))
+                PrintLine(8, "   " & Format(rsT06.GetValue(0), "000") & ") " & rsT06.GetValue(1) & " (" & IIf(Not CheckOut = -1, CheckOut & "%", "n.d.") & " - " & Math.Round(Numeratori(rsT06.GetValue(0)) / Denominatori(rsT06.GetValue(0)) * 100, 1) & "%)" & " p-value: " & Math.Round(pValue, 3))
                 If actChiaviL = True Then ScriviChiaviL(rsT06.GetValue(0), Format(TestSis, "00"), "A", rsT06.GetValue(6), rsT06.GetValue(6))
-            ElseIf Kappa >= 0.01 Or (CheckOut < (Numeratori(rsT06.GetValue(0)) / Denominatori(rsT06.GetValue(0))) * 100 And LessOrEqual = True) Or (CheckOut > (Numeratori(rsT06.GetValue(0)) / Denominatori(rsT06.GetValue(0))) * 100 And GreatOrEqual = True) Then
+            ElseIf pValue >= 0.01 Or (CheckOut < (Numeratori(rsT06.GetValue(0)) / Denominatori(rsT06.GetValue(0))) * 100 And LessOrEqual = True) Or (CheckOut > (Numeratori(rsT06.GetValue(0)) / Denominatori(rsT06.GetValue(0))) * 100 And GreatOrEqual = True) Then
                 ' Half the weight, truncated, less the full weight if out of limits. For example,
                 ' weight 5 gives 2, or -3 when out of limits.
                 Punti = Punti + Fix(rsT06.GetValue(6) / 2) - IIf(Good, 0, rsT06.GetValue(6))
                 NTestSup = NTestSup + 1 : Nsup = Nsup + 1
                 PuntiExt = PuntiExt + Fix(rsT06.GetValue(6) / 2) - IIf(Good, 0, rsT06.GetValue(6))
-                PrintLine(8, " ! " & Format(rsT06.GetValue(0), "000") & ") " & rsT06.GetValue(1) & " (" & IIf(Not CheckOut = -1, CheckOut & "%", "n.d.") & " - " & Math.Round(Numeratori(rsT06.GetValue(0)) / Denominatori(rsT06.GetValue(0)) * 100, 1) & "%)" & " p-value: " & Math.Round(Kappa, 3) & IIf(Good, "", " *** VALORE FUORI LIMITI ***"))
+                PrintLine(8, " ! " & Format(rsT06.GetValue(0), "000") & ") " & rsT06.GetValue(1) & " (" & IIf(Not CheckOut = -1, CheckOut & "%", "n.d.") & " - " & Math.Round(Numeratori(rsT06.GetValue(0)) / Denominatori(rsT06.GetValue(0)) * 100, 1) & "%)" & " p-value: " & Math.Round(pValue, 3) & IIf(Good, "", " *** VALORE FUORI LIMITI ***"))
                 If actChiaviL = True Then ScriviChiaviL(rsT06.GetValue(0), Format(TestSis, "00"), "A", Fix(rsT06.GetValue(6) / 2) - IIf(Good, 0, rsT06.GetValue(6)), rsT06.GetValue(6))
             Else
                 ' A failed check earns nothing and loses its full weight only when out of limits.
                 Punti = Punti - IIf(Good, 0, rsT06.GetValue(6))
                 PuntiExt = PuntiExt - IIf(Good, 0, rsT06.GetValue(6))
-                PrintLine(8, "!!!" & Format(rsT06.GetValue(0), "000") & ") " & rsT06.GetValue(1) & " (" & IIf(Not CheckOut = -1, CheckOut & "%", "n.d.") & " - " & Math.Round(Numeratori(rsT06.GetValue(0)) / Denominatori(rsT06.GetValue(0)) * 100, 1) & "%)" & " p-value: " & Math.Round(Kappa, 3) & IIf(Good, "", " *** VALORE FUORI LIMITI ***"))
+                PrintLine(8, "!!!" & Format(rsT06.GetValue(0), "000") & ") " & rsT06.GetValue(1) & " (" & IIf(Not CheckOut = -1, CheckOut & "%", "n.d.") & " - " & Math.Round(Numeratori(rsT06.GetValue(0)) / Denominatori(rsT06.GetValue(0)) * 100, 1) & "%)" & " p-value: " & Math.Round(pValue, 3) & IIf(Good, "", " *** VALORE FUORI LIMITI ***"))
                 If actChiaviL = True Then ScriviChiaviL(rsT06.GetValue(0), Format(TestSis, "00"), "A", -IIf(Good, 0, rsT06.GetValue(6)), rsT06.GetValue(6))
             End If
             Application.DoEvents()
