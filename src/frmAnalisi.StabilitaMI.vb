@@ -11,8 +11,8 @@ Partial Public Class frmAnalisi
         Dim n1 As Single, n2 As Single, d1 As Single, d2 As Single
         Dim aUnique As Boolean, aUpper As Boolean, aLower As Boolean, aLastUpper As Boolean, ditn As String
         Dim cntMorti As Object
-        Dim ditMorti As Integer, ditDati As Integer, pctBenchMin As Integer
-        Dim ditarr(2, 3, 5) As Single, ObjNMin As Integer, ObjNMax As Integer
+        Dim ditMorti As Integer, ditDati As Integer, PuntiPossP As Integer
+        Dim ditarr(2, 3, 5) As Single, NTestP As Integer, NTestSupP As Integer
         Dim ObjAtt As Integer, ObjAttP As Integer
 
         On Error GoTo errTest09
@@ -28,9 +28,9 @@ Partial Public Class frmAnalisi
         ObjAttP = 0 'n. punti positivi
         ' Snapshot the running totals before this test so that later differences give only this
         ' test's share. For example, NTest 40 before and 52 after means 12 checks here.
-        pctBenchMin = PuntiPoss
-        ObjNMin = NTest
-        ObjNMax = NTestSup
+        PuntiPossP = PuntiPoss
+        NTestP = NTest
+        NTestSupP = NTestSup
         cmd = New OleDbCommand("SELECT NCheck,Descrizione,SQLNUM,SQLDEN,Punti FROM tblTest" & Format(ObjN, "00") & SistemaExtra & " ORDER BY NCheck", dbCon)
         dbRead = cmd.ExecuteReader()
         cmd = New OleDbCommand("SELECT count(*) FROM tblTest" & Format(ObjN, "00"), dbCon)
@@ -162,24 +162,24 @@ Partial Public Class frmAnalisi
 
             Application.DoEvents()
         End While
-        txtObj(0, ObjN).Text = NTestSup - ObjNMax
+        txtObj(0, ObjN).Text = NTestSup - NTestSupP
         ' Failed count is this test's checks minus this test's passes.
-        txtObj(1, ObjN).Text = NTest - NTestSup - (ObjNMin - ObjNMax)
+        txtObj(1, ObjN).Text = NTest - NTestSup - (NTestP - NTestSupP)
 
         txtObj(0, ObjN).BackColor = Color.Honeydew
         txtObj(1, ObjN).BackColor = Color.LavenderBlush
 
         PrintLine(8, "")
-        PrintLine(8, "Test superati: " & ObjAtt & "/" & NTest - ObjNMin & " (benchmark: " & ObjAttP & "/" & PuntiPoss - pctBenchMin & ")")
+        PrintLine(8, "Test superati: " & ObjAtt & "/" & NTest - NTestP & " (benchmark: " & ObjAttP & "/" & PuntiPoss - PuntiPossP & ")")
         pBar.Value = pBar.Maximum
         lbltsCommento.Text = ""
         Application.DoEvents()
 
         TestNome(ObjN) = "Test " & ObjN & ". Stabilità del rapporto M/I"
         ' Points missed in this test, measured against the possible points added here.
-        TestGap(ObjN) = PuntiPoss - pctBenchMin - ObjAttP
+        TestGap(ObjN) = PuntiPoss - PuntiPossP - ObjAttP
         checkAtt += ObjAttP
-        checkAttT += PuntiPoss - pctBenchMin
+        checkAttT += PuntiPoss - PuntiPossP
         FileClose(8)
 
         dbRead.Close()
