@@ -5,10 +5,6 @@ Imports CheckSOLVOLIN.Generale
 Partial Public Class frmAnalisi
     Inherits System.Windows.Forms.Form
 
-#Region "Variabili - Controlli"
-
-#End Region
-
     Function Test11(Optional ByRef LessOrEqual As Boolean = False, Optional ByRef GreatOrEqual As Boolean = False) As Boolean
         On Error GoTo errTest11
 

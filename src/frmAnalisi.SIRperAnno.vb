@@ -2,11 +2,6 @@ Partial Public Class frmAnalisi
 
     Inherits System.Windows.Forms.Form
 
-#Region " Dichiarazione variabili "
-
-
-#End Region
-
     Public Function Test16bis() As Boolean
         ' ANALISI DI TENDENZA DEL TASSO STD INDIRETTO
 
@@ -301,9 +296,5 @@ errTest16bis:
         Test16bis = False
 
     End Function
-#Region " Variabili per form "
-
-
-#End Region
 
 End Class

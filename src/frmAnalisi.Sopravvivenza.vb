@@ -1,10 +1,6 @@
 Partial Public Class frmAnalisi
     Inherits System.Windows.Forms.Form
 
-#Region " Code generato dalla Gestione Form di Windows "
-
-#End Region
-
 #Region " Test di analisi "
 
     Public Function Test15(Optional ByRef LessOrEqual As Boolean = False, Optional ByRef GreatOrEqual As Boolean = False) As Boolean

@@ -3,11 +3,6 @@ Imports System.Data.OleDb
 Partial Public Class frmAnalisi
     Inherits System.Windows.Forms.Form
 
-    'variabili
-
-#Region "12"
-
-    'Test12
     Function Test12() As Boolean
 
         ' Runs the age-specific incidence check. Each row of the test table is scored by comparing
@@ -277,11 +272,6 @@ errTest12:
 
     End Function
 
-#End Region
-
-#Region "13"
-
-    'Test13
     Function Test13() As Boolean
 
         ' Runs the check on the stability of microscopic verification. For each test row it takes
@@ -471,7 +461,5 @@ errTest13:
         End If
 
     End Function
-
-#End Region
 
 End Class

@@ -5,11 +5,6 @@ Imports System.Data.OleDb
 Partial Public Class frmAnalisi
     Inherits System.Windows.Forms.Form
 
-    'COSTANTI DA ASSEGNARE
-    'Descrizione, gap, tassi e loro errore relativo ad ogni singolo test
-
-    'Array di oggetti per la grafica
-
 #Region "Test su tassi della totalità"
     ''' <summary>
     ''' Scores each check of group 14 with a directly age-standardised rate over three age bands
