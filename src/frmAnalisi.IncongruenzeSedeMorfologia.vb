@@ -22,10 +22,8 @@ Partial Public Class frmAnalisi
         Dim NTestTotGruppo As Integer
         Dim NTestSupGruppo As Integer
         Dim PunteggioMaxGruppo As Integer
-        Dim IDX As Integer
         Dim Tasso As Single 'Tasso osservato nel sistema soggetto a verifica
         Dim rdrNumDen As OleDbDataReader 'lettore delle tblTestXXXNum e tblTestXXXDen
-        Dim Adm As Boolean 'variabile che memorizza la realizzazione delle condizioni di accettabilità e rigetto
 
         Dim OKVal As Boolean
         Dim np As Integer
@@ -62,8 +60,6 @@ Partial Public Class frmAnalisi
         'inserimento nella status bar
         lbltsCommento.Text = chkObj(IDTest).Text
 
-        IDX = IDTest * 100
-
         Do While rdrNumDen.Read
             'Acquisizione PunteggioMax e Incrementa PunteggioMax
             NTest = NTest + 1
@@ -74,8 +70,6 @@ Partial Public Class frmAnalisi
             pBar.Value = rdrNumDen.GetValue(0)
 
             'Step 0 - Condizione di accettabilità negativa
-            'Setup della condizione di Accettazione / Rigetto
-            Adm = False
 
             'Determinazione del Numeratore
             cmdTmp = New OleDbCommand("SELECT count(IDC) FROM tblDati" & _

@@ -36,7 +36,6 @@ Partial Public Class frmAnalisi
         pBar.Visible = True
 
         lbltsCommento.Text = chkObj(f).Text
-        Dim index As Integer = f * 100
 
         Dim NTestLoc As Integer
         Dim NTestDenLoc As Integer
@@ -46,9 +45,6 @@ Partial Public Class frmAnalisi
             ' The bar's value is set to NCheck, so every NCheck must lie between 0 and the row
             ' count used as Maximum.
             pBar.Value = dbReadLocal.GetValue(0)
-
-            'Per controllo errori
-            Dim ControlloErrori As Boolean = False
 
             ' The stored SQLNUM condition is put in parentheses so that any OR inside it stays
             ' within the year filter.

@@ -5,7 +5,6 @@ Partial Public Class frmAnalisi
     Public Function Test16bis() As Boolean
         ' ANALISI DI TENDENZA DEL TASSO STD INDIRETTO
 
-        Dim FlagErr As Boolean
         Dim FlagEsitoPos, FlagEsitoNeg As Boolean
         Dim NumRecord As Integer
         Dim Num(,), Den(,) As Integer
@@ -23,14 +22,11 @@ Partial Public Class frmAnalisi
       
         Dim AnnoRif As Integer
         Dim Fase As Integer
-        Dim ResTot As Double, ResCampo As String
-        Dim Z As Boolean
-        Dim NTestAtt, NTestSupAtt As Integer, StringaRes As String
+        Dim NTestSupAtt As Integer, StringaRes As String
 
         Dim NOsserv(,), NOsservMIO() As Integer
         Dim NOsservTOT As Integer
         Dim RRTot() As Single, RR As Single
-        Dim Pt As Integer
         Dim GapPunt As Integer
         Dim GapPunt1 As Integer
         Dim indice As Integer
@@ -108,7 +104,6 @@ Partial Public Class frmAnalisi
 
         lbltsCommento.Text = chkObj(NumRecord).Text
         ' NumRecord 16 picks tblTest16 and the checkbox and text boxes of this test.
-        Pt = NumRecord * 100
 
 
         Do While rs.Read
@@ -117,7 +112,6 @@ Partial Public Class frmAnalisi
             PuntiPoss += rs.GetValue(4)
             ' NCheck drives the bar, so it must stay within 0 and the row count set as Maximum.
             pBar.Value = rs.GetValue(0)
-            Z = False
             StringaRes = "" ' Stringa da stampare in output
 
             ' These sums build up across years, so they are cleared for each indicator.

@@ -22,7 +22,7 @@ Partial Public Class frmAnalisi
         Dim PuntiPossOld As Integer = PuntiPoss
         Dim pValue As Single
         Dim perC As Single
-        Dim mbchecketa, numCase, dencase As Integer
+        Dim numCase, dencase As Integer
         Dim normale As Boolean
 
         SistemaNumDen(Format(numTest, "00"), True, False)
@@ -35,15 +35,12 @@ Partial Public Class frmAnalisi
 
         pBar.Visible = True
         lbltsCommento.Text = chkObj(numTest).Text
-        mbchecketa = numTest * 100
 
         'esecuzione test
         Do While dbRead.Read
             NTest += 1
             PuntiPoss += dbRead.GetValue(6)
             pBar.Value = dbRead.GetValue(0)
-
-            Dim test1 As Boolean = False
 
             cmd = New OleDb.OleDbCommand("SELECT count(IDC) FROM tblDati " & "WHERE " & _
             "ANN>=? " & " AND ANN<=? AND (" & dbRead.GetValue(2) & ")", db)

@@ -16,12 +16,9 @@ Partial Public Class frmAnalisi
         ' Only indexes 1 to 5 are used, one per age band.
         Dim NumUnSesso(18) As Integer
         Dim DenUnSesso(18) As Integer
-        Dim NumDoppioSesso(18) As Integer
         Dim cas(18) As Integer
-        Dim RateUltimo As String
         Dim NumEta As Integer
         Dim se As String
-        Dim Superiore As Boolean
         Dim TassoCasi(18) As Single
         Dim RateLimiteE(18) As Single
 
@@ -40,7 +37,6 @@ Partial Public Class frmAnalisi
         Dim NTestOld As Integer
         Dim NTestSupOld As Integer
         Dim PuntiPossOld As Integer
-        Dim FasceEtaQ As Integer
 
         'incidenze generiche
 
@@ -66,8 +62,6 @@ Partial Public Class frmAnalisi
         pBar.Maximum = dbCmd.ExecuteScalar
         pBar.Visible = True
         lbltsCommento.Text = chkObj(grp).Text
-
-        Ctrl = grp * 100
 
         ' Population totals for SES '1' and '2' in each band are read once here. The loop below
         ' reuses them for every test row.
@@ -100,7 +94,6 @@ Partial Public Class frmAnalisi
             NTest = NTest + 1
             PuntiPoss = PuntiPoss + readSQLIns.GetValue(4)
             pBar.Value = readSQLIns.GetValue(0)
-            Superiore = False
             se = ""
 
             For i = 1 To 5
@@ -292,7 +285,6 @@ errTest12:
         PrintLine(8, "ANALISI DELLA STABILITA' DELLE VERIFICHE MICROSCOPICHE:")
 
         Dim Pr8 As Boolean
-        Dim Pr9 As Boolean
         Dim NumCasiVM As Integer
         Dim DenCasiVM As Integer
         Dim FasccRp As Boolean
@@ -328,16 +320,11 @@ errTest12:
         pBar.Visible = True
         lbltsCommento.Text = chkObj(grp).Text
 
-        Dim Ctrl As Integer
-
-        Ctrl = grp * 100
-
         Do While readSQLIns.Read
 
             NTest = NTest + 1
             PuntiPoss = PuntiPoss + readSQLIns.GetValue(4)
             pBar.Value = readSQLIns.GetValue(0)
-            Pr9 = False
 
             ' The year is put into the SQL as a quoted string.
             For i = txtTrend1.Text To txtTrend2.Text

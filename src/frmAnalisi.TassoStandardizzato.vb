@@ -5,13 +5,13 @@ Partial Public Class frmAnalisi
     Function Test10() As Boolean
         ' Tasso Std di incidenza
         ' Su tumini con diagnosi in soggetti residenti nella SO
-        Dim i, k, j, Z, ZEx, ZExPoss As Integer
+        Dim i, j, Z, ZEx, ZExPoss As Integer
         Dim Popolazione(), PopolazioneASO(), PopolazioneSOAS(), PopolazioneQ(18) As Integer
         Dim ErroreStd() As Single
         Dim cmd As OleDbCommand
         Dim rss As OleDbDataReader
         Dim TassoStd, TassoStdPerc(18) As Single
-        Dim errStd, errSN As Boolean
+        Dim errStd As Boolean
         Dim OKSup As Integer
         Dim DataI, DataF As Single
         Dim IC995, IC950, Tasso1 As Single
@@ -44,7 +44,6 @@ Partial Public Class frmAnalisi
         pBar.Maximum = cmd.ExecuteScalar()
         pBar.Visible = True
         lbltsCommento.Text = chkObj(j).Text
-        k = j * 100
         ' Populations for the 18 age bands (FAS) are summed once per sex for the chosen years,
         ' then reused by every test whose denominator is a plain sex filter.
         For i = 1 To 18
@@ -64,7 +63,6 @@ Partial Public Class frmAnalisi
             NTest = NTest + 1
             PuntiPoss = PuntiPoss + rss.GetValue(6)
             pBar.Value() = rss.GetValue(0)
-            errSN = False
             ' Reset per test, because the band loop adds each standard weight to PopStd(0) again.
             PopStd(0) = 0
             For i = 1 To 18
