@@ -13,8 +13,8 @@ Partial Public Class frmAnalisi
         PrintLine(8, "ANALISI DEL RAPPORTO MASCHI/FEMMINE:")
 
         Dim f As Integer = 11
+        Dim SuperatiLoc As Integer = 0
         Dim PuntiLoc As Integer = 0
-        Dim NTestSupLoc As Integer = 0
         ' Running totals are saved here so that the form and report show only this test's share,
         ' e.g. NTest 40 before and 52 after gives 12 checks.
         Dim NTestOldLoc As Integer = NTest
@@ -96,9 +96,8 @@ Partial Public Class frmAnalisi
             If (pVal >= 0.05 Or (pVal >= 0.01 And TDR < Numeratori(dbReadLocal.GetValue(0)) / Denominatori(dbReadLocal.GetValue(0)) * 100 And LessOrEqual = True) Or (pVal >= 0.01 And TDR > Numeratori(dbReadLocal.GetValue(0)) / Denominatori(dbReadLocal.GetValue(0)) * 100 And GreatOrEqual = True)) Then
                 Punti += dbReadLocal.GetValue(6)
                 NTestSup += 1
-                ' PuntiLoc counts checks, while NTestSupLoc sums points.
-                PuntiLoc += 1
-                NTestSupLoc += dbReadLocal.GetValue(6)
+                SuperatiLoc += 1
+                PuntiLoc += dbReadLocal.GetValue(6)
                 If Not OldStat Then
                     ' A passing check no longer counts as an error.
                     checkErr -= 1
@@ -110,12 +109,12 @@ Partial Public Class frmAnalisi
                     ' points if the check is out of limits.
                     Punti = Punti + Fix(dbReadLocal.GetValue(6) / 2) - IIf(OldStat, 0, dbReadLocal.GetValue(6))
                     NTestSup += 1
-                    PuntiLoc += 1
-                    NTestSupLoc = NTestSupLoc + Fix(dbReadLocal.GetValue(6) / 2) - IIf(OldStat, 0, dbReadLocal.GetValue(6))
+                    SuperatiLoc += 1
+                    PuntiLoc = PuntiLoc + Fix(dbReadLocal.GetValue(6) / 2) - IIf(OldStat, 0, dbReadLocal.GetValue(6))
                     PrintLine(8, " ! " & Format(dbReadLocal.GetValue(0), "000") & ") " & dbReadLocal.GetValue(1) & " (" & IIf(TDR <> -1, TDR & "%", "n.d.") & " - " & Math.Round(Numeratori(dbReadLocal.GetValue(0)) / Denominatori(dbReadLocal.GetValue(0)) * 100, 1) & "%)" & " p-value: " & Math.Round(pVal, 3) & IIf(OldStat, "", " *** VALORE FUORI LIMITI ***"))
                 Else
                     Punti -= IIf(OldStat, 0, dbReadLocal.GetValue(6))
-                    NTestSupLoc -= IIf(OldStat, 0, dbReadLocal.GetValue(6))
+                    PuntiLoc -= IIf(OldStat, 0, dbReadLocal.GetValue(6))
                     PrintLine(8, "!!!" & Format(dbReadLocal.GetValue(0), "000") & ") " & dbReadLocal.GetValue(1) & " (" & IIf(TDR <> -1, TDR & "%", "n.d.") & " - " & Math.Round(Numeratori(dbReadLocal.GetValue(0)) / Denominatori(dbReadLocal.GetValue(0)) * 100, 1) & "%)" & " p-value: " & Math.Round(pVal, 3) & IIf(OldStat, "", " *** VALORE FUORI LIMITI ***"))
                 End If
             End If
@@ -134,12 +133,12 @@ Partial Public Class frmAnalisi
 
 
         PrintLine(8, "")
-        PrintLine(8, "Test superati: " & PuntiLoc & "/" & CStr(NTest - NTestOldLoc) & " (benchmark: " & NTestSupLoc & "/" & CStr(PuntiPoss - PuntiPossOldLoc) & ")")
+        PrintLine(8, "Test superati: " & SuperatiLoc & "/" & CStr(NTest - NTestOldLoc) & " (benchmark: " & PuntiLoc & "/" & CStr(PuntiPoss - PuntiPossOldLoc) & ")")
 
         TestNome(f) = "Test " & f & ". Rapporto maschi/femmine"
 
         ' The gap is the points possible minus the points earned in this test.
-        TestGap(f) = (PuntiPoss - PuntiPossOldLoc) - NTestSupLoc
+        TestGap(f) = (PuntiPoss - PuntiPossOldLoc) - PuntiLoc
 
         pBar.Value = pBar.Maximum
         lbltsCommento.Text = ""
