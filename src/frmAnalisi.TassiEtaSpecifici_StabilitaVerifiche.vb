@@ -285,8 +285,8 @@ errTest12:
         PrintLine(8, "ANALISI DELLA STABILITA' DELLE VERIFICHE MICROSCOPICHE:")
 
         Dim Pr8 As Boolean
-        Dim NumCasiVM As Integer
         Dim DenCasiVM As Integer
+        Dim NumCasiVM As Integer
         Dim FasccRp As Boolean
         Dim RatioFasce As String
         Dim grp As Integer
@@ -295,10 +295,10 @@ errTest12:
         Dim NTestOld As Integer
         Dim NTestSupOld As Integer
         Dim PuntiPossOld As Integer
-        Dim RatioPrec As Single
-        Dim RatioNow As Single
-        Dim ProvLimInf As Single
-        Dim ProvLimSup As Single
+        Dim LimInfPrec As Single
+        Dim LimInfNow As Single
+        Dim LimSupNow As Single
+        Dim LimSupPrec As Single
 
 
         grp = 13
@@ -333,24 +333,24 @@ errTest12:
                                                               " WHERE ANN='" & i & "' " & _
                                                               " AND (" & readSQLIns.GetValue(2) & ")", db)
 
-                DenCasiVM = dbCmd.ExecuteScalar
+                NumCasiVM = dbCmd.ExecuteScalar
                 dbCmd = New OleDbCommand("SELECT count(IDC) FROM tblDati" & _
                                                               " WHERE ANN='" & i & "' " & _
                                                               " AND (" & readSQLIns.GetValue(3) & ")", db)
 
-                NumCasiVM = dbCmd.ExecuteScalar
+                DenCasiVM = dbCmd.ExecuteScalar
 
                 'tasso grezzo
-                Stab(1, i - CInt(txtTrend1.Text) + 1) = DiffPropLow(NumCasiVM, DenCasiVM, 0.025)
+                Stab(1, i - CInt(txtTrend1.Text) + 1) = DiffPropLow(DenCasiVM, NumCasiVM, 0.025)
 
                 ' -1 stands for a zero count and is printed as "-".
-                If NumCasiVM = 0 Then
+                If DenCasiVM = 0 Then
                     Stab(2, i - CInt(txtTrend1.Text) + 1) = -1
                 Else
-                    Stab(2, i - CInt(txtTrend1.Text) + 1) = Math.Round((DenCasiVM / NumCasiVM) * 100, 1)
+                    Stab(2, i - CInt(txtTrend1.Text) + 1) = Math.Round((NumCasiVM / DenCasiVM) * 100, 1)
                 End If
 
-                Stab(3, i - CInt(txtTrend1.Text) + 1) = DiffPropHigh(NumCasiVM, DenCasiVM, 0.025)
+                Stab(3, i - CInt(txtTrend1.Text) + 1) = DiffPropHigh(DenCasiVM, NumCasiVM, 0.025)
 
 
             Next
@@ -365,16 +365,16 @@ errTest12:
                 Pr8 = True
                 PosPrec = Pos - 1
 
-                RatioNow = Stab(1, Pos)
-                RatioPrec = Stab(1, PosPrec)
+                LimInfNow = Stab(1, Pos)
+                LimInfPrec = Stab(1, PosPrec)
 
-                ProvLimInf = Stab(3, Pos)
-                ProvLimSup = Stab(3, PosPrec)
+                LimSupNow = Stab(3, Pos)
+                LimSupPrec = Stab(3, PosPrec)
 
                 ' Any pair that fails the first test makes the whole row fail. Only a pair that
                 ' also fails the second test is marked with "*" in the output.
-                If (RatioNow <= ProvLimSup And RatioPrec <= ProvLimInf) = False Then
-                    If (ProvLimInf >= RatioPrec And ProvLimSup >= RatioNow) = False Then
+                If (LimInfNow <= LimSupPrec And LimInfPrec <= LimSupNow) = False Then
+                    If (LimSupNow >= LimInfPrec And LimSupPrec >= LimInfNow) = False Then
                         Pr8 = False
                     End If
                     FasccRp = False
