@@ -18,7 +18,7 @@ Partial Public Class frmAnalisi
         Dim Cmd As OleDbCommand
         Dim cDR As OleDbDataReader
         Dim MinMaxOk, TestNullo As Boolean
-        Dim TestOk, TestErr As Single
+        Dim TassoStd, TestErr As Single
         Dim Err95a, Err95b, Err99a, Err99b As Single
         Dim TestCor(3), TestPar(3), TestPar2() As Integer
         Dim caso() As Integer
@@ -122,19 +122,19 @@ Partial Public Class frmAnalisi
             Next i
 
             'Calcolo del tasso standardizzato
-            TestOk = 0
+            TassoStd = 0
             TestErr = 0
             For i = 1 To 3
-                TestOk = TestVal(i) + TestOk
+                TassoStd = TestVal(i) + TassoStd
                 ' Each band's variance term is w² times cases over exposed², scaled by 10^10. The
                 ' square root over PopStd(0)² then gives the standard error per 100000, matching
-                ' TestOk. A band without exposed population adds nothing.
+                ' TassoStd. A band without exposed population adds nothing.
                 If TestCor(i) <> 0 Then TestVar(i) = (TestVar(i) * (PopStd(i) ^ 2)) / TestCor(i) * 100000
                 TestErr = TestErr + TestVar(i)
             Next i
             ' For example, weights 30000, 35000 and 35000 sum to 100000, so the weighted
             ' contributions sum straight to the rate per 100000.
-            TestOk = TestOk / PopStd(0) * 100000
+            TassoStd = TassoStd / PopStd(0) * 100000
             TestErr = Math.Sqrt(TestErr / (PopStd(0) ^ 2))
 
             MinMaxOk = True
@@ -143,14 +143,14 @@ Partial Public Class frmAnalisi
 
             'Non devo essere minore del valore di MinVal
             If Not VB.IsDBNull(cDR.GetValue(4)) Then
-                If cDR.GetValue(4) > TestOk Then
+                If cDR.GetValue(4) > TassoStd Then
                     MinMaxOk = False 'Non ha superato i limiti
                     checkErr += 1
                 End If
             End If
             'Non devo superare il valore di MaxVal
             If Not VB.IsDBNull(cDR.GetValue(5)) Then
-                If cDR.GetValue(5) < TestOk Then
+                If cDR.GetValue(5) < TassoStd Then
                     MinMaxOk = False 'Non ha superato i limiti
                     checkErr += 1
                 End If
@@ -160,17 +160,17 @@ Partial Public Class frmAnalisi
             TestNullo = False
             ' A zero rate is replaced by 0.1 ± 0.2 so that it still gets an interval. TestNullo
             ' makes the report print 0.
-            If TestOk = 0 Then
+            If TassoStd = 0 Then
                 TestNullo = True
-                TestOk = 0.1
+                TassoStd = 0.1
                 TestErr = 0.2
             End If
 
             'Calcolo degli errori relativi al 95% e 99%
-            Err95a = TestOk - (TestErr * 1.96)
-            Err95b = TestOk + (TestErr * 1.96)
-            Err99a = TestOk - (TestErr * 2.58)
-            Err99b = TestOk + (TestErr * 2.58)
+            Err95a = TassoStd - (TestErr * 1.96)
+            Err95b = TassoStd + (TestErr * 1.96)
+            Err99a = TassoStd - (TestErr * 2.58)
+            Err99b = TassoStd + (TestErr * 2.58)
 
             'ANALISI TASSO:
 
@@ -188,7 +188,7 @@ Partial Public Class frmAnalisi
 
                 ' Rates are printed ×10 and rounded to 2 places. The prefixes "   ", " ! " and
                 ' "!!!" mark a full pass, a reduced pass and a fail.
-                PrintLine(8, "   " + VB.Format(cDR.GetValue(0), "000") & ") " & cDR.GetValue(1) & " (" & VB.IIf(TestNullo = True, "0", Math.Round(TestOk * 10, 2)) & " - " & Math.Round(TassiStd(cDR.GetValue(0)) * 10, 2) & ")")
+                PrintLine(8, "   " + VB.Format(cDR.GetValue(0), "000") & ") " & cDR.GetValue(1) & " (" & VB.IIf(TestNullo = True, "0", Math.Round(TassoStd * 10, 2)) & " - " & Math.Round(TassiStd(cDR.GetValue(0)) * 10, 2) & ")")
                 If actChiaviL = True Then ScriviChiaviL(cDR.GetValue(0), VB.Format(Test, "00"), "A", cDR.GetValue(6), cDR.GetValue(6))
 
                 'Test SUPERATO (ma su soglia ridotta)
@@ -198,7 +198,7 @@ Partial Public Class frmAnalisi
                 NTestSup += 1
                 TestDiv += 1
                 PuntiParziali += Fix(cDR.GetValue(6) / 2) - VB.IIf(MinMaxOk = True, 0, cDR.GetValue(6))
-                PrintLine(8, " ! " + VB.Format(cDR.GetValue(0), "000") & ") " & cDR.GetValue(1) & " (" & VB.IIf(TestNullo = True, "0", Math.Round(TestOk * 10, 2)) & " - " & Math.Round(TassiStd(cDR.GetValue(0)) * 10, 2) & ")")
+                PrintLine(8, " ! " + VB.Format(cDR.GetValue(0), "000") & ") " & cDR.GetValue(1) & " (" & VB.IIf(TestNullo = True, "0", Math.Round(TassoStd * 10, 2)) & " - " & Math.Round(TassiStd(cDR.GetValue(0)) * 10, 2) & ")")
                 If actChiaviL = True Then ScriviChiaviL(cDR.GetValue(0), VB.Format(Test, "00"), "A", Fix(cDR.GetValue(6) / 2) - VB.IIf(MinMaxOk = True, 0, cDR.GetValue(6)), cDR.GetValue(6))
 
                 'Ulteriore test *** NON SUPERATO COMPLETAMENTE ***
@@ -206,7 +206,7 @@ Partial Public Class frmAnalisi
                 ' A failed check scores 0, or minus its full points if a range bound was breached.
                 Punti -= VB.IIf(MinMaxOk = True, 0, cDR.GetValue(6))
                 PuntiParziali -= VB.IIf(MinMaxOk = True, 0, cDR.GetValue(6))
-                PrintLine(8, "!!!" + VB.Format(cDR.GetValue(0), "000") & ") " & cDR.GetValue(1) & " (" & VB.IIf(TestNullo = True, "0", Math.Round(TestOk * 10, 2)) & " - " & Math.Round(TassiStd(cDR.GetValue(0)) * 10, 2) & ")")
+                PrintLine(8, "!!!" + VB.Format(cDR.GetValue(0), "000") & ") " & cDR.GetValue(1) & " (" & VB.IIf(TestNullo = True, "0", Math.Round(TassoStd * 10, 2)) & " - " & Math.Round(TassiStd(cDR.GetValue(0)) * 10, 2) & ")")
                 If actChiaviL = True Then ScriviChiaviL(cDR.GetValue(0), VB.Format(Test, "00"), "A", -VB.IIf(MinMaxOk = True, 0, cDR.GetValue(6)), cDR.GetValue(6))
 
             End If
