@@ -6,22 +6,22 @@ Partial Public Class frmAnalisi
         ' Tasso Std di incidenza
         ' Su tumini con diagnosi in soggetti residenti nella SO
         Dim i, j, Z, ZEx, ZExPoss As Integer
-        Dim Popolazione(), PopolazioneASO(), PopolazioneSOAS(), PopolazioneQ(18) As Integer
-        Dim ErroreStd() As Single
+        Dim Casi(), PopolazioneASO(), PopolazioneSOAS(), PopolazioneQ(18) As Integer
+        Dim CasiAttesi() As Single
         Dim cmd As OleDbCommand
         Dim rss As OleDbDataReader
         Dim TassoStd, TassoStdPerc(18) As Single
         Dim errStd As Boolean
         Dim OKSup As Integer
-        Dim DataI, DataF As Single
-        Dim IC995, IC950, Tasso1 As Single
+        Dim IC99Inf, IC99Sup As Single
+        Dim IC95Sup, IC95Inf, Tasso1 As Single
         Dim forzato As Boolean
         Dim PuntiB As Integer
 
-        ReDim Popolazione(18)
+        ReDim Casi(18)
         ReDim PopolazioneSOAS(18)
         ReDim PopolazioneASO(18)
-        ReDim ErroreStd(18)
+        ReDim CasiAttesi(18)
         On Error GoTo GestErrore
         FileOpen(8, NomeFileOut, OpenMode.Append)
         PrintLine(8, "")
@@ -72,7 +72,7 @@ Partial Public Class frmAnalisi
                                      & ") AND FAS=" & i, db)
                 cmd.Parameters.AddWithValue("@Anno1", txtAnno1.Text)
                 cmd.Parameters.AddWithValue("@Anno2", txtAnno2.Text)
-                Popolazione(i) = cmd.ExecuteScalar
+                Casi(i) = cmd.ExecuteScalar
                 ' The denominator filter is matched as text: the three common forms reuse the
                 ' cached sums, and any other filter is queried per band.
                 Select Case UCase(rss.GetValue(3))
@@ -98,10 +98,10 @@ Partial Public Class frmAnalisi
                 If PopolazioneSOAS(i) Then
                     ' Expected cases in the standard population for this band, rate times weight.
                     ' For example, 10 cases over 20000 people with weight 7000 gives 3.5.
-                    ErroreStd(i) = Popolazione(i) / PopolazioneSOAS(i) * PopStd(i)
-                    TassoStdPerc(i) = Popolazione(i) / PopolazioneSOAS(i) * 100000
+                    CasiAttesi(i) = Casi(i) / PopolazioneSOAS(i) * PopStd(i)
+                    TassoStdPerc(i) = Casi(i) / PopolazioneSOAS(i) * 100000
                 Else
-                    ErroreStd(i) = 0
+                    CasiAttesi(i) = 0
                     TassoStdPerc(i) = 0
                 End If
                 PopStd(0) = PopStd(0) + PopStd(i)
@@ -111,7 +111,7 @@ Partial Public Class frmAnalisi
             Tasso1 = 0
             'calcolo tasso std
             For i = 1 To 18
-                TassoStd = ErroreStd(i) + TassoStd
+                TassoStd = CasiAttesi(i) + TassoStd
                 ' Variance term, cases·w²/pop², scaled by 10^10, so the square root at 131 is the
                 ' standard error per 100000. A band without population adds nothing.
                 If PopolazioneSOAS(i) Then TassoStdPerc(i) = TassoStdPerc(i) * PopStd(i) ^ 2 / PopolazioneSOAS(i) * 100000
@@ -149,13 +149,13 @@ Partial Public Class frmAnalisi
             End If
 
             ' ENTRO NEGLI ALTRI ESTREMI DELL'IC?
-            IC950 = TassoStd - Tasso1 * 1.96
-            IC995 = TassoStd + Tasso1 * 1.96
-            DataI = TassoStd - Tasso1 * 2.58
-            DataF = TassoStd + Tasso1 * 2.58
+            IC95Inf = TassoStd - Tasso1 * 1.96
+            IC95Sup = TassoStd + Tasso1 * 1.96
+            IC99Inf = TassoStd - Tasso1 * 2.58
+            IC99Sup = TassoStd + Tasso1 * 2.58
             ' Confronto standard
-            If TassiStd(CInt(rss.GetValue(0))) - 1.96 * ErroriStd(CInt(rss.GetValue(0))) <= IC995 _
-                And TassiStd(CInt(rss.GetValue(0))) + 1.96 * ErroriStd(CInt(rss.GetValue(0))) >= IC950 Then
+            If TassiStd(CInt(rss.GetValue(0))) - 1.96 * ErroriStd(CInt(rss.GetValue(0))) <= IC95Sup _
+                And TassiStd(CInt(rss.GetValue(0))) + 1.96 * ErroriStd(CInt(rss.GetValue(0))) >= IC95Inf Then
                 ' Superato
                 Punti = Punti + rss.GetValue(6)
                 NTestSup = NTestSup + 1
@@ -169,8 +169,8 @@ Partial Public Class frmAnalisi
                 If actChiaviL Then
                     ScriviChiaviL(rss.GetValue(0), Format(j, "00"), "C", rss.GetValue(6), rss.GetValue(6))
                 End If
-            ElseIf TassiStd(CInt(rss.GetValue(0))) - 2.58 * ErroriStd(CInt(rss.GetValue(0))) <= DataF _
-                And TassiStd(CInt(rss.GetValue(0))) + 2.58 * ErroriStd(CInt(rss.GetValue(0))) >= DataI Then
+            ElseIf TassiStd(CInt(rss.GetValue(0))) - 2.58 * ErroriStd(CInt(rss.GetValue(0))) <= IC99Sup _
+                And TassiStd(CInt(rss.GetValue(0))) + 2.58 * ErroriStd(CInt(rss.GetValue(0))) >= IC99Inf Then
                 ' Sufficiente
                 Punti = Punti + Fix(rss.GetValue(6) / 2) - IIf(errStd, 0, rss.GetValue(6))
                 NTestSup = NTestSup + 1
