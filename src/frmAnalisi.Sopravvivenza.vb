@@ -13,7 +13,7 @@ Partial Public Class frmAnalisi
 
         Dim numTest As Integer = 15
 
-        Dim Attesi As Integer = 0
+        Dim SuperatiBench As Integer = 0
         Dim Superati As Integer = 0
         ' Snapshots of the running totals, so this test's own figures are the differences at the
         ' end.
@@ -91,7 +91,7 @@ Partial Public Class frmAnalisi
                 Punti += dbRead.GetValue(6)
                 NTestSup += 1
                 Superati += 1
-                Attesi += dbRead.GetValue(6)
+                SuperatiBench += dbRead.GetValue(6)
 
                 PrintLine(8, "   " & Format(dbRead.GetValue(0), "000") & ") " & dbRead.GetValue(1) & " (" & IIf(Not perC = -1, perC & "%", "n.d.") & " - " & Math.Round(Numeratori(dbRead.GetValue(0)) / Denominatori(dbRead.GetValue(0)) * 100, 1) & "%)" & " p-value: " & Math.Round(pValue, 3))
                 If actChiaviL Then ScriviChiaviL(CLng(dbRead.GetValue(0)), Format(numTest, "00"), "C", dbRead.GetValue(6), dbRead.GetValue(6))
@@ -100,9 +100,9 @@ Partial Public Class frmAnalisi
                 Punti += Fix(dbRead.GetValue(6) / 2) - IIf(normale, 0, dbRead.GetValue(6))
                 NTestSup += 1
                 Superati += 1
-                ' Attesi mirrors Punti. With 5 points the rule earns Fix(2.5) = 2, or 2 - 5 = -3
+                ' SuperatiBench mirrors Punti. With 5 points the rule earns Fix(2.5) = 2, or 2 - 5 = -3
                 ' when the rate is outside MinVal/MaxVal.
-                Attesi += Fix(dbRead.GetValue(6) / 2) - IIf(normale, 0, dbRead.GetValue(6))
+                SuperatiBench += Fix(dbRead.GetValue(6) / 2) - IIf(normale, 0, dbRead.GetValue(6))
 
                 PrintLine(8, " ! " & Format(dbRead.GetValue(0), "000") & ") " & dbRead.GetValue(1) & " (" & IIf(Not perC = -1, perC & "%", "n.d.") & " - " & Math.Round(Numeratori(dbRead.GetValue(0)) / Denominatori(dbRead.GetValue(0)) * 100, 1) & "%)" & " p-value: " & Math.Round(pValue, 3) & IIf(normale, "", " *** VALORE FUORI LIMITI ***"))
                 If actChiaviL Then ScriviChiaviL(CLng(dbRead.GetValue(0)), Format(numTest, "00"), "C", Fix(dbRead.GetValue(6) / 2) - IIf(normale, 0, dbRead.GetValue(6)), dbRead.GetValue(6))
@@ -111,7 +111,7 @@ Partial Public Class frmAnalisi
                 Punti -= IIf(normale, 0, dbRead.GetValue(6))
                 ' A rule differing strongly from the benchmark earns nothing, and loses its full
                 ' points only when also out of limits.
-                Attesi -= IIf(normale, 0, dbRead.GetValue(6))
+                SuperatiBench -= IIf(normale, 0, dbRead.GetValue(6))
 
                 PrintLine(8, "!!!" & Format(dbRead.GetValue(0), "000") & ") " & dbRead.GetValue(1) & " (" & IIf(Not perC = -1, perC & "%", "n.d.") & " - " & Math.Round(Numeratori(dbRead.GetValue(0)) / Denominatori(dbRead.GetValue(0)) * 100, 1) & "%)" & " p-value: " & Math.Round(pValue, 3) & IIf(normale, "", " *** VALORE FUORI LIMITI ***"))
                 If actChiaviL Then ScriviChiaviL(CLng(dbRead.GetValue(0)), Format(numTest, "00"), "C", -IIf(normale, 0, dbRead.GetValue(6)), dbRead.GetValue(6))
@@ -126,15 +126,15 @@ Partial Public Class frmAnalisi
         txtObj(1, numTest).BackColor = Color.LavenderBlush
 
         PrintLine(8, "")
-        PrintLine(8, "Test superati: " & Superati & "/" & NTest - NTestOld & " (benchmark: " & Attesi & "/" & PuntiPoss - PuntiPossOld & ")")
+        PrintLine(8, "Test superati: " & Superati & "/" & NTest - NTestOld & " (benchmark: " & SuperatiBench & "/" & PuntiPoss - PuntiPossOld & ")")
         TestNome(numTest) = "Test " & numTest & ". Sopravvivenza a 1 anno"
         ' Points lost on this test against the maximum possible.
-        TestGap(numTest) = PuntiPoss - PuntiPossOld - Attesi
+        TestGap(numTest) = PuntiPoss - PuntiPossOld - SuperatiBench
         pBar.Value = pBar.Maximum
         lbltsCommento.Text = ""
         System.Windows.Forms.Application.DoEvents()
 
-        checkAtt += Attesi
+        checkAtt += SuperatiBench
         checkAttT += PuntiPoss - PuntiPossOld
 
         FileClose(8)
