@@ -9,7 +9,6 @@ Module Generale
     Public Connessione(2) As String
     Public dbExt2 As OleDbConnection
     Public ds As DataSet
-    Public Const a As Short = 4
 
     Public db As OleDbConnection
     Public dbCon As OleDbConnection
@@ -256,7 +255,7 @@ ErrMain:
     End Function
     ''' <summary>
     ''' Exact Fisher test on the 2x2 table (a b / c d), with the exposed row c, d rescaled first
-    ''' according to actCorr. Inside this function the parameter a hides the module constant a.
+    ''' according to actCorr.
     ''' </summary>
     Function FisherTest(ByVal c As Integer, ByVal d As Integer, ByVal a As Integer, ByVal b As Integer, ByVal LeftTail As Boolean, ByVal RightTail As Boolean) As Double
         'c=num. esposti malati
