@@ -2,7 +2,7 @@ Partial Public Class frmAnalisi
     Inherits System.Windows.Forms.Form
 
     ' disposizione dei dati per numero check 
-    Private Sub SistemaNumDen(ByVal NumeroTest As String, ByVal AggiugiPeso As Boolean, ByVal AggiungiAuto As Boolean)
+    Private Sub SistemaNumDen(ByVal NumeroTest As String, ByVal AggiungiPeso As Boolean, ByVal AggiungiAuto As Boolean)
         On Error GoTo errSistemaNumDen
 
         Dim I As Int64
@@ -34,7 +34,7 @@ Partial Public Class frmAnalisi
         MaxCheck = 0
 
         Do While rsQuery.Read()
-            PesoRiga = Pesi(IIf(AggiugiPeso, actPeso, 0), rsQuery.GetValue(0))
+            PesoRiga = Pesi(IIf(AggiungiPeso, actPeso, 0), rsQuery.GetValue(0))
 
             ' A null or unrecognised category letter leaves the weight unchanged. UCase makes the
             ' letter match case-insensitive.
@@ -95,7 +95,7 @@ errSistemaNumDen:
 
     ' DEFINIZIONE DELLE PERCENTUALI DI ERRORE PER CHECK
     ' E DEI FATTORI DI RISCHIO
-    Private Sub SistemaTassi(ByVal NumeroTest As String, ByVal AggiugiPeso As Boolean)
+    Private Sub SistemaTassi(ByVal NumeroTest As String, ByVal AggiungiPeso As Boolean)
         On Error GoTo errSistemaTassi
 
         Dim I As Int64
@@ -127,7 +127,7 @@ errSistemaNumDen:
         MaxCheck = 0
 
         Do While rsQuery.Read()
-            PesoRiga = Pesi(IIf(AggiugiPeso, actPeso, 0), rsQuery.GetValue(0))
+            PesoRiga = Pesi(IIf(AggiungiPeso, actPeso, 0), rsQuery.GetValue(0))
             If Not IsDBNull(rsQuery.GetValue(3)) Then
                 If UCase(rsQuery.GetValue(3)) = "V" Then
                     PesoRiga = PesoRiga * Pesi(5, rsQuery.GetValue(0))
@@ -182,7 +182,7 @@ errSistemaNumDen:
         cmdQuery.Parameters.AddWithValue("@CODRT", If(actRT, ""))
         rsQuery = cmdQuery.ExecuteReader()
         Do While rsQuery.Read()
-            PesoRiga = Pesi(IIf(AggiugiPeso, actPeso, 0), rsQuery.GetValue(0))
+            PesoRiga = Pesi(IIf(AggiungiPeso, actPeso, 0), rsQuery.GetValue(0))
             If Not IsDBNull(rsQuery.GetValue(3)) Then
                 If UCase(rsQuery.GetValue(3)) = "V" Then
                     PesoRiga = PesoRiga * Pesi(5, rsQuery.GetValue(0))
@@ -224,7 +224,7 @@ errSistemaTassi:
     ''' Repeats the rate and standard error calculation once for each class 1 to 5, storing the
     ''' results in TassiEta and ErroriStdEta by class and check.
     ''' </summary>
-    Private Sub SistemaTassiEta(ByVal NumeroTest As String, ByVal AggiugiPeso As Boolean)
+    Private Sub SistemaTassiEta(ByVal NumeroTest As String, ByVal AggiungiPeso As Boolean)
         On Error GoTo errSistemaTassiEta
 
         Dim J, I As Int64
@@ -257,7 +257,7 @@ errSistemaTassi:
             MaxCheck = 0
 
             Do While rsQuery.Read()
-                PesoRiga = Pesi(IIf(AggiugiPeso, actPeso, 0), rsQuery.GetValue(0))
+                PesoRiga = Pesi(IIf(AggiungiPeso, actPeso, 0), rsQuery.GetValue(0))
                 If Not IsDBNull(rsQuery.GetValue(3)) Then
                     If UCase(rsQuery.GetValue(3)) = "V" Then
                         PesoRiga = PesoRiga * Pesi(5, rsQuery.GetValue(0))
@@ -310,7 +310,7 @@ errSistemaTassi:
             cmdQuery.Parameters.AddWithValue("@CODRT", If(actRT, ""))
             rsQuery = cmdQuery.ExecuteReader()
             Do While rsQuery.Read()
-                PesoRiga = Pesi(IIf(AggiugiPeso, actPeso, 0), rsQuery.GetValue(0))
+                PesoRiga = Pesi(IIf(AggiungiPeso, actPeso, 0), rsQuery.GetValue(0))
                 If Not IsDBNull(rsQuery.GetValue(3)) Then
                     If UCase(rsQuery.GetValue(3)) = "V" Then
                         PesoRiga = PesoRiga * Pesi(5, rsQuery.GetValue(0))
@@ -365,64 +365,64 @@ errSistemaTassiEta:
     ''' with " WHERE ", so the caller must append it to a query that has no WHERE of its own.
     ''' </summary>
     Public Function SistemaExtraSQL() As String
-        Dim RiparamentoExtraSQL As String
-        RiparamentoExtraSQL = ""
+        Dim ExtraSQL As String
+        ExtraSQL = ""
 
         If actEsclC Then
-            If RiparamentoExtraSQL = "" Then
-                RiparamentoExtraSQL = " WHERE "
+            If ExtraSQL = "" Then
+                ExtraSQL = " WHERE "
             Else
-                RiparamentoExtraSQL = RiparamentoExtraSQL & " AND "
+                ExtraSQL = ExtraSQL & " AND "
             End If
-            RiparamentoExtraSQL = RiparamentoExtraSQL & " Extra<>'C'"
+            ExtraSQL = ExtraSQL & " Extra<>'C'"
         End If
 
         If actEsclE Then
-            If RiparamentoExtraSQL = "" Then
-                RiparamentoExtraSQL = " WHERE "
+            If ExtraSQL = "" Then
+                ExtraSQL = " WHERE "
             Else
-                RiparamentoExtraSQL = RiparamentoExtraSQL & " AND "
+                ExtraSQL = ExtraSQL & " AND "
             End If
-            RiparamentoExtraSQL = RiparamentoExtraSQL & " Extra<>'E'"
+            ExtraSQL = ExtraSQL & " Extra<>'E'"
         End If
 
         If actEsclV Then
-            If RiparamentoExtraSQL = "" Then
-                RiparamentoExtraSQL = " WHERE "
+            If ExtraSQL = "" Then
+                ExtraSQL = " WHERE "
             Else
-                RiparamentoExtraSQL = RiparamentoExtraSQL & " AND "
+                ExtraSQL = ExtraSQL & " AND "
             End If
-            RiparamentoExtraSQL = RiparamentoExtraSQL & " Extra<>'V'"
+            ExtraSQL = ExtraSQL & " Extra<>'V'"
         End If
 
         If actEsclM Then
-            If RiparamentoExtraSQL = "" Then
-                RiparamentoExtraSQL = " WHERE "
+            If ExtraSQL = "" Then
+                ExtraSQL = " WHERE "
             Else
-                RiparamentoExtraSQL = RiparamentoExtraSQL & " AND "
+                ExtraSQL = ExtraSQL & " AND "
             End If
-            RiparamentoExtraSQL = RiparamentoExtraSQL & " Extra<>'M'"
+            ExtraSQL = ExtraSQL & " Extra<>'M'"
         End If
 
         If actRTS <> "" Then
-            If RiparamentoExtraSQL = "" Then
-                RiparamentoExtraSQL = " WHERE "
+            If ExtraSQL = "" Then
+                ExtraSQL = " WHERE "
             Else
-                RiparamentoExtraSQL = RiparamentoExtraSQL & " AND "
+                ExtraSQL = ExtraSQL & " AND "
             End If
             ' Doubling apostrophes keeps the registry code inside the SQL string literal.
-            RiparamentoExtraSQL = RiparamentoExtraSQL & " Extra='" & Replace(actRTS, "'", "''") & "'"
+            ExtraSQL = ExtraSQL & " Extra='" & Replace(actRTS, "'", "''") & "'"
         End If
-        Return RiparamentoExtraSQL
+        Return ExtraSQL
     End Function
 
 
-    Private Sub ScriviChiaviL(ByVal strCheck As Int64, ByVal strTest As String, ByVal strTipo As String, ByVal intOsservato As Integer, ByVal intAtteso As Integer)
+    Private Sub ScriviChiaviL(ByVal lngCheck As Int64, ByVal strTest As String, ByVal strTipo As String, ByVal intOsservato As Integer, ByVal intAtteso As Integer)
         Dim cmdQuery As OleDb.OleDbCommand
         ' The numbers are concatenated into the SQL, and only the text values are passed as
         ' parameters. Gap is expected minus observed: for example, 12 expected and 9 observed
         ' store 3.
-        cmdQuery = New OleDb.OleDbCommand("UPDATE cfgTestInterpretazioni SET Atteso=" & CStr(intAtteso) & ", Osservato=" & CStr(intOsservato) & ", Gap=" & CStr(intAtteso - intOsservato) & " WHERE NTest=? and NCheck=" & CStr(strCheck) & " and Tipo=?", db)
+        cmdQuery = New OleDb.OleDbCommand("UPDATE cfgTestInterpretazioni SET Atteso=" & CStr(intAtteso) & ", Osservato=" & CStr(intOsservato) & ", Gap=" & CStr(intAtteso - intOsservato) & " WHERE NTest=? and NCheck=" & CStr(lngCheck) & " and Tipo=?", db)
         cmdQuery.Parameters.AddWithValue("@NTest", If(strTest, ""))
         cmdQuery.Parameters.AddWithValue("@Tipo", If(strTipo, ""))
         cmdQuery.ExecuteNonQuery()
