@@ -6,10 +6,10 @@ Partial Public Class frmAnalisi
     Public Function Test19(Optional ByRef LessOrEqual As Boolean = False, Optional ByRef GreatOrEqual As Boolean = False) As Boolean
         Dim Rec As OleDb.OleDbDataReader
         Dim Cmd As OleDb.OleDbCommand
-        Dim NomeTest As Integer
+        Dim numTest As Integer
         Dim Esito As Boolean                    'Indica esito test
         Dim varEsitoPerc As Single
-        Dim CalcRes1, CalcRes2 As Integer
+        Dim Numeratore, Denominatore As Integer
         Dim ContaTestE, ContaTestTotE, ContaPuntiTestE As Integer
         Dim ContaTestS, ContaTestTotS, ContaPuntiTestS As Integer
 
@@ -20,20 +20,20 @@ Partial Public Class frmAnalisi
         PrintLine(8, "")
         PrintLine(8, "ANALISI DELLA QUALITA' DEL FOLLOW-UP:")
 
-        NomeTest = 19
+        numTest = 19
         ContaPuntiTestE = 0 : ContaTestE = 0
         ' Snapshot of the running totals before this test adds to them. NTest is all tests and
         ' NTestSup is passed tests. Per-test counts below are the change since this snapshot.
         ContaTestTotS = NTest : ContaTestTotE = NTestSup : ContaPuntiTestS = PuntiPoss
 
-        Cmd = New OleDb.OleDbCommand("SELECT NCheck,Descrizione,SQLNUM,SQLDEN,MinVal,MaxVal,Punti FROM tblTest" & Format(NomeTest, "00") & SistemaExtra & " ORDER BY NCheck", dbCon)
+        Cmd = New OleDb.OleDbCommand("SELECT NCheck,Descrizione,SQLNUM,SQLDEN,MinVal,MaxVal,Punti FROM tblTest" & Format(numTest, "00") & SistemaExtra & " ORDER BY NCheck", dbCon)
         Rec = Cmd.ExecuteReader
-        Cmd = New OleDb.OleDbCommand("SELECT count(*) FROM tblTest" & Format(NomeTest, "00"), dbCon)
+        Cmd = New OleDb.OleDbCommand("SELECT count(*) FROM tblTest" & Format(numTest, "00"), dbCon)
         ' pBar.Value is later set to NCheck, so every NCheck must lie between 0 and this count.
         pBar.Maximum = Cmd.ExecuteScalar
 
         pBar.Visible = True
-        lbltsCommento.Text = chkObj(NomeTest).Text
+        lbltsCommento.Text = chkObj(numTest).Text
 
         Do While Rec.Read
 
@@ -44,18 +44,18 @@ Partial Public Class frmAnalisi
                     " AND ANN<=? AND (" & Rec.GetValue(2) & ") " & IIf(Rec.GetValue(0) = 2, "AND FOL<='" & actFoll & "'" & "", ""), db)
             Cmd.Parameters.AddWithValue("ANN1", txtAnno1.Text)
             Cmd.Parameters.AddWithValue("ANN2", txtAnno2.Text)
-            CalcRes1 = Cmd.ExecuteScalar
+            Numeratore = Cmd.ExecuteScalar
 
             Esito = True
             Cmd = New OleDb.OleDbCommand("SELECT count(IDC) FROM tblDati WHERE ANN>=? " & _
                     " AND ANN<=? AND (" & Rec.GetValue(3) & ") ", db)
             Cmd.Parameters.AddWithValue("ANN1", txtAnno1.Text)
             Cmd.Parameters.AddWithValue("ANN2", txtAnno2.Text)
-            CalcRes2 = Cmd.ExecuteScalar
+            Denominatore = Cmd.ExecuteScalar
 
-            If CalcRes2 <> 0 Then
+            If Denominatore <> 0 Then
                 ' Example: 12 of 400 records gives 3.
-                varEsitoPerc = Math.Round((CalcRes1 / CalcRes2) * 100, 2)
+                varEsitoPerc = Math.Round((Numeratore / Denominatore) * 100, 2)
                 If Not Rec.IsDBNull(4) Then
                     ' A null MinVal or MaxVal means that side has no limit.
                     If CSng(Rec.GetValue(4)) > varEsitoPerc Then
@@ -85,21 +85,21 @@ Partial Public Class frmAnalisi
                 ' made above.
                 If Esito = False Then : checkErr -= 1 : End If
                 PrintLine(8, "   " & Format(Rec.GetValue(0), "000") & ") " & Rec.GetValue(1) & " (" & IIf(varEsitoPerc <> -1, varEsitoPerc & "%", "n.d.") & ") " & IIf(Esito, "", " *** VALORE FUORI LIMITI ***"))
-                If actChiaviL = True Then ScriviChiaviL(Rec.GetValue(0), Format(NomeTest, "00"), "A", Rec.GetValue(6), Rec.GetValue(6))
+                If actChiaviL = True Then ScriviChiaviL(Rec.GetValue(0), Format(numTest, "00"), "A", Rec.GetValue(6), Rec.GetValue(6))
 
             ElseIf varEsitoPerc < 5 Then
 
                 Punti = Punti + Fix(Rec.GetValue(6) / 2) - IIf(Esito, 0, Rec.GetValue(6))
                 NTestSup += 1 : ContaTestE += 1 : ContaPuntiTestE = ContaPuntiTestE + Fix(Rec.GetValue(6) / 2) - IIf(Esito, 0, Rec.GetValue(6))
                 PrintLine(8, " ! " & Format(Rec.GetValue(0), "000") & ") " & Rec.GetValue(1) & " (" & IIf(varEsitoPerc <> -1, varEsitoPerc & "%", "n.d.") & ") " & IIf(Esito, "", " *** VALORE FUORI LIMITI ***"))
-                If actChiaviL = True Then ScriviChiaviL(Rec.GetValue(0), Format(NomeTest, "00"), "A", Fix(Rec.GetValue(6) / 2) - IIf(Esito, 0, Rec.GetValue(6)), Rec.GetValue(6))
+                If actChiaviL = True Then ScriviChiaviL(Rec.GetValue(0), Format(numTest, "00"), "A", Fix(Rec.GetValue(6) / 2) - IIf(Esito, 0, Rec.GetValue(6)), Rec.GetValue(6))
 
             Else
 
                 Punti -= IIf(Esito, 0, Rec.GetValue(6))
                 ContaPuntiTestE -= IIf(Esito, 0, Rec.GetValue(6))
                 PrintLine(8, "!!!" & Format(Rec.GetValue(0), "000") & ") " & Rec.GetValue(1) & " (" & IIf(varEsitoPerc <> -1, varEsitoPerc & "%", "n.d.") & ") " & IIf(Esito, "", " *** VALORE FUORI LIMITI ***"))
-                If actChiaviL = True Then ScriviChiaviL(Rec.GetValue(0), Format(NomeTest, "00"), "A", -IIf(Esito, 0, Rec.GetValue(6)), Rec.GetValue(6))
+                If actChiaviL = True Then ScriviChiaviL(Rec.GetValue(0), Format(numTest, "00"), "A", -IIf(Esito, 0, Rec.GetValue(6)), Rec.GetValue(6))
 
             End If
 
@@ -108,10 +108,10 @@ Partial Public Class frmAnalisi
         Loop
 
         ' Passed and failed counts for this test only, taken as the change from the snapshot.
-        txtObj(0, NomeTest).Text = NTestSup - ContaTestTotE
-        txtObj(1, NomeTest).Text = (NTest - NTestSup) - (ContaTestTotS - ContaTestTotE)
-        txtObj(0, NomeTest).BackColor = Color.Honeydew
-        txtObj(1, NomeTest).BackColor = Color.LavenderBlush
+        txtObj(0, numTest).Text = NTestSup - ContaTestTotE
+        txtObj(1, numTest).Text = (NTest - NTestSup) - (ContaTestTotS - ContaTestTotE)
+        txtObj(0, numTest).BackColor = Color.Honeydew
+        txtObj(1, numTest).BackColor = Color.LavenderBlush
 
         PrintLine(8, "")
         PrintLine(8, "Test superati: " & ContaTestE & "/" & NTest - ContaTestTotS & " (benchmark: " & ContaPuntiTestE & "/" & PuntiPoss - ContaPuntiTestS & ")")
@@ -119,9 +119,9 @@ Partial Public Class frmAnalisi
         pBar.Value = pBar.Maximum
         lbltsCommento.Text = ""
         Application.DoEvents()
-        TestNome(NomeTest) = "Test " & NomeTest & ". Percentuale follow-up non aggiornati"
+        TestNome(numTest) = "Test " & numTest & ". Percentuale follow-up non aggiornati"
         ' Points this test could have earned but did not.
-        TestGap(NomeTest) = PuntiPoss - ContaPuntiTestS - ContaPuntiTestE
+        TestGap(numTest) = PuntiPoss - ContaPuntiTestS - ContaPuntiTestE
         checkAcc += ContaPuntiTestE
         checkAccT = checkAccT + PuntiPoss - ContaPuntiTestS
 

@@ -4,23 +4,23 @@ Partial Public Class frmAnalisi
     Function Test05(Optional ByRef LessOrEqual As Boolean = False, Optional ByRef GreatOrEqual As Boolean = False) As Boolean
         On Error GoTo ErrTest05
         Dim Cnt As OleDbCommand, dbRead As OleDbDataReader, Proportion As Single
-        Dim Res As Boolean, cSesso As Integer, NT0, NTS0 As Integer, NIT As Integer
+        Dim Res As Boolean, numTest As Integer, NT0, NTS0 As Integer, NIT As Integer
         FileOpen(8, NomeFileOut, OpenMode.Append)
         PrintLine(8, "")
         PrintLine(8, "ANALISI DISTRIBUZIONE DELLE MORFOLOGIE PER SEDE:")
-        cSesso = 5
-        Dim Punti0, NumPz, DenPz, Somma As Integer
-        Punti0 = 0 : Somma = 0
+        numTest = 5
+        Dim Superati, NumPz, DenPz, Somma As Integer
+        Superati = 0 : Somma = 0
         ' Snapshot of the running totals; the group's own results are taken as differences from
         ' these values at the end.
         NT0 = NTest : NTS0 = NTestSup : NIT = PuntiPoss
-        Call SistemaNumDen(Format(cSesso, "00"), False, True)
-        Cnt = New OleDbCommand("SELECT NCheck,Descrizione,SQLNUM,SQLDEN,MinVal,MaxVal,Punti FROM tblTest" & Format(cSesso, "00") & SistemaExtra & " ORDER BY NCheck", dbCon)
+        Call SistemaNumDen(Format(numTest, "00"), False, True)
+        Cnt = New OleDbCommand("SELECT NCheck,Descrizione,SQLNUM,SQLDEN,MinVal,MaxVal,Punti FROM tblTest" & Format(numTest, "00") & SistemaExtra & " ORDER BY NCheck", dbCon)
         dbRead = Cnt.ExecuteReader
         'barra avanzamento
-        Cnt = New OleDbCommand("SELECT count(*) FROM tblTest" & Format(cSesso, "00"), dbCon)
+        Cnt = New OleDbCommand("SELECT count(*) FROM tblTest" & Format(numTest, "00"), dbCon)
         pBar.Maximum = Cnt.ExecuteScalar
-        pBar.Visible = True : lbltsCommento.Text = chkObj(cSesso).Text
+        pBar.Visible = True : lbltsCommento.Text = chkObj(numTest).Text
         Do While dbRead.Read
             ' NCheck drives the progress bar, so it must not exceed the row count of the test
             ' table.
@@ -60,33 +60,33 @@ Partial Public Class frmAnalisi
             ' proportion lies on the side that LessOrEqual or GreatOrEqual allows.
             If (pValue >= 0.05) Or ((pValue >= 0.01) And (Proportion < (Numeratori(dbRead.GetValue(0)) / Denominatori(dbRead.GetValue(0))) * 100) And LessOrEqual) _
             Or ((pValue >= 0.01) And (Proportion > (Numeratori(dbRead.GetValue(0)) / Denominatori(dbRead.GetValue(0))) * 100) And GreatOrEqual) Then
-                Punti += dbRead.GetValue(6) : NTestSup += 1 : Punti0 += 1 : Somma += dbRead.GetValue(6)
+                Punti += dbRead.GetValue(6) : NTestSup += 1 : Superati += 1 : Somma += dbRead.GetValue(6)
                 ' A passing result cancels the limit errors already counted for this check.
                 If Not Res Then checkErr -= 1
                 PrintLine(8, "   " & Format(dbRead.GetValue(0), "000") & ") " & dbRead.GetValue(1) & " (" & IIf(Proportion <> -1, Proportion & "%", "n.d.") & " - " & Math.Round((Numeratori(dbRead.GetValue(0)) / Denominatori(dbRead.GetValue(0))) * 100, 1) & "%)" & " p-value: " & Math.Round(pValue, 3))
-                If actChiaviL Then Call ScriviChiaviL(dbRead.GetValue(0), Format(cSesso, "00"), "A", dbRead.GetValue(6), dbRead.GetValue(6))
+                If actChiaviL Then Call ScriviChiaviL(dbRead.GetValue(0), Format(numTest, "00"), "A", dbRead.GetValue(6), dbRead.GetValue(6))
             ElseIf (pValue >= 0.01) Or ((Proportion < (Numeratori(dbRead.GetValue(0)) / Denominatori(dbRead.GetValue(0))) * 100) And LessOrEqual) _
             Or ((Proportion > (Numeratori(dbRead.GetValue(0)) / Denominatori(dbRead.GetValue(0))) * 100) And GreatOrEqual) Then
                 ' Half points are truncated, so a check worth 5 adds 2; if it is also out of
                 ' limits, Punti and Somma change by 2 - 5 = -3.
-                Punti = Punti + Fix(dbRead.GetValue(6) / 2) - IIf(Res, 0, dbRead.GetValue(6)) : NTestSup += 1 : Punti0 += 1 : Somma += Fix(dbRead.GetValue(6) / 2) - IIf(Res, 0, dbRead.GetValue(6))
+                Punti = Punti + Fix(dbRead.GetValue(6) / 2) - IIf(Res, 0, dbRead.GetValue(6)) : NTestSup += 1 : Superati += 1 : Somma += Fix(dbRead.GetValue(6) / 2) - IIf(Res, 0, dbRead.GetValue(6))
                 PrintLine(8, " ! " & Format(dbRead.GetValue(0), "000") & ") " & dbRead.GetValue(1) & " (" & IIf(Proportion <> -1, Proportion & "%", "n.d.") & " - " & Math.Round((Numeratori(dbRead.GetValue(0)) / Denominatori(dbRead.GetValue(0))) * 100, 1) & "%)" & " p-value: " & Math.Round(pValue, 3) & IIf(Res, "", " *** VALORE FUORI LIMITI ***"))
-                If actChiaviL Then Call ScriviChiaviL(dbRead.GetValue(0), Format(cSesso, "00"), "A", Fix(dbRead.GetValue(6) / 2) - IIf(Res, 0, dbRead.GetValue(6)), dbRead.GetValue(6))
+                If actChiaviL Then Call ScriviChiaviL(dbRead.GetValue(0), Format(numTest, "00"), "A", Fix(dbRead.GetValue(6) / 2) - IIf(Res, 0, dbRead.GetValue(6)), dbRead.GetValue(6))
             Else
                 ' A failed check costs points only when the proportion is also outside
                 ' MinVal/MaxVal; otherwise it scores zero.
                 Punti -= IIf(Res, 0, dbRead.GetValue(6)) : Somma -= IIf(Res, 0, dbRead.GetValue(6))
                 PrintLine(8, "!!!" & Format(dbRead.GetValue(0), "000") & ") " & dbRead.GetValue(1) & " (" & IIf(Proportion <> -1, Proportion & "%", "n.d.") & " - " & Math.Round((Numeratori(dbRead.GetValue(0)) / Denominatori(dbRead.GetValue(0))) * 100, 1) & "%)" & " p-value: " & Math.Round(pValue, 3) & IIf(Res, "", " *** VALORE FUORI LIMITI ***"))
-                If actChiaviL Then Call ScriviChiaviL(dbRead.GetValue(0), Format(cSesso, "00"), "A", -IIf(Res, 0, dbRead.GetValue(6)), dbRead.GetValue(6))
+                If actChiaviL Then Call ScriviChiaviL(dbRead.GetValue(0), Format(numTest, "00"), "A", -IIf(Res, 0, dbRead.GetValue(6)), dbRead.GetValue(6))
             End If
             Application.DoEvents()
         Loop
-        txtObj(0, cSesso).Text = NTestSup - NTS0 : txtObj(1, cSesso).Text = NTest - NTestSup - (NT0 - NTS0)
-        txtObj(0, cSesso).BackColor = Color.Honeydew : txtObj(1, cSesso).BackColor = Color.LavenderBlush
+        txtObj(0, numTest).Text = NTestSup - NTS0 : txtObj(1, numTest).Text = NTest - NTestSup - (NT0 - NTS0)
+        txtObj(0, numTest).BackColor = Color.Honeydew : txtObj(1, numTest).BackColor = Color.LavenderBlush
         PrintLine(8, "")
-        PrintLine(8, "Test superati: " & Punti0 & "/" & NTest - NT0 & " (benchmark: " & Somma & "/" & PuntiPoss - NIT & ")")
-        TestNome(cSesso) = "Test " & cSesso & ". Distribuzione delle morfologie"
-        TestGap(cSesso) = PuntiPoss - NIT - Somma
+        PrintLine(8, "Test superati: " & Superati & "/" & NTest - NT0 & " (benchmark: " & Somma & "/" & PuntiPoss - NIT & ")")
+        TestNome(numTest) = "Test " & numTest & ". Distribuzione delle morfologie"
+        TestGap(numTest) = PuntiPoss - NIT - Somma
         'barra avanzamento
         pBar.Value = pBar.Maximum : lbltsCommento.Text = "" : Application.DoEvents()
         checkAcc += Somma : checkAccT += PuntiPoss - NIT

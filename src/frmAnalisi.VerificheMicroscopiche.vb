@@ -14,31 +14,31 @@ Partial Public Class frmAnalisi
         PrintLine(8, "")
         PrintLine(8, "ANALISI DELLA PERCENTUALE VERIFICHE MICROSCOPICHE:")
         Dim FisTest As Single, ChecksTest As OleDbCommand
-        Dim Campione As Integer, TestSuperati, BenchSuperati, TestPuntiAcc, TestPuntiAtt As Integer
+        Dim numTest As Integer, TestSuperati, BenchSuperati, TestPuntiAcc, TestPuntiAtt As Integer
         Dim riga As OleDb.OleDbDataReader, AllRight As Boolean
-        Dim Pross As Single, NcHosG, NcHosT, NcHosTS, NcHosPCH, NcHosPH As Integer
-        Campione = 4
+        Dim Pross As Single, Num, Den, NTestOld, NTestSupOld, PuntiPossOld As Integer
+        numTest = 4
         TestSuperati = 0
         BenchSuperati = 0
         TestPuntiAcc = 0
         TestPuntiAtt = 0
         ' Snapshot of the form-wide running totals, so this test's own counts are the differences
         ' taken after the loop.
-        NcHosTS = NTest
-        NcHosPCH = NTestSup
-        NcHosPH = PuntiPoss
+        NTestOld = NTest
+        NTestSupOld = NTestSup
+        PuntiPossOld = PuntiPoss
 
         'crea query benchmark
-        SistemaNumDen(Format(Campione, "00"), True, False)
+        SistemaNumDen(Format(numTest, "00"), True, False)
         'Carica query
 
-        ChecksTest = New OleDbCommand("SELECT NCheck,Descrizione,SQLNUM,SQLDEN,MinVal,MaxVal,Punti FROM tblTest" & Format(Campione, "00") & SistemaExtra & " ORDER BY NCheck", dbCon)
+        ChecksTest = New OleDbCommand("SELECT NCheck,Descrizione,SQLNUM,SQLDEN,MinVal,MaxVal,Punti FROM tblTest" & Format(numTest, "00") & SistemaExtra & " ORDER BY NCheck", dbCon)
         riga = ChecksTest.ExecuteReader()
 
-        ChecksTest = New OleDbCommand("SELECT count(*) FROM tblTest" & Format(Campione, "00"), dbCon)
+        ChecksTest = New OleDbCommand("SELECT count(*) FROM tblTest" & Format(numTest, "00"), dbCon)
         pBar.Maximum = ChecksTest.ExecuteScalar()
         pBar.Visible = True
-        lbltsCommento.Text = chkObj(Campione).Text
+        lbltsCommento.Text = chkObj(numTest).Text
 
         'leggi righe
         Do While riga.Read
@@ -53,19 +53,19 @@ Partial Public Class frmAnalisi
                                             " AND ANN<=? AND (" & riga.GetValue(2) & ")", db)
             ChecksTest.Parameters.AddWithValue("?", txtAnno1.Text)
             ChecksTest.Parameters.AddWithValue("?", txtAnno2.Text)
-            NcHosG = ChecksTest.ExecuteScalar()
+            Num = ChecksTest.ExecuteScalar()
             AllRight = True
             ChecksTest = New OleDbCommand("SELECT count(IDC) FROM tblDati WHERE ANN>=? " & _
                                             " AND ANN<=? AND (" & riga.GetValue(3) & ")", db)
             ChecksTest.Parameters.AddWithValue("?", txtAnno1.Text)
             ChecksTest.Parameters.AddWithValue("?", txtAnno2.Text)
-            NcHosT = ChecksTest.ExecuteScalar()
+            Den = ChecksTest.ExecuteScalar()
             AllRight = True
             ' With a zero denominator, Pross = -1 marks the value as "n.d." and the MinVal/MaxVal
             ' limits are not checked.
-            If NcHosT <> 0 Then
+            If Den <> 0 Then
                 ' Example: 45 of 60 cases gives 75.0.
-                Pross = Math.Round(NcHosG / NcHosT * 100, 1)
+                Pross = Math.Round(Num / Den * 100, 1)
                 If Not IsDBNull(riga.GetValue(4)) Then
                     ' A null MinVal or MaxVal means no bound on that side. Each bound that is
                     ' exceeded adds one to checkErr.
@@ -87,7 +87,7 @@ Partial Public Class frmAnalisi
             ' 2x2 table of reference yes/no against observed yes/no. The reference arrays are
             ' indexed by NCheck, and Denominatori must be nonzero because it is divided by below.
             FisTest = FisherTest(Numeratori(riga.GetValue(0)), Denominatori(riga.GetValue(0)) - Numeratori(riga.GetValue(0)), _
-                                 NcHosG, NcHosT - NcHosG, True, True)
+                                 Num, Den - Num, True, True)
 
             ' Full pass: p >= 0.05, or p >= 0.01 when the deviation is in the direction the caller
             ' allows.
@@ -108,8 +108,8 @@ Partial Public Class frmAnalisi
                           IIf(Pross <> -1, CStr(Pross) & "%", "n.d.") & " - " & _
                           Math.Round(Numeratori(riga.GetValue(0)) / Denominatori(riga.GetValue(0)) * 100, 1) & "%) p-value: " & Math.Round(FisTest, 3))
                 If actChiaviL = True Then
-                    ScriviChiaviL(riga.GetValue(0), Format(Campione, "00"), "A", riga.GetValue(6), riga.GetValue(6))
-                    ScriviChiaviL(riga.GetValue(0), Format(Campione, "00"), "C", riga.GetValue(6), riga.GetValue(6))
+                    ScriviChiaviL(riga.GetValue(0), Format(numTest, "00"), "A", riga.GetValue(6), riga.GetValue(6))
+                    ScriviChiaviL(riga.GetValue(0), Format(numTest, "00"), "C", riga.GetValue(6), riga.GetValue(6))
                 End If
             ElseIf (FisTest >= 0.01 Or (FisTest > 0.0005 And Pross < Numeratori(riga.GetValue(0)) / Denominatori(riga.GetValue(0)) * 100 And LessOrEqual) Or _
                     (FisTest > 0.0005 And Pross > Numeratori(riga.GetValue(0)) / Denominatori(riga.GetValue(0)) * 100 And GreatOrEqual) = True) Then
@@ -126,15 +126,15 @@ Partial Public Class frmAnalisi
                     TestPuntiAcc = TestPuntiAcc + riga.GetValue(6)
                     TestPuntiAtt = TestPuntiAtt + Fix(riga.GetValue(6) / 2) - IIf(AllRight = True, 0, 2 * riga.GetValue(6))
                     If actChiaviL = True Then
-                        ScriviChiaviL(riga.GetValue(0), Format(Campione, "00"), "A", riga.GetValue(6), riga.GetValue(6))
-                        ScriviChiaviL(riga.GetValue(0), Format(Campione, "00"), "C", Fix(riga.GetValue(6) / 2) - IIf(AllRight = True, 0, 2 * riga.GetValue(6)), riga.GetValue(6))
+                        ScriviChiaviL(riga.GetValue(0), Format(numTest, "00"), "A", riga.GetValue(6), riga.GetValue(6))
+                        ScriviChiaviL(riga.GetValue(0), Format(numTest, "00"), "C", Fix(riga.GetValue(6) / 2) - IIf(AllRight = True, 0, 2 * riga.GetValue(6)), riga.GetValue(6))
                     End If
                 Else
                     TestPuntiAcc = TestPuntiAcc + Fix(riga.GetValue(6) / 2) - IIf(AllRight = True, 0, 2 * riga.GetValue(6))
                     TestPuntiAtt = TestPuntiAtt + Fix(riga.GetValue(6) / 2) - IIf(AllRight = True, 0, 2 * riga.GetValue(6))
                     If actChiaviL = True Then
-                        ScriviChiaviL(riga.GetValue(0), Format(Campione, "00"), "A", Fix(riga.GetValue(6) / 2) - IIf(AllRight = True, 0, 2 * riga.GetValue(6)), riga.GetValue(6))
-                        ScriviChiaviL(riga.GetValue(0), Format(Campione, "00"), "C", Fix(riga.GetValue(6) / 2) - IIf(AllRight = True, 0, 2 * riga.GetValue(6)), riga.GetValue(6))
+                        ScriviChiaviL(riga.GetValue(0), Format(numTest, "00"), "A", Fix(riga.GetValue(6) / 2) - IIf(AllRight = True, 0, 2 * riga.GetValue(6)), riga.GetValue(6))
+                        ScriviChiaviL(riga.GetValue(0), Format(numTest, "00"), "C", Fix(riga.GetValue(6) / 2) - IIf(AllRight = True, 0, 2 * riga.GetValue(6)), riga.GetValue(6))
                     End If
                 End If
                 PrintLine(8, " ! " & Format(riga.GetValue(0), "000") & ") " & riga.GetValue(1) & " (" & _
@@ -153,15 +153,15 @@ Partial Public Class frmAnalisi
                     ' -15.
                     TestPuntiAtt = TestPuntiAtt - IIf(AllRight = True, 0, 3 * riga.GetValue(6))
                     If actChiaviL = True Then
-                        ScriviChiaviL(riga.GetValue(0), Format(Campione, "00"), "A", riga.GetValue(6), riga.GetValue(6))
-                        ScriviChiaviL(riga.GetValue(0), Format(Campione, "00"), "C", -IIf(AllRight = True, 0, 3 * riga.GetValue(6)), riga.GetValue(6))
+                        ScriviChiaviL(riga.GetValue(0), Format(numTest, "00"), "A", riga.GetValue(6), riga.GetValue(6))
+                        ScriviChiaviL(riga.GetValue(0), Format(numTest, "00"), "C", -IIf(AllRight = True, 0, 3 * riga.GetValue(6)), riga.GetValue(6))
                     End If
                 Else
                     TestPuntiAcc = TestPuntiAcc - IIf(AllRight = True, 0, 3 * riga.GetValue(6))
                     TestPuntiAtt = TestPuntiAtt - IIf(AllRight = True, 0, 3 * riga.GetValue(6))
                     If actChiaviL = True Then
-                        ScriviChiaviL(riga.GetValue(0), Format(Campione, "00"), "A", -IIf(AllRight = True, 0, 3 * riga.GetValue(6)), riga.GetValue(6))
-                        ScriviChiaviL(riga.GetValue(0), Format(Campione, "00"), "C", -IIf(AllRight = True, 0, 3 * riga.GetValue(6)), riga.GetValue(6))
+                        ScriviChiaviL(riga.GetValue(0), Format(numTest, "00"), "A", -IIf(AllRight = True, 0, 3 * riga.GetValue(6)), riga.GetValue(6))
+                        ScriviChiaviL(riga.GetValue(0), Format(numTest, "00"), "C", -IIf(AllRight = True, 0, 3 * riga.GetValue(6)), riga.GetValue(6))
                     End If
                 End If
                 PrintLine(8, "!!!" & Format(riga.GetValue(0), "000") & ") " & riga.GetValue(1) & " (" & _
@@ -173,24 +173,24 @@ Partial Public Class frmAnalisi
             Application.DoEvents()
         Loop
         ' Passed and failed counts for this test alone, taken against the snapshot.
-        txtObj(0, Campione).Text = CStr(NTestSup - NcHosPCH)
-        txtObj(1, Campione).Text = CStr(NTest - NTestSup - (NcHosTS - NcHosPCH))
-        txtObj(0, Campione).BackColor = Color.Honeydew
-        txtObj(1, Campione).BackColor = Color.LavenderBlush
+        txtObj(0, numTest).Text = CStr(NTestSup - NTestSupOld)
+        txtObj(1, numTest).Text = CStr(NTest - NTestSup - (NTestOld - NTestSupOld))
+        txtObj(0, numTest).BackColor = Color.Honeydew
+        txtObj(1, numTest).BackColor = Color.LavenderBlush
 
         PrintLine(8, "")
-        PrintLine(8, "Test superati: " & CStr(TestSuperati) & "/" & CStr(NTest - NcHosTS) & _
-                  " (benchmark: " & CStr(BenchSuperati) & "/" & CStr(PuntiPoss - NcHosPH) & ")")
-        TestNome(Campione) = "Test " & CStr(Campione) & ". Casi con verifica microscopica"
+        PrintLine(8, "Test superati: " & CStr(TestSuperati) & "/" & CStr(NTest - NTestOld) & _
+                  " (benchmark: " & CStr(BenchSuperati) & "/" & CStr(PuntiPoss - PuntiPossOld) & ")")
+        TestNome(numTest) = "Test " & CStr(numTest) & ". Casi con verifica microscopica"
         ' Benchmark points missed by this test.
-        TestGap(Campione) = PuntiPoss - NcHosPH - BenchSuperati
+        TestGap(numTest) = PuntiPoss - PuntiPossOld - BenchSuperati
         pBar.Value = pBar.Maximum
         lbltsCommento.Text = String.Empty
         Application.DoEvents()
         checkAtt = checkAtt + TestPuntiAtt
-        checkAttT = checkAttT + PuntiPoss - NcHosPH
+        checkAttT = checkAttT + PuntiPoss - PuntiPossOld
         checkAcc = checkAcc + TestPuntiAcc
-        checkAccT = checkAccT + PuntiPoss - NcHosPH
+        checkAccT = checkAccT + PuntiPoss - PuntiPossOld
 
         FileClose(8)
         riga.Close()
