@@ -22,7 +22,7 @@ Partial Public Class frmAnalisi
         Dim PuntiSup, PuntiAcc, PuntiAtt As Integer
         Dim PuntiTestP, OggettoP, NTestSupP As Integer
 
-        Dim Temp As Single
+        Dim pValue As Single
         Dim Aderenza As Boolean
         Dim TestOkG As Boolean 'Vale falso se non ho risposto a nessuno dei test OBB del gruppo (01,02,03)
 
@@ -129,13 +129,13 @@ Partial Public Class frmAnalisi
 
             ' 2x2 Fisher table: reference numerator and remainder against observed Supe and Qta -
             ' Supe. Numeratori and Denominatori are indexed by NCheck.
-            Temp = FisherTest(Numeratori(rstCheck.GetValue(0)), Denominatori(rstCheck.GetValue(0)) - Numeratori(rstCheck.GetValue(0)), Supe, (Qta - Supe), True, True)
+            pValue = FisherTest(Numeratori(rstCheck.GetValue(0)), Denominatori(rstCheck.GetValue(0)) - Numeratori(rstCheck.GetValue(0)), Supe, (Qta - Supe), True, True)
 
             ' VB And binds tighter than Or. Full points when p >= 0.05, or when p >= 0.01 and the
             ' observed percentage lies below the reference (with LessOrEqual) or above it (with
             ' GreatOrEqual). The reference percentage is Numeratori/Denominatori*100 for this
             ' NCheck.
-            If Temp >= 0.05 Or Temp >= 0.01 And Check < Numeratori(rstCheck.GetValue(0)) / Denominatori(rstCheck.GetValue(0)) * 100 And LessOrEqual = True Or Temp >= 0.01 And Check > Numeratori(rstCheck.GetValue(0)) / Denominatori(rstCheck.GetValue(0)) * 100 And GreatOrEqual = True Then
+            If pValue >= 0.05 Or pValue >= 0.01 And Check < Numeratori(rstCheck.GetValue(0)) / Denominatori(rstCheck.GetValue(0)) * 100 And LessOrEqual = True Or pValue >= 0.01 And Check > Numeratori(rstCheck.GetValue(0)) / Denominatori(rstCheck.GetValue(0)) * 100 And GreatOrEqual = True Then
                 Punti = Punti + rstCheck.GetValue(6) 'Aderenza punteggio pieno Ok
                 NTestSup = NTestSup + 1
                 nSuperati = nSuperati + 1
@@ -151,14 +151,14 @@ Partial Public Class frmAnalisi
                     checkErrDco = checkErrDco - 1
                 End If
 
-                PrintLine(8, "   " & Format(rstCheck.GetValue(0), "000") & ") " & rstCheck.GetValue(1) & " (" & IIf(Check <> -1, CStr(Check) & "%", "n.d.") & " - " & Math.Round(Numeratori(rstCheck.GetValue(0)) / Denominatori(rstCheck.GetValue(0)) * 100, 1) & "%)" & " p-value: " & Math.Round(CDbl(Temp), 3))
+                PrintLine(8, "   " & Format(rstCheck.GetValue(0), "000") & ") " & rstCheck.GetValue(1) & " (" & IIf(Check <> -1, CStr(Check) & "%", "n.d.") & " - " & Math.Round(Numeratori(rstCheck.GetValue(0)) / Denominatori(rstCheck.GetValue(0)) * 100, 1) & "%)" & " p-value: " & Math.Round(CDbl(pValue), 3))
 
                 If actChiaviL = True Then
                     Call ScriviChiaviL(CLng(rstCheck.GetValue(0)), Format(ind, "00"), "A", CInt(rstCheck.GetValue(6)), CInt(rstCheck.GetValue(6)))
                     Call ScriviChiaviL(CLng(rstCheck.GetValue(0)), Format(ind, "00"), "C", CInt(rstCheck.GetValue(6)), CInt(rstCheck.GetValue(6)))
                 End If
 
-            ElseIf Temp >= 0.01 Or Temp > 0.0005 And Check < Numeratori(rstCheck.GetValue(0)) / Denominatori(rstCheck.GetValue(0)) * 100 And LessOrEqual = True Or Temp > 0.0005 And Check > Numeratori(rstCheck.GetValue(0)) / Denominatori(rstCheck.GetValue(0)) * 100 And GreatOrEqual = True Then
+            ElseIf pValue >= 0.01 Or pValue > 0.0005 And Check < Numeratori(rstCheck.GetValue(0)) / Denominatori(rstCheck.GetValue(0)) * 100 And LessOrEqual = True Or pValue > 0.0005 And Check > Numeratori(rstCheck.GetValue(0)) / Denominatori(rstCheck.GetValue(0)) * 100 And GreatOrEqual = True Then
                 ' Half points, rounded toward zero, minus twice the points if an obligatory limit
                 ' was broken. With 5 points: Fix(2.5) = 2, or 2 - 10 = -8 when out of limits.
                 Punti = Punti + Fix(rstCheck.GetValue(6) / 2) - IIf(TestOkG = True, 0, 2 * rstCheck.GetValue(6)) 'Aderenza punteggio dimezzato Ok'
@@ -168,7 +168,7 @@ Partial Public Class frmAnalisi
 
                 ' When the deviation is on the allowed side, the acceptable score gets the full
                 ' points while the attained score gets only the halved value.
-                If Temp > 0.0005 And Check < Numeratori(rstCheck.GetValue(0)) / Denominatori(rstCheck.GetValue(0)) * 100 And LessOrEqual = True Or Temp > 0.0005 And Check > Numeratori(rstCheck.GetValue(0)) / Denominatori(rstCheck.GetValue(0)) * 100 And GreatOrEqual = True Then
+                If pValue > 0.0005 And Check < Numeratori(rstCheck.GetValue(0)) / Denominatori(rstCheck.GetValue(0)) * 100 And LessOrEqual = True Or pValue > 0.0005 And Check > Numeratori(rstCheck.GetValue(0)) / Denominatori(rstCheck.GetValue(0)) * 100 And GreatOrEqual = True Then
                     PuntiAcc = PuntiAcc + rstCheck.GetValue(6)
                     PuntiAtt = PuntiAtt + Fix(rstCheck.GetValue(6) / 2) - IIf(TestOkG = True, 0, 2 * rstCheck.GetValue(6))
 
@@ -186,7 +186,7 @@ Partial Public Class frmAnalisi
                         Call ScriviChiaviL(CLng(rstCheck.GetValue(0)), Format(ind, "00"), "C", CInt(Fix(rstCheck.GetValue(6) / 2) - IIf(TestOkG = True, 0, 2 * rstCheck.GetValue(6))), CInt(rstCheck.GetValue(6)))
                     End If
                 End If
-                PrintLine(8, " ! " & Format(rstCheck.GetValue(0), "000") & ") " & rstCheck.GetValue(1) & " (" & IIf(Check <> -1, CStr(Check) & "%", "n.d.") & " - " & Math.Round(Numeratori(rstCheck.GetValue(0)) / Denominatori(rstCheck.GetValue(0)) * 100, 1) & "%)" & " p-value: " & Math.Round(CDbl(Temp), 3) & IIf(TestOkG = True, "", " *** VALORE FUORI LIMITI ***"))
+                PrintLine(8, " ! " & Format(rstCheck.GetValue(0), "000") & ") " & rstCheck.GetValue(1) & " (" & IIf(Check <> -1, CStr(Check) & "%", "n.d.") & " - " & Math.Round(Numeratori(rstCheck.GetValue(0)) / Denominatori(rstCheck.GetValue(0)) * 100, 1) & "%)" & " p-value: " & Math.Round(CDbl(pValue), 3) & IIf(TestOkG = True, "", " *** VALORE FUORI LIMITI ***"))
             Else
                 ' A failed test scores nothing, and loses three times its points if an obligatory
                 ' limit was broken. With 5 points that is -15.
@@ -209,7 +209,7 @@ Partial Public Class frmAnalisi
                         Call ScriviChiaviL(CLng(rstCheck.GetValue(0)), Format(ind, "00"), "C", CInt(-IIf(TestOkG = True, 0, 3 * rstCheck.GetValue(6))), CInt(rstCheck.GetValue(6)))
                     End If
                 End If
-                PrintLine(8, "!!!" & Format(rstCheck.GetValue(0), "000") & ") " & rstCheck.GetValue(1) & " (" & IIf(Check <> -1, CStr(Check) & "%", "n.d.") & " - " & Math.Round(Numeratori(rstCheck.GetValue(0)) / Denominatori(rstCheck.GetValue(0)) * 100, 1) & "%)" & " p-value: " & Math.Round(CDbl(Temp), 3) & IIf(TestOkG = True, "", " *** VALORE FUORI LIMITI ***"))
+                PrintLine(8, "!!!" & Format(rstCheck.GetValue(0), "000") & ") " & rstCheck.GetValue(1) & " (" & IIf(Check <> -1, CStr(Check) & "%", "n.d.") & " - " & Math.Round(Numeratori(rstCheck.GetValue(0)) / Denominatori(rstCheck.GetValue(0)) * 100, 1) & "%)" & " p-value: " & Math.Round(CDbl(pValue), 3) & IIf(TestOkG = True, "", " *** VALORE FUORI LIMITI ***"))
             End If
 
             ' Lets the form repaint the progress bar during the loop.

@@ -21,12 +21,12 @@ Partial Public Class frmAnalisi
         ' **************************************************************************
         On Error GoTo ErrTest01
 
-        Dim Caso As Single
+        Dim pValue As Single
 
         Dim NI As Integer
 
-        Dim NumDen As Integer
-        Dim HSDValue As Single
+        Dim numTest As Integer
+        Dim Perc As Single
 
         Dim cmd As OleDbCommand
         Dim rdrTo As OleDbDataReader
@@ -46,7 +46,7 @@ Partial Public Class frmAnalisi
         PrintLine(8, "")
         PrintLine(8, "ANALISI DELLA IV CIFRA TOPOGRAFICA:")
 
-        NumDen = 1
+        numTest = 1
         Ni2 = 0
         Nl2 = 0
         Nt = NTest
@@ -55,15 +55,15 @@ Partial Public Class frmAnalisi
 
         ValoreDec = 1
 
-        SistemaNumDen(Format(NumDen, "00"), False, True)
+        SistemaNumDen(Format(numTest, "00"), False, True)
 
         ' Group 1 selects tblTest01 plus SistemaExtra, and index 1 of chkObj, txtObj and TestNome.
-        cmd = New OleDbCommand("SELECT NCheck,Descrizione,SQLNUM,SQLDEN,MinVal,MaxVal,Punti " & "FROM tblTest" & Format(NumDen, "00") & SistemaExtra & " ORDER BY NCheck", dbCon)
+        cmd = New OleDbCommand("SELECT NCheck,Descrizione,SQLNUM,SQLDEN,MinVal,MaxVal,Punti " & "FROM tblTest" & Format(numTest, "00") & SistemaExtra & " ORDER BY NCheck", dbCon)
         rdrTo = cmd.ExecuteReader
-        cmd = New OleDbCommand("SELECT count(*) FROM tblTest" & Format(NumDen, "00"), dbCon)
+        cmd = New OleDbCommand("SELECT count(*) FROM tblTest" & Format(numTest, "00"), dbCon)
         pBar.Maximum = cmd.ExecuteScalar
         pBar.Visible = True
-        lbltsCommento.Text = chkObj(NumDen).Text
+        lbltsCommento.Text = chkObj(numTest).Text
 
         Do While rdrTo.Read
             NTest = NTest + 1
@@ -88,34 +88,34 @@ Partial Public Class frmAnalisi
                 ' The proportion is a percentage rounded to one decimal, so MinVal and MaxVal are
                 ' read as percentages. For example, Num 3 and Den 8 give 37.5. When Den is 0 the
                 ' value is -1, which is printed as "n.d." and never checked against the limits.
-                HSDValue = Math.Round(Num / Den * 100, 1)
+                Perc = Math.Round(Num / Den * 100, 1)
                 If Not IsDBNull(rdrTo.GetValue(4)) Then
-                    If rdrTo.GetValue(4) > HSDValue Then
+                    If rdrTo.GetValue(4) > Perc Then
                         ScriviChiave = False
                         checkErr = checkErr + 1
                     End If
                 End If
                 If Not IsDBNull(rdrTo.GetValue(5)) Then
-                    If rdrTo.GetValue(5) < HSDValue Then
+                    If rdrTo.GetValue(5) < Perc Then
                         ScriviChiave = False
                         checkErr = checkErr + 1
                     End If
                 End If
             Else
-                HSDValue = -1
+                Perc = -1
             End If
             ' The reference counts for this NCheck (cases and non-cases) are compared against the
             ' observed Num and Den - Num as a 2x2 table, so Den must not be smaller than Num.
-            Caso = FisherTest(ValoreDec * Numeratori(rdrTo.GetValue(0)), ValoreDec * (Denominatori(rdrTo.GetValue(0)) - Numeratori(rdrTo.GetValue(0))), Num, Den - Num, True, True)
+            pValue = FisherTest(ValoreDec * Numeratori(rdrTo.GetValue(0)), ValoreDec * (Denominatori(rdrTo.GetValue(0)) - Numeratori(rdrTo.GetValue(0))), Num, Den - Num, True, True)
             ' Scoring by p-value: at least 0.05 earns the full Punti, 0.01 up to 0.05 earns
             ' Fix(Punti / 2), and below 0.01 earns nothing. Each band then subtracts the full
             ' Punti when a limit failed. With Punti = 5 and a limit failure, the net score is 0,
             ' -3 or -5.
-            If Caso >= 0.05 Then
+            If pValue >= 0.05 Then
                 If Den <> 0 Then
-                    HSDValue = Math.Round(Num / Den * 100, 1)
+                    Perc = Math.Round(Num / Den * 100, 1)
                 Else
-                    HSDValue = -1
+                    Perc = -1
                 End If
                 Punti = Punti + rdrTo.GetValue(6) - IIf(ScriviChiave = True, 0, rdrTo.GetValue(6))
                 NTestSup = NTestSup + 1
@@ -123,33 +123,33 @@ Partial Public Class frmAnalisi
                 Nl2 = Nl2 + rdrTo.GetValue(6) - IIf(ScriviChiave = True, 0, rdrTo.GetValue(6))
                 ' In the top band, one limit failure counted in checkErr is taken back.
                 If ScriviChiave = False Then checkErr = checkErr - 1
-                PrintLine(8, "   " & Format(rdrTo.GetValue(0), "000") & ") " & rdrTo.GetValue(1) & " (" & IIf(HSDValue <> -1, HSDValue & "%", "n.d.") & " - " & Math.Round(Numeratori(rdrTo.GetValue(0)) / Denominatori(rdrTo.GetValue(0)) * 100, 1) & "%)" & " p-value: " & Math.Round(Caso, 3) _
+                PrintLine(8, "   " & Format(rdrTo.GetValue(0), "000") & ") " & rdrTo.GetValue(1) & " (" & IIf(Perc <> -1, Perc & "%", "n.d.") & " - " & Math.Round(Numeratori(rdrTo.GetValue(0)) / Denominatori(rdrTo.GetValue(0)) * 100, 1) & "%)" & " p-value: " & Math.Round(pValue, 3) _
                    & IIf(ScriviChiave = True, "", " *** VALORE FUORI LIMITI ***"))
-                If actChiaviL = True Then ScriviChiaviL(rdrTo.GetValue(0), Format(NumDen, "00"), "A", rdrTo.GetValue(6) - IIf(ScriviChiave = True, 0, rdrTo.GetValue(6)), rdrTo.GetValue(6))
-            ElseIf Caso >= 0.01 Then
+                If actChiaviL = True Then ScriviChiaviL(rdrTo.GetValue(0), Format(numTest, "00"), "A", rdrTo.GetValue(6) - IIf(ScriviChiave = True, 0, rdrTo.GetValue(6)), rdrTo.GetValue(6))
+            ElseIf pValue >= 0.01 Then
                 If Den <> 0 Then
-                    HSDValue = Math.Round(Num / Den * 100, 1)
+                    Perc = Math.Round(Num / Den * 100, 1)
                 Else
-                    HSDValue = -1
+                    Perc = -1
                 End If
                 Punti = Punti + Fix(rdrTo.GetValue(6) / 2) - IIf(ScriviChiave = True, 0, rdrTo.GetValue(6))
                 NTestSup = NTestSup + 1
                 Ni2 = Ni2 + 1
                 Nl2 = Nl2 + Fix(rdrTo.GetValue(6) / 2) - IIf(ScriviChiave = True, 0, rdrTo.GetValue(6))
-                PrintLine(8, " ! " & Format(rdrTo.GetValue(0), "000") & ") " & rdrTo.GetValue(1) & " (" & IIf(HSDValue <> -1, HSDValue & "%", "n.d.") & " - " & Math.Round(Numeratori(rdrTo.GetValue(0)) / Denominatori(rdrTo.GetValue(0)) * 100, 1) & "%)" & " p-value: " & Math.Round(Caso, 3) _
+                PrintLine(8, " ! " & Format(rdrTo.GetValue(0), "000") & ") " & rdrTo.GetValue(1) & " (" & IIf(Perc <> -1, Perc & "%", "n.d.") & " - " & Math.Round(Numeratori(rdrTo.GetValue(0)) / Denominatori(rdrTo.GetValue(0)) * 100, 1) & "%)" & " p-value: " & Math.Round(pValue, 3) _
                    & IIf(ScriviChiave = True, "", " *** VALORE FUORI LIMITI ***"))
-                If actChiaviL = True Then ScriviChiaviL(rdrTo.GetValue(0), Format(NumDen, "00"), "A", Fix(rdrTo.GetValue(6) / 2) - IIf(ScriviChiave = True, 0, rdrTo.GetValue(6)), rdrTo.GetValue(6))
+                If actChiaviL = True Then ScriviChiaviL(rdrTo.GetValue(0), Format(numTest, "00"), "A", Fix(rdrTo.GetValue(6) / 2) - IIf(ScriviChiave = True, 0, rdrTo.GetValue(6)), rdrTo.GetValue(6))
             Else
                 If Den <> 0 Then
-                    HSDValue = Math.Round(Num / Den * 100, 1)
+                    Perc = Math.Round(Num / Den * 100, 1)
                 Else
-                    HSDValue = -1
+                    Perc = -1
                 End If
                 Punti = Punti - IIf(ScriviChiave = True, 0, rdrTo.GetValue(6))
                 Nl2 = Nl2 - IIf(ScriviChiave = True, 0, rdrTo.GetValue(6))
-                PrintLine(8, "!!!" & Format(rdrTo.GetValue(0), "000") & ") " & rdrTo.GetValue(1) & " (" & IIf(HSDValue <> -1, HSDValue & "%", "n.d.") & " - " & Math.Round(Numeratori(rdrTo.GetValue(0)) / Denominatori(rdrTo.GetValue(0)) * 100, 1) & "%)" & " p-value: " & Math.Round(Caso, 3) _
+                PrintLine(8, "!!!" & Format(rdrTo.GetValue(0), "000") & ") " & rdrTo.GetValue(1) & " (" & IIf(Perc <> -1, Perc & "%", "n.d.") & " - " & Math.Round(Numeratori(rdrTo.GetValue(0)) / Denominatori(rdrTo.GetValue(0)) * 100, 1) & "%)" & " p-value: " & Math.Round(pValue, 3) _
                    & IIf(ScriviChiave = True, "", " *** VALORE FUORI LIMITI ***"))
-                If actChiaviL = True Then ScriviChiaviL(rdrTo.GetValue(0), Format(NumDen, "00"), "A", -IIf(ScriviChiave = True, 0, rdrTo.GetValue(6)), rdrTo.GetValue(6))
+                If actChiaviL = True Then ScriviChiaviL(rdrTo.GetValue(0), Format(numTest, "00"), "A", -IIf(ScriviChiave = True, 0, rdrTo.GetValue(6)), rdrTo.GetValue(6))
             End If
             ' DoEvents lets the form repaint the progress bar during the loop.
             System.Windows.Forms.Application.DoEvents()
@@ -157,18 +157,18 @@ Partial Public Class frmAnalisi
 
         ' NTest and NTestSup are running totals across groups, so this group's passed and failed
         ' counts are the differences from Nt and Nt2, saved on entry.
-        txtObj(0, NumDen).Text = NTestSup - Nt2
-        txtObj(1, NumDen).Text = NTest - NTestSup - (Nt - Nt2)
+        txtObj(0, numTest).Text = NTestSup - Nt2
+        txtObj(1, numTest).Text = NTest - NTestSup - (Nt - Nt2)
 
-        txtObj(0, NumDen).BackColor = Color.Honeydew
-        txtObj(1, NumDen).BackColor = Color.LavenderBlush
+        txtObj(0, numTest).BackColor = Color.Honeydew
+        txtObj(1, numTest).BackColor = Color.LavenderBlush
 
         ' Stampo la sfilza dei Check:
         PrintLine(8, "")
         PrintLine(8, "Test superati: " & Ni2 & "/" & NTest - Nt & " (benchmark: " & Nl2 & "/" & PuntiPoss - NI & ")")
-        TestNome(NumDen) = "Test " & NumDen & ". Topografia (IV cifra)"
+        TestNome(numTest) = "Test " & numTest & ". Topografia (IV cifra)"
         ' The gap is the points available minus the points scored in this group.
-        TestGap(NumDen) = PuntiPoss - NI - Nl2
+        TestGap(numTest) = PuntiPoss - NI - Nl2
         pBar.Value = pBar.Maximum
         lbltsCommento.Text = ""
         System.Windows.Forms.Application.DoEvents()
