@@ -6,7 +6,7 @@ Partial Public Class frmAnalisi
         ' ANALISI DI TENDENZA DEL TASSO STD INDIRETTO
 
         Dim FlagEsitoPos, FlagEsitoNeg As Boolean
-        Dim NumRecord As Integer
+        Dim numTest As Integer
         Dim Num(,), Den(,) As Integer
 
         Dim rs As OleDb.OleDbDataReader
@@ -27,10 +27,10 @@ Partial Public Class frmAnalisi
         Dim NOsserv(,), NOsservMIO() As Integer
         Dim NOsservTOT As Integer
         Dim RRTot() As Single, RR As Single
-        Dim GapPunt As Integer
-        Dim GapPunt1 As Integer
-        Dim indice As Integer
-        Dim indice1 As Integer
+        Dim SuperatiBench As Integer
+        Dim PuntiPossOld As Integer
+        Dim NTestOld As Integer
+        Dim NTestSupOld As Integer
 
         ReDim NOsserv(5, 18)
         ReDim RRTot(18)
@@ -42,15 +42,15 @@ Partial Public Class frmAnalisi
         PrintLine(8, "ANALISI DEL TASSO STD INDIRETTO PER ANNO:")
 
 
-        NumRecord = 16
+        numTest = 16
 
         ' Inizializzazione valori
 
         NTestSupAtt = 0
-        GapPunt = 0
-        indice = NTest
-        indice1 = NTestSup
-        GapPunt1 = PuntiPoss
+        SuperatiBench = 0
+        NTestOld = NTest
+        NTestSupOld = NTestSup
+        PuntiPossOld = PuntiPoss
 
         ' The year index is AnnoRif minus the first year plus one, and the arrays are sized to 5,
         ' so the range may span at most five years.
@@ -60,9 +60,9 @@ Partial Public Class frmAnalisi
                 SQL = "SELECT sum(NUM) FROM tblPopolazione WHERE ANN='" & AnnoRif & "' " & _
                     "  AND  FAS=" & Fase & " AND SES='1' "
 
-                Dim xcdm As New OleDb.OleDbCommand(SQL, db)
+                Dim cmd As New OleDb.OleDbCommand(SQL, db)
                 Dim xrec As Object
-                xrec = xcdm.ExecuteScalar()
+                xrec = cmd.ExecuteScalar()
 
                 If IsDBNull(xrec) Then
                     NumSES1(AnnoRif - CInt(txtTrend1.Text) + 1, Fase) = 0
@@ -74,8 +74,8 @@ Partial Public Class frmAnalisi
                 SQL = "SELECT sum(NUM) FROM tblPopolazione WHERE ANN='" & AnnoRif & "' " & _
                     "  AND  FAS=" & Fase & " AND SES='2' "
 
-                xcdm = New OleDb.OleDbCommand(SQL, db)
-                xrec = xcdm.ExecuteScalar()
+                cmd = New OleDb.OleDbCommand(SQL, db)
+                xrec = cmd.ExecuteScalar()
 
                 If IsDBNull(xrec) Then
                     NumSES2(AnnoRif - CInt(txtTrend1.Text) + 1, Fase) = 0
@@ -89,21 +89,21 @@ Partial Public Class frmAnalisi
         Next
 
 
-        SQL = "SELECT NCheck,Descrizione,SQLNUM,SQLDEN,Punti FROM tblTest" & Format(NumRecord, "00") & _
+        SQL = "SELECT NCheck,Descrizione,SQLNUM,SQLDEN,Punti FROM tblTest" & Format(numTest, "00") & _
             SistemaExtra & _
             " ORDER BY NCheck"
 
-        Dim rs1 As OleDb.OleDbCommand = New OleDb.OleDbCommand(SQL, dbCon)
-        rs = rs1.ExecuteReader()
+        Dim cmd1 As OleDb.OleDbCommand = New OleDb.OleDbCommand(SQL, dbCon)
+        rs = cmd1.ExecuteReader()
 
-        SQL = "SELECT count(*) FROM tblTest" & Format(NumRecord, "00")
+        SQL = "SELECT count(*) FROM tblTest" & Format(numTest, "00")
 
-        Dim rs2 As OleDb.OleDbCommand = New OleDb.OleDbCommand(SQL, dbCon)
-        pBar.Maximum = rs2.ExecuteScalar
+        Dim cmd2 As OleDb.OleDbCommand = New OleDb.OleDbCommand(SQL, dbCon)
+        pBar.Maximum = cmd2.ExecuteScalar
         pBar.Visible = True
 
-        lbltsCommento.Text = chkObj(NumRecord).Text
-        ' NumRecord 16 picks tblTest16 and the checkbox and text boxes of this test.
+        lbltsCommento.Text = chkObj(numTest).Text
+        ' numTest 16 picks tblTest16 and the checkbox and text boxes of this test.
 
 
         Do While rs.Read
@@ -131,9 +131,9 @@ Partial Public Class frmAnalisi
                         "  AND (" & rs.GetValue(2) & ") AND FAS=" & Fase ' e aggiungo eventuali condizioni x dato corrente
 
 
-                    Dim xcdm As New OleDb.OleDbCommand(SQL, db)
+                    Dim cmd As New OleDb.OleDbCommand(SQL, db)
 
-                    NOsserv(AnnoRif - CInt(txtTrend1.Text) + 1, Fase) = xcdm.ExecuteScalar
+                    NOsserv(AnnoRif - CInt(txtTrend1.Text) + 1, Fase) = cmd.ExecuteScalar
 
                     ' The match ignores case but needs the exact text ses='1' or ses='2'; any
                     ' other denominator uses both sexes.
@@ -226,25 +226,25 @@ Partial Public Class frmAnalisi
                 Punti += rs.GetValue(4)
                 NTestSup = NTestSup + 1
                 NTestSupAtt = NTestSupAtt + 1
-                GapPunt = GapPunt + rs.GetValue(4)
+                SuperatiBench = SuperatiBench + rs.GetValue(4)
                 PrintLine(8, "   " & Format(rs.GetValue(0), "000") & ") " & rs.GetValue(1) & " (" & StringaRes & ")")
 
-                If actChiaviL Then ScriviChiaviL(CLng(rs.GetValue(0)), Format(NumRecord, "00"), "C", CInt(rs.GetValue(4)), CInt(rs.GetValue(4)))
+                If actChiaviL Then ScriviChiaviL(CLng(rs.GetValue(0)), Format(numTest, "00"), "C", CInt(rs.GetValue(4)), CInt(rs.GetValue(4)))
 
             ElseIf EsitoNeg Then
                 ' Fix truncates, so 5 possible points give 2.
                 Punti += Fix(rs.GetValue(4) / 2)
                 NTestSup = NTestSup + 1
                 NTestSupAtt = NTestSupAtt + 1
-                GapPunt = GapPunt + Fix(rs.GetValue(4) / 2)
+                SuperatiBench = SuperatiBench + Fix(rs.GetValue(4) / 2)
                 PrintLine(8, " ! " & Format(rs.GetValue(0), "000") & ") " & rs.GetValue(1) & " (" & StringaRes & ")")
 
-                If actChiaviL Then ScriviChiaviL(CLng(rs.GetValue(0)), Format(NumRecord, "00"), "C", +Fix(rs.GetValue(4) / 2), CInt(rs.GetValue(4)))
+                If actChiaviL Then ScriviChiaviL(CLng(rs.GetValue(0)), Format(numTest, "00"), "C", +Fix(rs.GetValue(4) / 2), CInt(rs.GetValue(4)))
             Else
 
                 PrintLine(8, "!!!" & Format(rs.GetValue(0), "000") & ") " & rs.GetValue(1) & " (" & StringaRes & ")")
 
-                If actChiaviL Then ScriviChiaviL(CLng(rs.GetValue(0)), Format(NumRecord, "00"), "C", 0, CInt(rs.GetValue(4)))
+                If actChiaviL Then ScriviChiaviL(CLng(rs.GetValue(0)), Format(numTest, "00"), "C", 0, CInt(rs.GetValue(4)))
 
             End If
 
@@ -253,17 +253,17 @@ Partial Public Class frmAnalisi
 
         'Scrittura dei risultati aggregati dei test
 
-        txtObj(0, NumRecord).Text = NTestSup - indice1
-        txtObj(1, NumRecord).Text = NTest - NTestSup - (indice - indice1)
+        txtObj(0, numTest).Text = NTestSup - NTestSupOld
+        txtObj(1, numTest).Text = NTest - NTestSup - (NTestOld - NTestSupOld)
 
-        txtObj(0, NumRecord).BackColor = Drawing.Color.Honeydew
-        txtObj(1, NumRecord).BackColor = Drawing.Color.LavenderBlush
+        txtObj(0, numTest).BackColor = Drawing.Color.Honeydew
+        txtObj(1, numTest).BackColor = Drawing.Color.LavenderBlush
 
         PrintLine(8, "")
-        PrintLine(8, "Test superati: " & NTestSupAtt & "/" & NTest - indice & " (benchmark: " & GapPunt & "/" & PuntiPoss - GapPunt1 & ")")
-        TestNome(NumRecord) = "Test " & NumRecord & ". Analisi dei S.I.R. per anno"
+        PrintLine(8, "Test superati: " & NTestSupAtt & "/" & NTest - NTestOld & " (benchmark: " & SuperatiBench & "/" & PuntiPoss - PuntiPossOld & ")")
+        TestNome(numTest) = "Test " & numTest & ". Analisi dei S.I.R. per anno"
         ' The gap is the points possible in this test minus the points earned.
-        TestGap(NumRecord) = PuntiPoss - GapPunt1 - GapPunt
+        TestGap(numTest) = PuntiPoss - PuntiPossOld - SuperatiBench
 
 
 
@@ -271,9 +271,9 @@ Partial Public Class frmAnalisi
         lbltsCommento.Text = ""
         Application.DoEvents()
 
-        checkAtt = checkAtt + GapPunt
+        checkAtt = checkAtt + SuperatiBench
 
-        checkAttT = checkAttT + PuntiPoss - GapPunt1
+        checkAttT = checkAttT + PuntiPoss - PuntiPossOld
 
 
         FileClose(8)
