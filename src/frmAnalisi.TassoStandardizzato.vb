@@ -11,10 +11,10 @@ Partial Public Class frmAnalisi
         Dim cmd As OleDbCommand
         Dim rss As OleDbDataReader
         Dim TassoStd, TassoStdPerc(18) As Single
-        Dim errStd As Boolean
+        Dim EntroLimiti As Boolean
         Dim OKSup As Integer
         Dim IC99Inf, IC99Sup As Single
-        Dim IC95Sup, IC95Inf, Tasso1 As Single
+        Dim IC95Sup, IC95Inf, ErroreStd As Single
         Dim forzato As Boolean
         Dim PuntiB As Integer
 
@@ -108,33 +108,33 @@ Partial Public Class frmAnalisi
             Next i
 
             TassoStd = 0
-            Tasso1 = 0
+            ErroreStd = 0
             'calcolo tasso std
             For i = 1 To 18
                 TassoStd = CasiAttesi(i) + TassoStd
-                ' Variance term, cases·w²/pop², scaled by 10^10, so the square root at 131 is the
+                ' Variance term, cases·w²/pop², scaled by 10^10, so the square root below is the
                 ' standard error per 100000. A band without population adds nothing.
                 If PopolazioneSOAS(i) Then TassoStdPerc(i) = TassoStdPerc(i) * PopStd(i) ^ 2 / PopolazioneSOAS(i) * 100000
-                Tasso1 = Tasso1 + TassoStdPerc(i)
+                ErroreStd = ErroreStd + TassoStdPerc(i)
             Next i
             ' Direct standardisation: total expected cases over total standard weight, per 100000.
             ' For example, 3.5 over 100000 gives 3.5.
             TassoStd = TassoStd / PopStd(0) * 100000
-            Tasso1 = Math.Sqrt(Tasso1 / PopStd(0) ^ 2)
+            ErroreStd = Math.Sqrt(ErroreStd / PopStd(0) ^ 2)
 
             ' CONFRONTO VALORI ATTESI
-            errStd = True
+            EntroLimiti = True
             ' A rate outside MinVal/MaxVal adds one to checkErr per bound crossed and triggers the
             ' point penalty below.
             If Not IsDBNull(rss.GetValue(4)) Then
                 If rss.GetValue(4) > TassoStd Then
-                    errStd = False
+                    EntroLimiti = False
                     checkErr = checkErr + 1
                 End If
             End If
             If Not IsDBNull(rss.GetValue(5)) Then
                 If rss.GetValue(5) < TassoStd Then
-                    errStd = False
+                    EntroLimiti = False
                     checkErr = checkErr + 1
                 End If
             End If
@@ -145,14 +145,14 @@ Partial Public Class frmAnalisi
             If TassoStd = 0 Then
                 forzato = True
                 TassoStd = 0.1
-                Tasso1 = 0.2
+                ErroreStd = 0.2
             End If
 
             ' ENTRO NEGLI ALTRI ESTREMI DELL'IC?
-            IC95Inf = TassoStd - Tasso1 * 1.96
-            IC95Sup = TassoStd + Tasso1 * 1.96
-            IC99Inf = TassoStd - Tasso1 * 2.58
-            IC99Sup = TassoStd + Tasso1 * 2.58
+            IC95Inf = TassoStd - ErroreStd * 1.96
+            IC95Sup = TassoStd + ErroreStd * 1.96
+            IC99Inf = TassoStd - ErroreStd * 2.58
+            IC99Sup = TassoStd + ErroreStd * 2.58
             ' Confronto standard
             If TassiStd(CInt(rss.GetValue(0))) - 1.96 * ErroriStd(CInt(rss.GetValue(0))) <= IC95Sup _
                 And TassiStd(CInt(rss.GetValue(0))) + 1.96 * ErroriStd(CInt(rss.GetValue(0))) >= IC95Inf Then
@@ -162,7 +162,7 @@ Partial Public Class frmAnalisi
                 OKSup = OKSup + 1
                 PuntiB = PuntiB + rss.GetValue(6)
                 ' A passed test cancels one counted range violation.
-                If Not errStd Then
+                If Not EntroLimiti Then
                     checkErr = checkErr - 1
                 End If
                 PrintLine(8, "   " & Format(rss.GetValue(0), "000") & ") " & rss.GetValue(1) & " (" & IIf(forzato, "0", Math.Round(TassoStd, 2)) & " - " & Math.Round(TassiStd(CInt(rss.GetValue(0))), 2) & ")")
@@ -172,21 +172,21 @@ Partial Public Class frmAnalisi
             ElseIf TassiStd(CInt(rss.GetValue(0))) - 2.58 * ErroriStd(CInt(rss.GetValue(0))) <= IC99Sup _
                 And TassiStd(CInt(rss.GetValue(0))) + 2.58 * ErroriStd(CInt(rss.GetValue(0))) >= IC99Inf Then
                 ' Sufficiente
-                Punti = Punti + Fix(rss.GetValue(6) / 2) - IIf(errStd, 0, rss.GetValue(6))
+                Punti = Punti + Fix(rss.GetValue(6) / 2) - IIf(EntroLimiti, 0, rss.GetValue(6))
                 NTestSup = NTestSup + 1
                 OKSup = OKSup + 1
-                PuntiB = PuntiB + Fix(rss.GetValue(6) / 2) - IIf(errStd, 0, rss.GetValue(6))
+                PuntiB = PuntiB + Fix(rss.GetValue(6) / 2) - IIf(EntroLimiti, 0, rss.GetValue(6))
                 PrintLine(8, " ! " & Format(rss.GetValue(0), "000") & ") " & rss.GetValue(1) & " (" & IIf(forzato, "0", Math.Round(TassoStd, 2)) & " - " & Math.Round(TassiStd(CInt(rss.GetValue(0))), 2) & ")")
                 If actChiaviL Then
-                    ScriviChiaviL(rss.GetValue(0), Format(j, "00"), "C", Fix(rss.GetValue(6) / 2) - IIf(errStd, 0, rss.GetValue(6)), rss.GetValue(6))
+                    ScriviChiaviL(rss.GetValue(0), Format(j, "00"), "C", Fix(rss.GetValue(6) / 2) - IIf(EntroLimiti, 0, rss.GetValue(6)), rss.GetValue(6))
                 End If
             Else
                 ' Errore
-                Punti = Punti - IIf(errStd, 0, rss.GetValue(6))
-                PuntiB = PuntiB - IIf(errStd, 0, rss.GetValue(6))
+                Punti = Punti - IIf(EntroLimiti, 0, rss.GetValue(6))
+                PuntiB = PuntiB - IIf(EntroLimiti, 0, rss.GetValue(6))
                 PrintLine(8, "!!!" & Format(rss.GetValue(0), "000") & ") " & rss.GetValue(1) & " (" & IIf(forzato, "0", Math.Round(TassoStd, 2)) & " - " & Math.Round(TassiStd(CInt(rss.GetValue(0))), 2) & ")")
                 If actChiaviL Then
-                    ScriviChiaviL(rss.GetValue(0), Format(j, "00"), "C", -IIf(errStd, 0, rss.GetValue(6)), rss.GetValue(6))
+                    ScriviChiaviL(rss.GetValue(0), Format(j, "00"), "C", -IIf(EntroLimiti, 0, rss.GetValue(6)), rss.GetValue(6))
                 End If
             End If
             ' Keeps the form and progress bar responsive during the loop.
